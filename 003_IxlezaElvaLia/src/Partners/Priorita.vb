@@ -1,0 +1,13 @@
+Imports System.ComponentModel
+
+Namespace Partners
+    Public Enum Priorita
+        ''' <summary>
+        ''' Priorities A to C are 1 to 3 and none is -1; 0 has no member.
+        ''' </summary>
+        <Description("Bez priority")> _None = -1
+        <Description("Priorita A")> _PrioritaA = 1
+        <Description("Priorita B")> _PrioritaB = 2
+        <Description("Priorita C")> _PrioritaC = 3
+    End Enum
+End Namespace

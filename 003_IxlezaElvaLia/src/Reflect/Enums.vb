@@ -1,0 +1,5 @@
+Namespace Reflect
+Public Class Enums
+
+End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Accounting
+
+
+End Namespace

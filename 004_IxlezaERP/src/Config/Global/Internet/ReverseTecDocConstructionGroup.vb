@@ -1,0 +1,79 @@
+Imports System.ComponentModel
+Imports Ixleza.ElvaLia.Culture
+
+Namespace Config.Global.Internet
+
+    ''' <summary>
+    ''' Construction grooup catalog page
+    ''' </summary>
+    <Browsable(True)>
+    <ConfigurableByBranch>
+    Public Class ReverseTecDocConstructionGroup
+        Inherits Configuration(Of ReverseTecDocConstructionGroup)
+
+        ''' <summary>
+        ''' Title of page
+        ''' </summary>
+        <Browsable(True)>
+        <ConfigurableByBranch>
+        <DisplayName("Titulek stránky")>
+        <Category("TecDoc construction group")>
+        <Description("")>
+        <CustomEditor(CustomEditors.LocalizedStringEditor)>
+        <CustomConverter(CustomConverters.LocalizedStringConverter)>
+        Public Property Title() As SortedList(Of Languages, String)
+            Get
+                ' Storage key for the construction group page title. The setter must pass the same
+                ' number. One string per Languages value; a missing language has no text.
+                Return GetValueLocalizedString(8110937)
+            End Get
+            Set(ByVal Value As SortedList(Of Languages, String))
+                ' Same key as the getter.
+                SetValueLocalizedString(8110937, Value)
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Description of page
+        ''' </summary>
+        <Browsable(True)>
+        <ConfigurableByBranch>
+        <DisplayName("Popis stránky")>
+        <Category("TecDoc construction group")>
+        <Description("")>
+        <CustomEditor(CustomEditors.LocalizedStringEditor)>
+        <CustomConverter(CustomConverters.LocalizedStringConverter)>
+        Public Property Description() As SortedList(Of Languages, String)
+            Get
+                ' Key for the description, shared by its getter and setter.
+                Return GetValueLocalizedString(8110938)
+            End Get
+            Set(ByVal Value As SortedList(Of Languages, String))
+                ' Must stay equal to the getter's key.
+                SetValueLocalizedString(8110938, Value)
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Content title of page
+        ''' </summary>
+        <Browsable(True)>
+        <ConfigurableByBranch>
+        <DisplayName("Nadpis stránky")>
+        <Category("TecDoc construction group")>
+        <Description("")>
+        <CustomEditor(CustomEditors.LocalizedStringEditor)>
+        <CustomConverter(CustomConverters.LocalizedStringConverter)>
+        Public Property ContentTitle() As SortedList(Of Languages, String)
+            Get
+                ' Heading inside the page content, stored apart from Title. Getter and setter
+                ' share this key.
+                Return GetValueLocalizedString(8110939)
+            End Get
+            Set(ByVal Value As SortedList(Of Languages, String))
+                ' Same key as the getter above.
+                SetValueLocalizedString(8110939, Value)
+            End Set
+        End Property
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Projects.Scheduller
+Public Class Task
+End Class
+End Namespace
