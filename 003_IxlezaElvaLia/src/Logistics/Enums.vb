@@ -78,6 +78,8 @@ Namespace Logistics
         <Description("Trasová skupina")> RouteGroup = 1
         <Description("Speciální skupina")> SpecialGroup = 2
         <Description("Chybová skupina")> ErrorGroup = 3
+        <Description("Startovní bod")> StartPoint = 4
+        <Description("Uživatelská skupina")> UserDefinedGroup = 5
     End Enum
 
     '' Definuje typy dokumentů - vyskytující se na plánech, resp. plánovacích bodech.

@@ -1,5 +1,6 @@
 Option Explicit On
 Imports Ixleza.ElvaLia.Culture
+Imports Ixleza.ElvaLia.Documents
 
 Namespace Prices
 ''' <summary>

@@ -1,6 +1,6 @@
 Imports Ixleza.ElvaLia.Culture
 
-Namespace Prices
+Namespace Documents
 Public Class DocumentItemBaseData
 
 #Region "Properties"

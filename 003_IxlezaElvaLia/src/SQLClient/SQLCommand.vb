@@ -600,7 +600,7 @@ Namespace SQLClient
             If Me.DataReader(Column) Is DBNull.Value Then Return DefaultValue
             Return CStr(Me.DataReader(Column))
         End Function
-        Public Function ReadDateTime(ByVal Column As String, ByVal DefaultValue As DateTime) As DateTime
+        Public Function ReadDateTime(ByVal Column As String, ByVal DefaultValue As Date) As Date
             If Me.DataReader(Column) Is DBNull.Value Then Return DefaultValue
             Return CDate(Me.DataReader(Column))
         End Function
