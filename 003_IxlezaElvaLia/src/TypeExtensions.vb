@@ -797,4 +797,35 @@ Public Module TypeExtensions
 
     End Function
 
+    ''' <summary>
+    ''' The number as an SQL literal; see SQLClient.Utils.Numeric.ToSQLFormat.
+    ''' </summary>
+    <Extension()> _
+    Public Function ToSQLFormat(ByVal num As Double) As String
+        Return SQLClient.Utils.Numeric.ToSQLFormat(num)
+    End Function
+
+    <Extension()> _
+    Public Function ToSQLFormat(ByVal num As Integer) As String
+        Return SQLClient.Utils.Numeric.ToSQLFormat(num)
+    End Function
+
+    <Extension()> _
+    Public Function ToSQLFormat(ByVal num As Single) As String
+        Return SQLClient.Utils.Numeric.ToSQLFormat(num)
+    End Function
+
+    <Extension()> _
+    Public Function ToSQLFormat(ByVal num As Double, ByVal RoundDigits As Integer) As String
+        Return SQLClient.Utils.Numeric.ToSQLFormat(num, RoundDigits)
+    End Function
+
+    ''' <summary>
+    ''' The date as an SQL literal; see SQLClient.Utils.DateTime.ToSQLDate.
+    ''' </summary>
+    <Extension()> _
+    Public Function ToSQLDate(ByVal d As Date) As String
+        Return SQLClient.Utils.DateTime.ToSQLDate(d)
+    End Function
+
 End Module

@@ -2,13 +2,16 @@ Imports System.Text
 
 Namespace SQLClient.Utils
 
-Public Class Strings
+''' <summary>
+''' A module, so that files that import SQLClient.Utils call its members without the module name.
+''' </summary>
+Public Module Strings
 
     ''' <summary>
     ''' Cuts the text to MaxLength characters (0 or less: no limit). Nothing gives an empty string.
     ''' The result is meant for a parameter value, so quotes stay as they are.
     ''' </summary>
-    Public Shared Function CorrectSQLStringRaw(ByVal Text As String, Optional ByVal MaxLength As Integer = 0) As String
+    Public Function CorrectSQLStringRaw(ByVal Text As String, Optional ByVal MaxLength As Integer = 0) As String
         If Text Is Nothing Then Return ""
         If MaxLength > 0 AndAlso Text.Length > MaxLength Then Return Text.Substring(0, MaxLength)
         Return Text
@@ -17,7 +20,7 @@ Public Class Strings
     ''' <summary>
     ''' The text for a literal between single quotes: cut to MaxLength, then each quote doubled.
     ''' </summary>
-    Public Shared Function CorrectSQLString(ByVal Text As String, Optional ByVal MaxLength As Integer = 0) As String
+    Public Function CorrectSQLString(ByVal Text As String, Optional ByVal MaxLength As Integer = 0) As String
         Return CorrectSQLStringRaw(Text, MaxLength).Replace("'", "''")
     End Function
 
@@ -25,7 +28,7 @@ Public Class Strings
     ''' Drops -- line comments and /* */ block comments that stand outside string literals and
     ''' bracketed names. A line comment keeps its line break.
     ''' </summary>
-    Public Shared Function RemoveComments(ByVal Query As String) As String
+    Public Function RemoveComments(ByVal Query As String) As String
         If Query Is Nothing Then Return Nothing
         Dim sb As New StringBuilder(Query.Length)
         Dim i As Integer = 0
@@ -57,6 +60,6 @@ Public Class Strings
         Return sb.ToString
     End Function
 
-End Class
+End Module
 
 End Namespace
