@@ -106,6 +106,14 @@ Namespace Culture
         <Description("Švédština")> sv
         <Description("Ukrajina")> ua
 
+        ''' <summary>
+        ''' The key of a text that stands for every language (the SEO templates, the fallback of a
+        ''' localized text). Undefined and hidden are other names of the same value.
+        ''' </summary>
+        NeutralAndAgnostic = -2
+        Undefined = NeutralAndAgnostic
+        hidden = NeutralAndAgnostic
+
     End Enum
 
     ''' <summary>

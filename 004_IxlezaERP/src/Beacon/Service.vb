@@ -159,7 +159,7 @@ Friend Class Service
             Using cmd As New SQLCommand
               cmd.CommandText = "SELECT State FROM  _Sysevents_Users with (nolock) WHERE GUID='" & Service.EventsGlobalUser.UserGUID & "' "
               Dim sv = cmd.ExecuteScalar(5).ToString
-              Dim State As Integer = TypeExtensions.ToInt32(sv)
+              Dim State As Integer = NSCore.TypeExtensions.ToInt32(sv)
               ' State 0 is reported as _NA. Any failure is logged and also gives _NA.
               If State = 0 Then Return ConnectedUserState._NA
               Return CType(State, ConnectedUserState)
@@ -239,8 +239,8 @@ Friend Class Service
           Dim odr As SqlDataReader = cmd.ExecuteReader
           While odr.Read
             ' An unreadable ID is stored under -1. For a repeated ID the first date is kept.
-            If Not ControlEventsCollection.ContainsKey(TypeExtensions.ToInt32(odr("ID_Event").ToString, -1)) Then
-              ControlEventsCollection.Add(TypeExtensions.ToInt32(odr("ID_Event").ToString, -1), CType(odr("Datum"), Date))
+            If Not ControlEventsCollection.ContainsKey(NSCore.TypeExtensions.ToInt32(odr("ID_Event").ToString, -1)) Then
+              ControlEventsCollection.Add(NSCore.TypeExtensions.ToInt32(odr("ID_Event").ToString, -1), CType(odr("Datum"), Date))
             End If
           End While
           odr.Close()
@@ -259,13 +259,13 @@ Friend Class Service
             cmd.CommandText = "SELECT Datum,ID_Event,UsersDestination FROM _Sysevents with (nolock) "
             Dim odr As SqlDataReader = cmd.ExecuteReader
             While odr.Read
-              If ControlEventsCollection.ContainsKey(TypeExtensions.ToInt32(odr("ID_Event").ToString, -1)) Then
+              If ControlEventsCollection.ContainsKey(NSCore.TypeExtensions.ToInt32(odr("ID_Event").ToString, -1)) Then
                 Try
                   ' Only a Datum later than the stored one counts as a new occurrence. Remove then
                   ' Add replaces the stored date, so each bump is reported once.
-                  If Me.ToDate(CDate(odr("Datum"))) > ControlEventsCollection.Item(TypeExtensions.ToInt32(odr("ID_Event").ToString, -1)) Then
-                    ControlEventsCollection.Remove(TypeExtensions.ToInt32(odr("ID_Event").ToString, -1))
-                    ControlEventsCollection.Add(TypeExtensions.ToInt32(odr("ID_Event").ToString, -1), CType(odr("Datum"), Date))
+                  If Me.ToDate(CDate(odr("Datum"))) > ControlEventsCollection.Item(NSCore.TypeExtensions.ToInt32(odr("ID_Event").ToString, -1)) Then
+                    ControlEventsCollection.Remove(NSCore.TypeExtensions.ToInt32(odr("ID_Event").ToString, -1))
+                    ControlEventsCollection.Add(NSCore.TypeExtensions.ToInt32(odr("ID_Event").ToString, -1), CType(odr("Datum"), Date))
                     ' Empty UsersDestination means the event is for everyone. Otherwise it is a
                     ' run of "#id#" tokens, e.g. users 5 and 12 give "#5##12#". The delimiters
                     ' keep user 1 from matching "#12#".
@@ -280,7 +280,7 @@ Friend Class Service
                   Continue While
                 Catch
                   Try
-                    ControlEventsCollection.Add(TypeExtensions.ToInt32(odr("ID_Event").ToString, -1), CType(odr("Datum"), Date))
+                    ControlEventsCollection.Add(NSCore.TypeExtensions.ToInt32(odr("ID_Event").ToString, -1), CType(odr("Datum"), Date))
                   Catch es As Exception
                   End Try
                   BG.ReportProgress(0, New EventInfo(CType(odr("ID_Event"), Events), EventReceiveType.ForAllUsers))
@@ -290,7 +290,7 @@ Friend Class Service
               ' An ID not seen before is stored and reported as ForAllUsers without looking at
               ' UsersDestination.
               Try
-                ControlEventsCollection.Add(TypeExtensions.ToInt32(odr("ID_Event").ToString, -1), CType(odr("Datum"), Date))
+                ControlEventsCollection.Add(NSCore.TypeExtensions.ToInt32(odr("ID_Event").ToString, -1), CType(odr("Datum"), Date))
               Catch es As Exception
               End Try
               BG.ReportProgress(0, New EventInfo(CType(odr("ID_Event"), Events), EventReceiveType.ForAllUsers))

@@ -12,14 +12,14 @@ Namespace Config
 	''' Vlastni property ktera je interne v tride vypoctana, ale pro xml je mozno tento atrribut nastavit aby se neexportovala/neimportovala
 	''' </summary>
 	<AttributeUsage(AttributeTargets.Property)>
-	Public Class InternalProperty
+	Public Class InternalPropertyAttribute
 		Inherits Attribute
 	End Class
 	''' <summary>
 	''' Definice custom editoru
 	''' </summary>
 	<AttributeUsage(AttributeTargets.Property)>
-	Public Class CustomEditor
+	Public Class CustomEditorAttribute
 		Inherits Attribute
 		''' <summary>
 		''' Fixed by the constructor argument when the attribute is applied and read-only
@@ -35,7 +35,7 @@ Namespace Config
 	''' Definice custom konvertoru
 	''' </summary>
 	<AttributeUsage(AttributeTargets.Property)>
-	Public Class CustomConverter
+	Public Class CustomConverterAttribute
 		Inherits Attribute
 		''' <summary>
 		''' Fixed by the constructor argument when the attribute is applied and read-only

@@ -76,7 +76,7 @@ Public MustInherit Class ConfigurationRepository
                 If pd.DisplayName <> "IDBranch" And pd.DisplayName <> "ConfigurableByBranch" Then
                     Dim CBB As ConfigurableByBranch = pd.Attributes(GetType(ConfigurableByBranch))
                     Dim ba As System.ComponentModel.BrowsableAttribute = pd.Attributes(GetType(System.ComponentModel.BrowsableAttribute))
-                    If Not pd.Attributes(GetType(InternalProperty)) Is Nothing Then
+                    If Not pd.Attributes(GetType(InternalPropertyAttribute)) Is Nothing Then
                         ' The field is looked up ignoring case. When no such field exists, the
                         ' attribute is left unchanged.
                         Dim fi = ba.GetType.GetField("Browsable", Reflection.BindingFlags.IgnoreCase Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static)
@@ -534,7 +534,7 @@ Public MustInherit Class ConfigurationRepository
             Exit Sub
         End If
         If Me.IDBranch = -1 Then
-            Dim dtTemp As Date = Culture.DateTime.ToDate(Val)
+            Dim dtTemp As Date = NSCore.Culture.DateTime.ToDate(Val)
             Dim strVal As String = dtTemp.ToString(SQLClient.Utils.DateTime.SQLPattern)
             If AllPropertiesList.ContainsKey(ID) Then
                 AllPropertiesList(ID).Value = strVal
@@ -550,7 +550,7 @@ Public MustInherit Class ConfigurationRepository
                 ListByBranch = New SortedList(Of Long, StoredValue)
                 AllPropertiesListByBranch.Add(Me.IDBranch, ListByBranch)
             End If
-            Dim dtTemp As Date = Culture.DateTime.ToDate(Val)
+            Dim dtTemp As Date = NSCore.Culture.DateTime.ToDate(Val)
             Dim strVal As String = dtTemp.ToString(SQLClient.Utils.DateTime.SQLPattern)
             If ListByBranch.ContainsKey(ID) Then
                 ListByBranch(ID).Value = strVal
@@ -606,7 +606,7 @@ Public MustInherit Class ConfigurationRepository
     ''' Stored through the integer value of each language. GetValueLanguageList drops values of 0 or
     ''' less on the way back.
     ''' </summary>
-    Protected Sub SetValueLanguageList(ByVal ID As Long, ByVal Value As System.Collections.Generic.List(Of Culture.Languages))
+    Protected Sub SetValueLanguageList(ByVal ID As Long, ByVal Value As System.Collections.Generic.List(Of NSCore.Culture.Languages))
         Dim vals As New List(Of Integer)
         For Each val In Value
             vals.Add(val)
@@ -616,7 +616,7 @@ Public MustInherit Class ConfigurationRepository
     ''' <summary>
     ''' Works like the language list, and GetValueCurrencyList drops values of 0 or less.
     ''' </summary>
-    Protected Sub SetValueCurrencyList(ByVal ID As Long, ByVal Value As System.Collections.Generic.List(Of Culture.Currencies))
+    Protected Sub SetValueCurrencyList(ByVal ID As Long, ByVal Value As System.Collections.Generic.List(Of NSCore.Culture.Currencies))
         Dim vals As New List(Of Integer)
         For Each val In Value
             vals.Add(val)
@@ -668,13 +668,13 @@ Public MustInherit Class ConfigurationRepository
     ''' give "1{#&amp;#}Hi{#|#}2{#&amp;#}Ola{#|#}". An empty list stores "". Text that contains
     ''' either marker does not read back intact.
     ''' </summary>
-    Protected Sub SetValueLocalizedString(ByVal ID As Long, ByVal Value As System.Collections.Generic.SortedList(Of Culture.Languages, String))
+    Protected Sub SetValueLocalizedString(ByVal ID As Long, ByVal Value As System.Collections.Generic.SortedList(Of NSCore.Culture.Languages, String))
         If ResetPropertyMode Then
             Call ResetProperty(ID)
             Exit Sub
         End If
         Dim val As String = ""
-        For Each i As Culture.Languages In Value.Keys
+        For Each i As NSCore.Culture.Languages In Value.Keys
             val = val & CInt(i) & "{#&#}" & Value(i) & "{#|#}"
         Next
         If Me.IDBranch = -1 Then
@@ -747,7 +747,7 @@ Public MustInherit Class ConfigurationRepository
                     c.CommandText &= vbCrLf & "FROM    Z_SYSTEM_GLOBAL_Setting_Files ConfigBranch with (nolock) WHERE SET_ID=" & ID & " AND IDBranch=" & IDBranch & "  "
                     dr = c.ExecuteReader
                     Do While dr.Read
-                        Dim fi As New FileItem(f, CType(CInt(dr("IDLang")), Culture.Languages), CDate(dr("DateInsert")), CStr(dr("FileName")), CStr(dr("FileExt")), CLng(dr("FileSize")), CStr(dr("FileDesc")), CType(dr("FileData"), Byte()), False)
+                        Dim fi As New FileItem(f, CType(CInt(dr("IDLang")), NSCore.Culture.Languages), CDate(dr("DateInsert")), CStr(dr("FileName")), CStr(dr("FileExt")), CLng(dr("FileSize")), CStr(dr("FileDesc")), CType(dr("FileData"), Byte()), False)
                         f.FileItems.Add(fi)
                     Loop
                     dr.Close()
@@ -767,7 +767,7 @@ Public MustInherit Class ConfigurationRepository
                         ' row.
                         If CInt(flc.Lang) = dr("IDLang").ToString.ToInt32 Then GoTo skip
                     Next
-                    Dim fi As New FileItem(f, CType(CInt(dr("IDLang")), Culture.Languages), CDate(dr("DateInsert")), CStr(dr("FileName")), CStr(dr("FileExt")), CLng(dr("FileSize")), CStr(dr("FileDesc")), CType(dr("FileData"), Byte()), If(IDBranch > 0, True, False))
+                    Dim fi As New FileItem(f, CType(CInt(dr("IDLang")), NSCore.Culture.Languages), CDate(dr("DateInsert")), CStr(dr("FileName")), CStr(dr("FileExt")), CLng(dr("FileSize")), CStr(dr("FileDesc")), CType(dr("FileData"), Byte()), If(IDBranch > 0, True, False))
                     f.FileItems.Add(fi)
 skip:
                 Loop
@@ -828,7 +828,7 @@ skip:
                     c.CommandText &= vbCrLf & "FROM    Z_SYSTEM_GLOBAL_Setting_HTML ConfigBranch with (nolock) WHERE SET_ID=" & ID & " AND IDBranch=" & IDBranch & "  "
                     dr = c.ExecuteReader
                     Do While dr.Read
-                        Dim fi As New HTMLPageItem(f, CType(CInt(dr("IDLang")), Culture.Languages), CDate(dr("DateInsert")), CStr(dr("Content")), False)
+                        Dim fi As New HTMLPageItem(f, CType(CInt(dr("IDLang")), NSCore.Culture.Languages), CDate(dr("DateInsert")), CStr(dr("Content")), False)
                         f.Items.Add(fi)
                     Loop
                     dr.Close()
@@ -842,7 +842,7 @@ skip:
                     For Each flc As HTMLPageItem In f.Items
                         If CInt(flc.Lang) = dr("IDLang").ToString.ToInt32 Then GoTo skip
                     Next
-                    Dim fi As New HTMLPageItem(f, CType(CInt(dr("IDLang")), Culture.Languages), CDate(dr("DateInsert")), CStr(dr("Content")), If(IDBranch > 0, True, False))
+                    Dim fi As New HTMLPageItem(f, CType(CInt(dr("IDLang")), NSCore.Culture.Languages), CDate(dr("DateInsert")), CStr(dr("Content")), If(IDBranch > 0, True, False))
                     f.Items.Add(fi)
 skip:
                 Loop
@@ -908,7 +908,7 @@ skip:
     ''' DefaultVal is passed both to the lookup and to the date conversion.
     ''' </summary>
     Protected Function GetValueDate(ByVal ID As Long, Optional ByVal DefaultVal As Object = Nothing) As Object
-        Return Culture.DateTime.ToDate(Me.GetValue(ID, DefaultVal), DefaultVal, SQLClient.Utils.DateTime.SQLPatterns)
+        Return NSCore.Culture.DateTime.ToDate(Me.GetValue(ID, DefaultVal), DefaultVal, SQLClient.Utils.DateTime.SQLPatterns)
     End Function
 
     Protected Function GetValueStringList(ByVal ID As Long) As System.Collections.Generic.List(Of String)
@@ -927,18 +927,18 @@ skip:
         Next
         Return sl
     End Function
-    Protected Function GetValueLanguageList(ByVal ID As Long) As System.Collections.Generic.List(Of Culture.Languages)
-        Dim sl As New System.Collections.Generic.List(Of Culture.Languages)
+    Protected Function GetValueLanguageList(ByVal ID As Long) As System.Collections.Generic.List(Of NSCore.Culture.Languages)
+        Dim sl As New System.Collections.Generic.List(Of NSCore.Culture.Languages)
         ' Entries that convert to 0 or less are skipped.
         For Each i As String In GetValueN(ID).ToString.NxSplit("|")
-            If i.ToString.ToInt32 > 0 Then sl.Add(CType(i.ToString.ToInt32, Culture.Languages))
+            If i.ToString.ToInt32 > 0 Then sl.Add(CType(i.ToString.ToInt32, NSCore.Culture.Languages))
         Next
         Return sl
     End Function
-    Protected Function GetValueCurrencyList(ByVal ID As Long) As System.Collections.Generic.List(Of Culture.Currencies)
-        Dim sl As New System.Collections.Generic.List(Of Culture.Currencies)
+    Protected Function GetValueCurrencyList(ByVal ID As Long) As System.Collections.Generic.List(Of NSCore.Culture.Currencies)
+        Dim sl As New System.Collections.Generic.List(Of NSCore.Culture.Currencies)
         For Each i As String In GetValueN(ID).ToString.NxSplit("|")
-            If i.ToString.ToInt32 > 0 Then sl.Add(CType(i.ToString.ToInt32, Culture.Currencies))
+            If i.ToString.ToInt32 > 0 Then sl.Add(CType(i.ToString.ToInt32, NSCore.Culture.Currencies))
         Next
         Return sl
     End Function
@@ -947,13 +947,13 @@ skip:
     ''' list, and pieces without "{#&amp;#}" are skipped. SortedList.Add throws on a repeated
     ''' language.
     ''' </summary>
-    Protected Function GetValueLocalizedString(ByVal ID As Integer) As System.Collections.Generic.SortedList(Of Culture.Languages, String)
-        Dim sl As New System.Collections.Generic.SortedList(Of Culture.Languages, String)
+    Protected Function GetValueLocalizedString(ByVal ID As Integer) As System.Collections.Generic.SortedList(Of NSCore.Culture.Languages, String)
+        Dim sl As New System.Collections.Generic.SortedList(Of NSCore.Culture.Languages, String)
         Dim val As String = CStr(GetValueN(ID))
         If val.Contains("{#|#}") Then
             For Each i As String In val.NxSplit("{#|#}")
                 If i.Contains("{#&#}") Then
-                    Dim l As Culture.Languages = CType(CInt(i.NxSplit("{#&#}")(0)), Culture.Languages)
+                    Dim l As NSCore.Culture.Languages = CType(CInt(i.NxSplit("{#&#}")(0)), NSCore.Culture.Languages)
                     Dim s As String = CType(i.NxSplit("{#&#}")(1), String)
                     sl.Add(l, s)
                 End If

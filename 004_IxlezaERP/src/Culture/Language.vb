@@ -26,7 +26,7 @@ Namespace Culture
                         Flg = My.Resources.sk
                     Case Ixleza.ElvaLia.Culture.Languages.pl
                         Flg = My.Resources.pl
-                    Case Ixleza.ElvaLia.Culture.Languages.us
+                    Case Ixleza.ElvaLia.Culture.Languages.en
                         Flg = My.Resources.us
                     Case Ixleza.ElvaLia.Culture.Languages.de
                         Flg = My.Resources.de
@@ -36,10 +36,9 @@ Namespace Culture
                         Flg = My.Resources.ar
                     Case Ixleza.ElvaLia.Culture.Languages.bg
                         Flg = My.Resources.bg
-                    Case Ixleza.ElvaLia.Culture.Languages.si
+                    Case Ixleza.ElvaLia.Culture.Languages.sl
                         Flg = My.Resources.si
-                    Case Ixleza.ElvaLia.Culture.Languages.rs
-                        ' The resource for rs is named sr.
+                    Case Ixleza.ElvaLia.Culture.Languages.sr
                         Flg = My.Resources.sr
                     Case Ixleza.ElvaLia.Culture.Languages.fr
                         Flg = My.Resources.fr

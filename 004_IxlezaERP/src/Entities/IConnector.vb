@@ -343,12 +343,12 @@ Public Interface IConnector
     '##################################################################################################
     ' INVOICES
 
-    Function GetInvoices(ByVal customerID As Integer, ByVal parentID As Integer, ByVal headquatersID As Integer, ByVal dateFrom As Date, ByVal dateTo As Date, ByVal overdueOnly As Boolean, Optional ByVal lang As Languages = Languages.cs_CSY) As Invoices
+    Function GetInvoices(ByVal customerID As Integer, ByVal parentID As Integer, ByVal headquatersID As Integer, ByVal dateFrom As Date, ByVal dateTo As Date, ByVal overdueOnly As Boolean, Optional ByVal lang As Languages = Languages.cs) As Invoices
     ''' <summary>
-    ''' When lang is omitted, callers get Languages.cs_CSY. The default is compiled into each
+    ''' When lang is omitted, callers get Languages.cs. The default is compiled into each
     ''' caller, as with the other optional arguments.
     ''' </summary>
-    Function GetInvoiceDetail(ByVal customerID As Integer, ByVal parentID As Integer, ByVal headquatersID As Integer, ByVal invoiceID As Integer, Optional ByVal lang As Languages = Languages.cs_CSY) As InvoiceItem
+    Function GetInvoiceDetail(ByVal customerID As Integer, ByVal parentID As Integer, ByVal headquatersID As Integer, ByVal invoiceID As Integer, Optional ByVal lang As Languages = Languages.cs) As InvoiceItem
 
 
     '##################################################################################################

@@ -74,9 +74,9 @@ Namespace Logistics
                     sqlCmd.CommandText &= " WHERE DOPRAVA_OptimalizationModels_DocTypes.IDModel =" & IDModel
                     dataReader = sqlCmd.ExecuteReader
                     While dataReader.Read
-                        If TypeExtensions.ToBoolean(dataReader("DELIVERYNOTE").ToString) Then Result.DeliveryNote = True
-                        If TypeExtensions.ToBoolean(dataReader("RETURNLIST").ToString) Then Result.ReturnList = True
-                        If TypeExtensions.ToBoolean(dataReader("DOCWITHOUTGOODS").ToString) Then Result.DocWithoutGoods = True
+                        If NSCore.TypeExtensions.ToBoolean(dataReader("DELIVERYNOTE").ToString) Then Result.DeliveryNote = True
+                        If NSCore.TypeExtensions.ToBoolean(dataReader("RETURNLIST").ToString) Then Result.ReturnList = True
+                        If NSCore.TypeExtensions.ToBoolean(dataReader("DOCWITHOUTGOODS").ToString) Then Result.DocWithoutGoods = True
                     End While
                     dataReader.Close()
                 End Using

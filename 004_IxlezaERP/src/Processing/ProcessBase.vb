@@ -55,7 +55,7 @@ Public MustInherit Class ProcessBase
       ' The key is scoped by the concrete class name, so equal ExclusivityKey values in different
       ' process classes never compete. Example: class "StockSync" with key "WH1" gives
       ' "StockSync_WH1", at most 26 + 1 + 20 = 47 characters.
-      Return TypeExtensions.Left(Me.GetType.Name, CProcessNameColumnLenght) & "_" & TypeExtensions.Left(ExclusivityKey, CExclusivityKeyColumnLenght)
+      Return NSCore.TypeExtensions.Left(Me.GetType.Name, CProcessNameColumnLenght) & "_" & NSCore.TypeExtensions.Left(ExclusivityKey, CExclusivityKeyColumnLenght)
     End Get
   End Property
   Public Property ExclusivityWaitingTime As Integer = 60
@@ -159,10 +159,10 @@ Public MustInherit Class ProcessBase
                               "                " & CInt(Impact) & ", " & _
                               "                GetDate(), " & _
                               "                DATEADD(second,30,GetDate()), " & _
-                              "                " & SCOM.AddParameter("ProcessName", SqlDbType.NVarChar, If(TypeExtensions.Left(Name, 40), "")) & ", " & _
-                              "                " & SCOM.AddParameter("ProcessDescription", SqlDbType.NVarChar, If(TypeExtensions.Left(Description, 80), "")) & ", " & _
+                              "                " & SCOM.AddParameter("ProcessName", SqlDbType.NVarChar, If(NSCore.TypeExtensions.Left(Name, 40), "")) & ", " & _
+                              "                " & SCOM.AddParameter("ProcessDescription", SqlDbType.NVarChar, If(NSCore.TypeExtensions.Left(Description, 80), "")) & ", " & _
                               "                " & Session.Info.User.ID & ", " & _
-                              "                " & SCOM.AddParameter("StationName", SqlDbType.NVarChar, If(TypeExtensions.Left(Session.Info.Machine.MachineName, 20), "")) & ", " & _
+                              "                " & SCOM.AddParameter("StationName", SqlDbType.NVarChar, If(NSCore.TypeExtensions.Left(Session.Info.Machine.MachineName, 20), "")) & ", " & _
                               vbTab & vbTab & vbTab & vbTab & "   " & If(Cancelable, 1, 0) & ", " & _
                               "                0, " & _
                               "                -1, " & _
@@ -200,7 +200,7 @@ Public MustInherit Class ProcessBase
       If RegisterAsRemote Then
         Using SCOM As New Ixleza.ElvaLia.SQLClient.SQLCommand
           SCOM.CommandText = "" & _
-                             "UPDATE" & vbTab & vbTab & "_Sysevents_Processes SET" & vbTab & vbTab & "ProcessDescription= " & SCOM.AddParameter("ProcessDescription", SqlDbType.NVarChar, If(TypeExtensions.Left(Description, 80), "")) & vbTab & " " & _
+                             "UPDATE" & vbTab & vbTab & "_Sysevents_Processes SET" & vbTab & vbTab & "ProcessDescription= " & SCOM.AddParameter("ProcessDescription", SqlDbType.NVarChar, If(NSCore.TypeExtensions.Left(Description, 80), "")) & vbTab & " " & _
                              "WHERE" & vbTab & vbTab & "GUID='" & ProcessGUID & "' "
 
 

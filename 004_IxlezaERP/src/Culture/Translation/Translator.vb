@@ -127,7 +127,7 @@ Public Class Translator
         End Get
     End Property
 
-    Private Shared _BasicLanguage As NSCore.Culture.Languages = NSCore.Culture.Languages.CS_CZ
+    Private Shared _BasicLanguage As NSCore.Culture.Languages = NSCore.Culture.Languages.cs
     ''' <summary>
     ''' Defaultní jazyk
     ''' </summary>
@@ -177,24 +177,24 @@ Public Class Translator
     Public Shared Function GetV8Language(ByVal lang As NSCore.Culture.Languages) As LanguagesV8
         ' Languages without a V8 counterpart map to _NA (-1).
         Select Case lang
-            Case Ixleza.ElvaLia.Culture.Languages.CS_CZ : Return LanguagesV8.CZ
-            Case Ixleza.ElvaLia.Culture.Languages.PL_PL : Return LanguagesV8.PL
-            Case Ixleza.ElvaLia.Culture.Languages.EN_EN : Return LanguagesV8.EN
-            Case Ixleza.ElvaLia.Culture.Languages.DE_DE : Return LanguagesV8.DE
-            Case Ixleza.ElvaLia.Culture.Languages.SK_SK : Return LanguagesV8.SK
-            Case Ixleza.ElvaLia.Culture.Languages.HU_HU : Return LanguagesV8.HU
-            Case Ixleza.ElvaLia.Culture.Languages.NL_NL : Return LanguagesV8.NL
-            Case Ixleza.ElvaLia.Culture.Languages.RU_RU : Return LanguagesV8.RU
-            Case Ixleza.ElvaLia.Culture.Languages.ET_ET : Return LanguagesV8.ET
-            Case Ixleza.ElvaLia.Culture.Languages.LV_LV : Return LanguagesV8.LV
-            Case Ixleza.ElvaLia.Culture.Languages.LT_LT : Return LanguagesV8.LT
-            Case Ixleza.ElvaLia.Culture.Languages.AR_AR : Return LanguagesV8.AR
-            Case Ixleza.ElvaLia.Culture.Languages.FR_FR : Return LanguagesV8.FR
-            Case Ixleza.ElvaLia.Culture.Languages.IT_IT : Return LanguagesV8.IT
-            Case Ixleza.ElvaLia.Culture.Languages.PT_PT : Return LanguagesV8.PT
-            Case Ixleza.ElvaLia.Culture.Languages.RO_RO : Return LanguagesV8.RO
-            Case Ixleza.ElvaLia.Culture.Languages.ES_ES : Return LanguagesV8.ES
-            Case Ixleza.ElvaLia.Culture.Languages.TR_TR : Return LanguagesV8.TR
+            Case Ixleza.ElvaLia.Culture.Languages.cs : Return LanguagesV8.CZ
+            Case Ixleza.ElvaLia.Culture.Languages.pl : Return LanguagesV8.PL
+            Case Ixleza.ElvaLia.Culture.Languages.en : Return LanguagesV8.EN
+            Case Ixleza.ElvaLia.Culture.Languages.de : Return LanguagesV8.DE
+            Case Ixleza.ElvaLia.Culture.Languages.sk : Return LanguagesV8.SK
+            Case Ixleza.ElvaLia.Culture.Languages.hu : Return LanguagesV8.HU
+            Case Ixleza.ElvaLia.Culture.Languages.nl : Return LanguagesV8.NL
+            Case Ixleza.ElvaLia.Culture.Languages.ru : Return LanguagesV8.RU
+            Case Ixleza.ElvaLia.Culture.Languages.et : Return LanguagesV8.ET
+            Case Ixleza.ElvaLia.Culture.Languages.lv : Return LanguagesV8.LV
+            Case Ixleza.ElvaLia.Culture.Languages.lt : Return LanguagesV8.LT
+            Case Ixleza.ElvaLia.Culture.Languages.ar : Return LanguagesV8.AR
+            Case Ixleza.ElvaLia.Culture.Languages.fr : Return LanguagesV8.FR
+            Case Ixleza.ElvaLia.Culture.Languages.it : Return LanguagesV8.IT
+            Case Ixleza.ElvaLia.Culture.Languages.pt : Return LanguagesV8.PT
+            Case Ixleza.ElvaLia.Culture.Languages.ro : Return LanguagesV8.RO
+            Case Ixleza.ElvaLia.Culture.Languages.es : Return LanguagesV8.ES
+            Case Ixleza.ElvaLia.Culture.Languages.tr : Return LanguagesV8.TR
             Case Else : Return LanguagesV8._NA
 
         End Select
@@ -691,7 +691,7 @@ Public Class Translator
     Public Shared ReadOnly Property LastUsedLanguage As NSCore.Culture.Languages
         Get
             ' Without a UI, CS_CZ is returned regardless of BasicLanguage.
-            If UI Is Nothing Then Return NSCore.Culture.Languages.CS_CZ
+            If UI Is Nothing Then Return NSCore.Culture.Languages.cs
             Return UI.LastUsedLanguage
         End Get
     End Property

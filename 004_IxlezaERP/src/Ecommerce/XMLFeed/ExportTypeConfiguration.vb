@@ -101,7 +101,7 @@ Namespace Ecommerce.XMLFeed
             End Get
         End Property
 
-        Private _URLLanguage As NSCore.Culture.Languages = NSCore.Culture.Languages.CS_cz
+        Private _URLLanguage As NSCore.Culture.Languages = NSCore.Culture.Languages.cs
 
         <DisplayName("Jazyk exportované URL adresy")>
         <Category("Základní informace")>

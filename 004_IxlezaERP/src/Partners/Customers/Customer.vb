@@ -393,7 +393,7 @@ Namespace Partners.Customers
         Public Class PartnerNotificationSetting
 
             Public Property Profile As Integer = -1 '-1 = globały profíl firmy
-            Public Property Language As Culture.Languages = -1
+            Public Property Language As NSCore.Culture.Languages = -1
             Public Property SupportedEvents As SortedList(Of Notifier.NotificationEvents, Boolean) = New SortedList(Of Notifier.NotificationEvents, Boolean)
 
         End Class

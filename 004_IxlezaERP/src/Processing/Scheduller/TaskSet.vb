@@ -5,7 +5,7 @@ Namespace Processing.Scheduller
     ''' </summary>
     Public Class TaskSet
 
-        Public Property TermPeriod As Processing.TaskPeriod = Ixleza.ERP.Processing.TaskPeriod._NA
+        Public Property TermPeriod As TaskPeriod = TaskPeriod._NA
         Public Property TermMonth As Integer = 0
         Public Property TermDayOfWeek As Integer = 0
         Public Property TermDay As Integer = 0
@@ -24,7 +24,7 @@ Namespace Processing.Scheduller
         Public Property Operator1 As String = ""
         Public Property Operator2 As String = ""
         Public Property CriticalTimeLimit As Integer = 99
-        Public Property TaskSetType As TaskTypes = Ixleza.ERP.Processing.TaskTypes.StandardTaskSet
+        Public Property TaskSetType As TaskTypes = TaskTypes.StandardTaskSet
 
         Public Property LastDayInMonth As Boolean = False
 

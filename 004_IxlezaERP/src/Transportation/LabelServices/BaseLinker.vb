@@ -850,7 +850,7 @@ Public Class BaseLinker
                     ' Each language has its own path segment, and an unlisted language uses
                     ' "feed-link". Versions other than 8 and 9 give "".
                     Select Case Language
-                        Case Languages.cz
+                        Case Languages.cs
                             url = EshopURL & "/" & Language.ToString & "/katalog/detail-zbozi/" & TextToUrlFormat(ProductName, CharacterMap) & "/" & TextToUrlFormat(ProductBrandName, CharacterMap) & "/" & TextToUrlFormat(ProductCode, CharacterMap) & "/" & ProductID
 
                         Case Languages.en

@@ -44,7 +44,7 @@ Public Class FullText
         Get
             ' The stored list may omit the default language. The getter appends it, so callers
             ' always see DefaultLanguage in the result.
-            Dim languageList As List(Of Culture.Languages) = GetValueLanguageList(109139)
+            Dim languageList As List(Of NSCore.Culture.Languages) = GetValueLanguageList(109139)
             ' Appending here does not call the setter.
             If Not languageList.Contains(Configuration(Of FullText).O.DefaultLanguage) Then languageList.Add(FullText.O.DefaultLanguage)
             Return languageList
@@ -60,12 +60,12 @@ Public Class FullText
     <DisplayName("Výchozí jazyk")>
     <Category("Generátor indexu")>
     <Description("(při změně hodnoty je potřeba zahrnutí změn generovat index znovu)")>
-    Public Property DefaultLanguage As Culture.Languages
+    Public Property DefaultLanguage As NSCore.Culture.Languages
         Get
             ' When nothing is stored, this falls back to the default language from CountryOptions.
             Return GetValueInteger(109140, Configuration(Of CountryOptions).O.DefaultLanguage)
         End Get
-        Set(ByVal value As Culture.Languages)
+        Set(ByVal value As NSCore.Culture.Languages)
             SetValueInteger(109140, value)
         End Set
     End Property

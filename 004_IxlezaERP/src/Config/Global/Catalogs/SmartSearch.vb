@@ -40,13 +40,13 @@ Public Class SmartSearch
     <DisplayName("Výchozí jazyk")>
     <Category("Uživatelské rozhraní")>
     <Description("Volba 'Výchozí jazyk' = použije se aktuální jazyk systému")>
-    Public Property DefaultLanguage() As Culture.Languages
+    Public Property DefaultLanguage() As NSCore.Culture.Languages
         Get
             ' -1 is the "Výchozí jazyk" choice and means the current system language is used. It
             ' is also the value when nothing is stored.
             Return GetValueInteger(700101002, -1)
         End Get
-        Set(ByVal value As Culture.Languages)
+        Set(ByVal value As NSCore.Culture.Languages)
             SetValueInteger(700101002, value)
         End Set
     End Property

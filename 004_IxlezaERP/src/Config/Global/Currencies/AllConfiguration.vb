@@ -66,19 +66,19 @@ Public Class Currency
     <Category("")>
     <Description("POZOR: Základní menu systému již za provozou nelze měnit. Taková změna by vedla k nekonzistenci již pořízených dat v systému.")>
     <CustomConverter(CustomConverters.EnumDescConverter)>
-    Public Property SystemCurrrency As Culture.Currencies
+    Public Property SystemCurrrency As NSCore.Culture.Currencies
         Get
             ' Key 8, -1 when unset. The description forbids changing it once data exist, because
             ' existing records depend on it.
             Return GetValueInteger(8, -1)
         End Get
-        Set(ByVal value As Culture.Currencies)
+        Set(ByVal value As NSCore.Culture.Currencies)
             SetValueInteger(8, value)
         End Set
     End Property
 
     <Browsable(False)>
-    Public ReadOnly Property SystemCurrrencyDynamicLoad As Culture.Currencies
+    Public ReadOnly Property SystemCurrrencyDynamicLoad As NSCore.Culture.Currencies
         Get
             ' Reads key 8 through LoadValueSpecific instead of GetValueInteger and converts its
             ' text value to Int32. It is hidden from the grid.
@@ -113,7 +113,7 @@ Public Class ExchangeRate
     <DisplayName("Období pro stanovení kurzu")>
     <Category("")>
     <Description("")>
-    Public Property ObdobiKurzu() As Culture.Perioda
+    Public Property ObdobiKurzu() As NSCore.Culture.Perioda
         Get
             ' Any zero or negative stored value reads as 1. For example, stored -3 or 0 returns 1,
             ' and stored 2 returns 2.
@@ -121,7 +121,7 @@ Public Class ExchangeRate
             If store <= 0 Then Return 1
             Return store
         End Get
-        Set(ByVal value As Culture.Perioda)
+        Set(ByVal value As NSCore.Culture.Perioda)
             Me.SetValueInteger(19900119, value)
         End Set
     End Property
@@ -146,7 +146,7 @@ Public Class ExchangeRate
     <DisplayName("Dynamický kurz měny (typ)")>
     <Category("")>
     <Description("")>
-    Public Property DynamicRateType() As Culture.ExRates.ExchangeRatePeriodSelection
+    Public Property DynamicRateType() As NSCore.Culture.ExRates.ExchangeRatePeriodSelection
         Get
             ' Only 0 is remapped to 1. A negative value is returned as stored, unlike ObdobiKurzu.
             Dim store As Integer = Me.GetValueInteger(19900122, 1)
@@ -154,7 +154,7 @@ Public Class ExchangeRate
             Return store
         End Get
 
-        Set(value As Culture.ExRates.ExchangeRatePeriodSelection)
+        Set(value As NSCore.Culture.ExRates.ExchangeRatePeriodSelection)
             SetValueInteger(19900122, value)
         End Set
     End Property
@@ -178,13 +178,13 @@ Public Class ExchangeRate
     <DisplayName("Zdroj kurzovního lístku")>
     <Category("")>
     <Description("")>
-    Public Property BankovniUstav() As Culture.ExRates.ExchangeRateSources
+    Public Property BankovniUstav() As NSCore.Culture.ExRates.ExchangeRateSources
         Get
             ' The rate source is stored as an integer. Unset means 0.
             Return GetValueInteger(199001202, 0)
         End Get
 
-        Set(value As Culture.ExRates.ExchangeRateSources)
+        Set(value As NSCore.Culture.ExRates.ExchangeRateSources)
             SetValueInteger(199001202, value)
         End Set
     End Property

@@ -13,7 +13,7 @@ Namespace Config.Global.Warehouse
 		''' stored value, so existing saved settings would be lost.
 		''' </summary>
 		<System.ComponentModel.Browsable(True)>
-		<Ixleza.ConfigurableByBranch()>
+		<ConfigurableByBranch()>
 		<System.ComponentModel.DisplayName("Povolit příjem na vedlejší sklady")>
 		<System.ComponentModel.Category("Nastavení skladů")>
 		<System.ComponentModel.Description("")>
@@ -28,7 +28,7 @@ Namespace Config.Global.Warehouse
 		End Property
 
 		<System.ComponentModel.Browsable(True)>
-		<Ixleza.ConfigurableByBranch()>
+		<ConfigurableByBranch()>
 		<System.ComponentModel.DisplayName("Nabízet převod chyb v dodávce")>
 		<System.ComponentModel.Category("Nastavení skladů")>
 		<System.ComponentModel.Description("")>
