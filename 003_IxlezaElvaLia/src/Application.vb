@@ -5,13 +5,13 @@ Public Class Application
     Get
       ' Replace removes every ".exe", case-sensitively, so "TOOL.EXE" keeps its suffix and
       ' "a.exe.exe" loses both.
-      Return Process.GetCurrentProcess().MainModule.ModuleName.Replace(".exe", "")
+      Return Diagnostics.Process.GetCurrentProcess().MainModule.ModuleName.Replace(".exe", "")
     End Get
   End Property
 
   Public Shared ReadOnly Property Version() As String
     Get
-      Return Process.GetCurrentProcess().MainModule.FileVersionInfo.FileVersion
+      Return Diagnostics.Process.GetCurrentProcess().MainModule.FileVersionInfo.FileVersion
     End Get
   End Property
 

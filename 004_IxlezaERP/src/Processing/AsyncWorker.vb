@@ -10,6 +10,7 @@ Namespace Processing
     ''' </summary>
     Public MustInherit Class AsyncWorker
         Inherits ProcessBase
+        Implements NSCore.Process.IProcess
         Public Enum WorkerModes
             Async
             Sync
@@ -60,6 +61,9 @@ Namespace Processing
                 .Canceled = Canceled
             End With
             Me.Task = Nothing
+        End Sub
+        Private Sub RunAsTask(ByVal Task As Object) Implements NSCore.Process.IProcess.RunAsTask
+            RunAsTask(CType(Task, Scheduller.TaskBase))
         End Sub
         Public Sub RunSync()
             Try

@@ -32,7 +32,7 @@ Public Class ProcessBuffer
         MyBase.New(90001001, "Zpracování účetní mezipaměti", "Účetnictví")
     End Sub
 
-    Public Overrides Function GetProcess() As Processing.Processor
+    Public Overrides Function GetProcess() As NSCore.Process.IProcess
         ' The cast holds because Config always comes from GetConfig(Of ProcessBufferConfig).
         Return New Buffer(CType(Config, ProcessBufferConfig).IDConfig)
     End Function

@@ -11,7 +11,7 @@ Namespace Database.Maintenance
 ''' its own Config flag.
 ''' </summary>
 Public Class Engine
-    Inherits Processing.a
+    Inherits Processing.AsyncWorker
     Private Config As EngineConfiguration = Nothing
     ''' <summary>
     ''' The configuration is read throughout Process and in the helpers, so it must not be Nothing.

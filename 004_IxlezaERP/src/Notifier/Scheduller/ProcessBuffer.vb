@@ -21,7 +21,7 @@ Public Class ProcessBuffer
     MyBase.New(8810000 + 2, "Zpracování notifikační mezipaměti", "Notifikace")
   End Sub
 
-  Public Overrides Function GetProcess() As TaskProcess
+  Public Overrides Function GetProcess() As NSCore.Process.IProcess
     Dim Config As ProcessBufferConfig = Me.Config
 
     Return New Buffer()

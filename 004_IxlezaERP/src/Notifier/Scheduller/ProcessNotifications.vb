@@ -14,7 +14,7 @@ Public Class ProcessNotifications
     MyBase.New(8810000 + 1, "Odeslání notifikací", "Notifikace")
   End Sub
 
-  Public Overrides Function GetProcess() As TaskProcess
+  Public Overrides Function GetProcess() As NSCore.Process.IProcess
     Dim Config As ServiceParams = Me.Config
 
     ' Each call creates a new Service with the configuration returned at that moment.

@@ -99,7 +99,7 @@ Public Class ProcessIndex
         End Get
     End Property
 
-    Public Overrides Function [GetProcess]() As Processing.Process
+    Public Overrides Function [GetProcess]() As NSCore.Process.IProcess
         ' The cast relies on Config being built with GetConfig(Of ProcessIndexConfiguration).
         Select Case CType(Me.Config, ProcessIndexConfiguration).TrackingMode
 

@@ -10,7 +10,7 @@ Public Class RegularMaintenance
     ''' <summary>
     ''' Each call builds a new Engine whose configuration carries this host's XML.
     ''' </summary>
-    Public Overrides Function GetProcess() As IProcess
+    Public Overrides Function GetProcess() As NSCore.Process.IProcess
         Return New Engine(New EngineConfiguration() With {.XML = XML})
     End Function
     Public Sub New()
@@ -39,7 +39,7 @@ Public Class TableSynchronizer
     ''' Each call returns a new CountrySynchronizer; nothing from the task configuration is handed
     ''' to it.
     ''' </summary>
-    Public Overrides Function GetProcess() As IProcess
+    Public Overrides Function GetProcess() As NSCore.Process.IProcess
         Dim conf As TableSynchronizerConfig = Config
         Return New CountrySynchronizer
     End Function

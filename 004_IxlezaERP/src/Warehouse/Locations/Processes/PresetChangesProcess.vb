@@ -13,7 +13,7 @@ Namespace Warehouse.Locations.Processes
 	''' </summary>
 	Public Class PresetChangesProcess
 
-		Inherits Processing.a
+		Inherits Processing.AsyncWorker
 
 		Private Changes As List(Of MinMaxChange)
 

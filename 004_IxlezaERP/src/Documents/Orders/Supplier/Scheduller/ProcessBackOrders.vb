@@ -38,7 +38,7 @@ Namespace Documents.Orders.Supplier.Scheduller
             End Get
         End Property
 
-        Public Overrides Function GetProcess() As ProcessAbstract
+        Public Overrides Function GetProcess() As NSCore.Process.IProcess
             Return New BackOrders(MyBase.GetConfig(Of BackOrdersConfiguration))
         End Function
 
