@@ -191,6 +191,14 @@ Namespace Culture
         Primary_Accessible_Neighbours
         All
         Empty
+
+        ''' <summary>
+        ''' CoreCountries (primary, accessible and neighbouring countries, the ones with a flag) plus
+        ''' CountriesWithoutFlag (the rest of the world) gives All; ISOCodes_ISO3166 is the whole list.
+        ''' </summary>
+        CoreCountries = Primary_Accessible_Neighbours
+        CountriesWithoutFlag = All - Primary_Accessible_Neighbours
+        ISOCodes_ISO3166 = All
     End Enum
 
     'specifies info related to countries

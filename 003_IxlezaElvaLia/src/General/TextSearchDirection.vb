@@ -12,6 +12,12 @@ Namespace General
         <Description("Ends with")> KonecPole = 2
         <Description("Contains")> Kdekoli = 3
         <Description("Exact match")> PresnaHodnota = 4
+
+        StartsWith = ZacatekPole
+        EndsWith = KonecPole
+        Contain = Kdekoli
+        Equal = PresnaHodnota
+        Exact = PresnaHodnota
     End Enum
 
 End Namespace

@@ -6,6 +6,7 @@ Namespace SQLClient
         Primary = 0
         Secondary
         DMSRepository = 9
+        [Default] = Primary
     End Enum
 
     ''' <summary>

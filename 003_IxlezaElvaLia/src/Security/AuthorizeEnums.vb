@@ -9,6 +9,15 @@ Namespace Security
         ''' </summary>
         UserPassword = 1
         KeyCard = 2
+
+        ''' <summary>
+        ''' Other names of the same methods; None (0) is a credential with no method.
+        ''' </summary>
+        None = 0
+        Password = UserPassword
+        LoginPassword = UserPassword
+        User = UserPassword
+        CardOnly = KeyCard
     End Enum
 
     '' Status, který říká, jak se přihlašování povedlo.
@@ -28,6 +37,23 @@ Namespace Security
         <Description("Není zadáno heslo")> PasswordNotSpecified = 101
 
         <Description("Zvolený typ přihlášení není podporován")> CredentialTypeNotSupported = 1000
+
+        ''' <summary>
+        ''' Other names of the statuses above, as the credential classes use them.
+        ''' </summary>
+        OK = Success
+        BadLogin = InvalidCredentials
+        InvalidLogin = InvalidCredentials
+        BadPassword = InvalidPassword
+        Invalid = AccountBlocked
+        CustomerAccountDisabled = AccountBlocked
+        SystemError = LoginError
+        InternalError = LoginError
+        NoLogin = LoginNotSpecified
+        NoPassword = PasswordNotSpecified
+        PasswordNotSet = PasswordNotSpecified
+        Failed = CredentialTypeNotSupported
+        MethodNotAllowed = CredentialTypeNotSupported
     End Enum
 
 End Namespace

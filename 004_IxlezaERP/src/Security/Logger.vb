@@ -67,11 +67,11 @@ Public Class Logger
         ''' </summary>
         ''' <returns></returns>
         ''' <remarks></remarks>
-        Public Property ChangeValueType() As ERP.RecordChangeValueType
+        Public Property ChangeValueType() As RecordChangeValueType
             Get
                 Return _ChangeValueType
             End Get
-            Set(ByVal value As ERP.RecordChangeValueType)
+            Set(ByVal value As RecordChangeValueType)
                 _ChangeValueType = value
             End Set
         End Property
@@ -326,7 +326,7 @@ Public Class Logger
     ''' <APIExample>Example.ERP.Logger.Write.vb</APIExample>
     Public Shared Sub WriteLog(ByVal IDRecord As Integer, _
                     ByVal RecordType As RecordTypes, _
-                    ByVal RecordChangeType As ERP.RecordChangeTypes, _
+                    ByVal RecordChangeType As RecordChangeTypes, _
                     ByVal ChageInfo As String)
         Using SQLCommand As New SQLCommand
             Try

@@ -81,6 +81,22 @@ Namespace Security
         PAYMENT_Document = 50
         PRODUCE = 100
         PERIOD_LOCK = 1000
+
+        ''' <summary>
+        ''' The record types that Security.Logger also names, on values not used above; each item
+        ''' type again follows its document type.
+        ''' </summary>
+        ORDER_SUPPLIER_ITEM_MOVEMENT = 3
+        ORDER_CUSTOMER_ITEM_MOVEMENT = 6
+        WAREHOUSE_ID_Item = 20
+        WAREHOUSE_ID_Item_INVOICE = 21
+        WarehouseBarcode = 30
+        CONTRACT_Maintenance = 60
+        TimeSheet = 70
+        TIMESHEET_ITEM = 71
+        PURCHASE_COST = 80
+        PRODUCTION = PRODUCE
+        PRODUCTION_ITEM = 101
     End Enum
 
 End Namespace
@@ -530,6 +546,10 @@ Namespace Payments
         NotSetCashOnly = 0
         CashOnly = 1
         Wiretransfer = 2
+        ''' <summary>
+        ''' Another name of NotSetCashOnly: a customer with no payment type set pays in cash.
+        ''' </summary>
+        Cash = NotSetCashOnly
     End Enum
 
 End Namespace

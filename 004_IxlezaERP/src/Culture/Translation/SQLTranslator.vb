@@ -234,9 +234,9 @@ Public Class SQLTranslator
     Dim Q As String = "CASE "
     ' NULL is treated as 0. If a location type has value 0, NULL rows show that type's text
     ' instead of the "(bez informace)" fallback.
-    Q &= "WHEN isnull(" & Field & ",0)=" & NSCore.Warehouse.Location.LocationType.ZJEDNOD & " THEN '" & Translator.TranslateObject("Zjednodušený") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & NSCore.Warehouse.Location.LocationType.ROZSIR & " THEN '" & Translator.TranslateObject("Rozšířený") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & NSCore.Warehouse.Location.LocationType.DYNAMIC & " THEN '" & Translator.TranslateObject("Dynamický") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Config.Global.Products.General.WhsLocationSystem.Simple & " THEN '" & Translator.TranslateObject("Zjednodušený") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Config.Global.Products.General.WhsLocationSystem.Extended & " THEN '" & Translator.TranslateObject("Rozšířený") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Config.Global.Products.General.WhsLocationSystem.Dynamic & " THEN '" & Translator.TranslateObject("Dynamický") & "' "
     ' Unlike the other builders here, the fallback is translated text rather than '<?>'.
     Q &= "ELSE '" & Translator.TranslateObject("(bez informace)") & "' "
     Q &= "END " & If(FieldAlias = "", "", " as " & FieldAlias)
@@ -252,13 +252,11 @@ Public Class SQLTranslator
   Public Shared Function TSQLDynamicInventoryFinnishedResult(ByVal Field As String, ByVal FieldAlias As String) As String
     Dim Q As String = "CASE "
     ' NULL is treated as 0, so NULL rows show whichever result has value 0, if any.
-    Q &= "WHEN isnull(" & Field & ",0)=" & NSCore.Warehouse.DynamicInventory.FinnishedResult.NotFinnished & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.NotFinnished", "Zatím nedokončeno") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & NSCore.Warehouse.DynamicInventory.FinnishedResult.NoDifferences & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.NoDifferences", "Bez rozdílů") & "' "
-    ' The Checked and CheckedSkipped members use text keys named CheckingDifferences and
-    ' CheckingDifferencesSkipped.
-    Q &= "WHEN isnull(" & Field & ",0)=" & NSCore.Warehouse.DynamicInventory.FinnishedResult.Checked & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.CheckingDifferences", "Rozdíly zkontrolovány") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & NSCore.Warehouse.DynamicInventory.FinnishedResult.CheckedSkipped & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.CheckingDifferencesSkipped", "Rozdíly přeskočeny") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & NSCore.Warehouse.DynamicInventory.FinnishedResult.Manually & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.ManuallyFinnished", "Ukončeno ručně") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.FinnishedResult.NotFinnished & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.NotFinnished", "Zatím nedokončeno") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.FinnishedResult.NoDifferences & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.NoDifferences", "Bez rozdílů") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.FinnishedResult.CheckingDifferences & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.CheckingDifferences", "Rozdíly zkontrolovány") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.FinnishedResult.CheckingDifferencesSkipped & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.CheckingDifferencesSkipped", "Rozdíly přeskočeny") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.FinnishedResult.ManuallyFinnished & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.ManuallyFinnished", "Ukončeno ručně") & "' "
     Q &= "ELSE '<?>' "
     Q &= "END" & If(FieldAlias = "", "", " as " & FieldAlias)
     Return Q
@@ -274,11 +272,11 @@ Public Class SQLTranslator
     Dim Q As String = "CASE "
     ' NULL is treated as 0, so NULL rows take the label of the status whose value is 0, if any.
     ' Otherwise they show '<?>'.
-    Q &= "WHEN isnull(" & Field & ",0)=" & NSCore.Warehouse.DynamicInventory.OrderStatus.ToCheck & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.ToCheck", "Ke kontrole") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & NSCore.Warehouse.DynamicInventory.OrderStatus.Running & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.Running", "Probíhá") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & NSCore.Warehouse.DynamicInventory.OrderStatus.Checked & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.Checked", "Zkontrolováno") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & NSCore.Warehouse.DynamicInventory.OrderStatus.ToSolve & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.ToSolve", "K dořešení") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & NSCore.Warehouse.DynamicInventory.OrderStatus.Verified & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.Verified", "Ověřeno") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.OrderStatus.ToCheck & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.ToCheck", "Ke kontrole") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.OrderStatus.Running & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.Running", "Probíhá") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.OrderStatus.Checked & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.Checked", "Zkontrolováno") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.OrderStatus.ToSolve & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.ToSolve", "K dořešení") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.OrderStatus.Verified & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.Verified", "Ověřeno") & "' "
     Q &= "ELSE '<?>' "
     Q &= "END" & If(FieldAlias = "", "", " as " & FieldAlias)
     Return Q
@@ -293,9 +291,9 @@ Public Class SQLTranslator
   Public Shared Function TSQLDynamicInventoryType(ByVal Field As String, ByVal FieldAlias As String) As String
     Dim Q As String = "CASE "
     ' NULL is treated as 0. NULL rows show '<?>' unless one of the three types has value 0.
-    Q &= "WHEN isnull(" & Field & ",0)=" & NSCore.Warehouse.DynamicInventory.InventoryType.FastInventory & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.Enums.InventoryType.FastInventory", "Rychlá inventura") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & NSCore.Warehouse.DynamicInventory.InventoryType.FullInventory & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.Enums.InventoryType.FullInventory", "Kompletní inventura") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & NSCore.Warehouse.DynamicInventory.InventoryType.CycleCount & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.Enums.InventoryType.CycleCount", "Průběžná inventura") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.InventoryType.FastInventory & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.Enums.InventoryType.FastInventory", "Rychlá inventura") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.InventoryType.FullInventory & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.Enums.InventoryType.FullInventory", "Kompletní inventura") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.InventoryType.CycleCount & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.Enums.InventoryType.CycleCount", "Průběžná inventura") & "' "
     Q &= "ELSE '<?>' "
     Q &= "END" & If(FieldAlias = "", "", " as " & FieldAlias)
     Return Q

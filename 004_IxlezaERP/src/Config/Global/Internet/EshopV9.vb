@@ -467,13 +467,13 @@ Namespace Config.Global.Internet
         <CustomConverter(CustomConverters.XMLConverterLocalizable)>
         Public Property OrderConfirmationPageXSLT() As HTMLPage
             Get
-                ' This setting is read through ERP.ConfigurationRepository with Me.IDBranch, not
+                ' This setting is read through Config.ConfigurationRepository with Me.IDBranch, not
                 ' through the instance accessors, so the branch is passed explicitly. The getter
                 ' and the setter must use the same key and the same IDBranch.
-                Return ERP.ConfigurationRepository.GetValueHTML(8110760L, Me.IDBranch)
+                Return Config.ConfigurationRepository.GetValueHTML(8110760L, Me.IDBranch)
             End Get
             Set(ByVal Value As HTMLPage)
-                ERP.ConfigurationRepository.SetValueHTML(8110760L, Value, Me.IDBranch)
+                Config.ConfigurationRepository.SetValueHTML(8110760L, Value, Me.IDBranch)
             End Set
         End Property
 
@@ -490,10 +490,10 @@ Namespace Config.Global.Internet
             Get
                 ' Stored per branch through the repository, like the order confirmation page
                 ' template. Keep the key and Me.IDBranch the same in the getter and the setter.
-                Return ERP.ConfigurationRepository.GetValueHTML(8110761L, Me.IDBranch)
+                Return Config.ConfigurationRepository.GetValueHTML(8110761L, Me.IDBranch)
             End Get
             Set(ByVal Value As HTMLPage)
-                ERP.ConfigurationRepository.SetValueHTML(8110761L, Value, Me.IDBranch)
+                Config.ConfigurationRepository.SetValueHTML(8110761L, Value, Me.IDBranch)
             End Set
         End Property
 
@@ -508,10 +508,10 @@ Namespace Config.Global.Internet
         <CustomConverter(CustomConverters.XMLConverterLocalizable)>
         Public Property PaymentGatewayConfirmationEmailXSLT() As HTMLPage
             Get
-                Return ERP.ConfigurationRepository.GetValueHTML(8110826L, Me.IDBranch)
+                Return Config.ConfigurationRepository.GetValueHTML(8110826L, Me.IDBranch)
             End Get
             Set(ByVal Value As HTMLPage)
-                ERP.ConfigurationRepository.SetValueHTML(8110826L, Value, Me.IDBranch)
+                Config.ConfigurationRepository.SetValueHTML(8110826L, Value, Me.IDBranch)
             End Set
         End Property
 
@@ -2397,10 +2397,10 @@ Namespace Config.Global.Internet
         <CustomConverter(CustomConverters.XMLConverterLocalizable)>
         Public Property ForgottenPasswordEmailXSLT() As HTMLPage
             Get
-                Return ERP.ConfigurationRepository.GetValueHTML(8110837L, Me.IDBranch)
+                Return Config.ConfigurationRepository.GetValueHTML(8110837L, Me.IDBranch)
             End Get
             Set(ByVal Value As HTMLPage)
-                ERP.ConfigurationRepository.SetValueHTML(8110837L, Value, Me.IDBranch)
+                Config.ConfigurationRepository.SetValueHTML(8110837L, Value, Me.IDBranch)
             End Set
         End Property
 
@@ -2416,10 +2416,10 @@ Namespace Config.Global.Internet
         <CustomConverter(CustomConverters.XMLConverterLocalizable)>
         Public Property RegistrationEmailXSLT() As HTMLPage
             Get
-                Return ERP.ConfigurationRepository.GetValueHTML(8110838L, Me.IDBranch)
+                Return Config.ConfigurationRepository.GetValueHTML(8110838L, Me.IDBranch)
             End Get
             Set(ByVal Value As HTMLPage)
-                ERP.ConfigurationRepository.SetValueHTML(8110838L, Value, Me.IDBranch)
+                Config.ConfigurationRepository.SetValueHTML(8110838L, Value, Me.IDBranch)
             End Set
         End Property
 
@@ -2996,10 +2996,10 @@ Namespace Config.Global.Internet
             Get
                 ' The file is stored through the repository under this key and branch. Nothing
                 ' here checks that a file exists when GeneralTermsFilesSendByEmail is on.
-                Return ERP.ConfigurationRepository.GetValueFile(8110543L, Me.IDBranch)
+                Return Config.ConfigurationRepository.GetValueFile(8110543L, Me.IDBranch)
             End Get
             Set(ByVal Value As File)
-                ERP.ConfigurationRepository.SetValueFile(8110543L, Value, Me.IDBranch)
+                Config.ConfigurationRepository.SetValueFile(8110543L, Value, Me.IDBranch)
             End Set
         End Property
 

@@ -1,0 +1,22 @@
+Namespace Culture
+    ''' <summary>
+    ''' Currency information taken from the Currencies member and its ACurrency attribute.
+    ''' </summary>
+    Public Class Currency
+
+        ''' <summary>
+        ''' The name is the member name (e.g. CZK). A member without ACurrency gets an empty format,
+        ''' and CurrencyInfo then uses the member name as its symbol.
+        ''' </summary>
+        Public Shared ReadOnly Property Info(ByVal SelectedCurrency As Currencies) As CurrencyInfo
+            Get
+                Dim Field As Reflection.FieldInfo = GetType(Currencies).GetField(SelectedCurrency.ToString)
+                Dim Attr As ACurrency = Nothing
+                If Field IsNot Nothing Then Attr = CType(Attribute.GetCustomAttribute(Field, GetType(ACurrency)), ACurrency)
+                If Attr Is Nothing Then Return New CurrencyInfo(SelectedCurrency, SelectedCurrency.ToString, "", "")
+                Return New CurrencyInfo(SelectedCurrency, SelectedCurrency.ToString, Attr.Format, Attr.Symbol)
+            End Get
+        End Property
+
+    End Class
+End Namespace
