@@ -415,7 +415,7 @@ Public Class SessionUser
     Public ReadOnly Property BlockedModules As List(Of String)
         Get
             ' Looked up by IDAccount, not ID, and queried again on every read.
-            Return Users.Access.Modules.BlockedModules(Me.IDAccount)
+            Return Users.Modules.BlockedModules(Me.IDAccount)
         End Get
     End Property
 End Class

@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 Imports Ixleza.ERP.Errors
-Imports Ixleza.ERP.Service
+Imports Ixleza.ERP.Beacon.Service
 
 Namespace Beacon
     Public Class FormPrivateEventsHandler
@@ -32,7 +32,7 @@ Namespace Beacon
 
         Sub New(ByVal EventsEnabled As Boolean)
             _Mode = EventHandlerMode.Immediate
-            PrivateHandler = EventsPrivate
+            PrivateHandler = Service.EventsPrivate
             PublicHandler = EventsGlobal
             Me.EventsEnabled = EventsEnabled
         End Sub
@@ -44,7 +44,7 @@ Namespace Beacon
             BGLatencyBuffer.WorkerReportsProgress = True
             BGLatencyBuffer.WorkerSupportsCancellation = True
             BGLatencyBuffer.RunWorkerAsync()
-            PrivateHandler = EventsPrivate
+            PrivateHandler = Service.EventsPrivate
             PublicHandler = EventsGlobal
             Me.EventsEnabled = EventsEnabled
         End Sub

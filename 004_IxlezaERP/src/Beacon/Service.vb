@@ -7,6 +7,7 @@ Imports Ixleza.ERP.Errors
 Imports Ixleza.ERP.RecordObject
 Imports Ixleza.ElvaLia
 Imports Ixleza.ElvaLia.SQLClient
+Imports SQLCommand = Ixleza.ElvaLia.SQLClient.SQLCommand
 
 Namespace Beacon
 

@@ -608,7 +608,7 @@ Public MustInherit Class ConfigurationRepository
     ''' </summary>
     Protected Sub SetValueLanguageList(ByVal ID As Long, ByVal Value As System.Collections.Generic.List(Of NSCore.Culture.Languages))
         Dim vals As New List(Of Integer)
-        For Each val In Value
+        For Each val As Integer In Value
             vals.Add(val)
         Next
         SetValueIntegerList(ID, vals)
@@ -618,7 +618,7 @@ Public MustInherit Class ConfigurationRepository
     ''' </summary>
     Protected Sub SetValueCurrencyList(ByVal ID As Long, ByVal Value As System.Collections.Generic.List(Of NSCore.Culture.Currencies))
         Dim vals As New List(Of Integer)
-        For Each val In Value
+        For Each val As Integer In Value
             vals.Add(val)
         Next
         SetValueIntegerList(ID, vals)
@@ -722,7 +722,7 @@ Public MustInherit Class ConfigurationRepository
 #End Region
 
 #Region "------------------------------------------------------------------------------------------------------ Get SESSION"
-    Protected Function GetValueInteger(ByVal ID As Long, ByVal DefaultVal As Integer) As Integer
+    Protected Function GetValueInteger(ByVal ID As Long, Optional ByVal DefaultVal As Integer = 0) As Integer
         Return Me.GetValue(ID, DefaultVal).ToString.ToInt32
     End Function
     ''' <summary>

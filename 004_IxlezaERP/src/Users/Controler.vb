@@ -4,7 +4,7 @@ Imports Ixleza.ERP.Culture.Translation
 
 Namespace Users
 
-    Public Class Controler : Inherits UIBase(Of IControler)
+    Public Class Controler : Inherits UIBase(Of Access.IControler)
 
         Public Enum enums_TypOpravneniUzivatele
             OpravneniSkupiny = 1

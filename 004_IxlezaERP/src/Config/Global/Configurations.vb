@@ -845,14 +845,14 @@ Namespace Config.Global
             <Description("")>
             <CustomConverter(CustomConverters.EnumDescConverter)>
             <[ReadOnly](False)>
-            Public Property BasketItemMargin As Prices.MarginCalculatorModes
+            Public Property BasketItemMargin As ERP.Prices.MarginCalculatorModes
                 Get
                     ' The default 2 is an integer value of Prices.MarginCalculatorModes. Since the
                     ' mode is stored as a number, reordering or renumbering that enum shifts the
                     ' meaning of existing settings.
                     Return GetValueInteger(16000102L, 2)
                 End Get
-                Set(value As Prices.MarginCalculatorModes)
+                Set(value As ERP.Prices.MarginCalculatorModes)
                     ' The setter converts the enum to its integer before storing it, which mirrors
                     ' the integer read in the getter.
                     SetValueInteger(16000102L, value)

@@ -46,14 +46,14 @@ Inherits Config.Configuration(Of Input)
     <Description("Only predefined value, user can change during delivery not creation process")>
     <Category("Warehouse income")>
     <[ReadOnly](False)>
-    Public Property UpdateProductPriceByDeliveryNoteConditions As Prices.Product.UpdatePriceCondition
+    Public Property UpdateProductPriceByDeliveryNoteConditions As ERP.Prices.Product.UpdatePriceCondition
         Get
             ' The value is stored as an integer and cast back to the enum. When nothing is stored,
             ' the default is the UpdatePriceCondition member whose value is 1. Renumbering the
             ' enum would change the meaning of values already stored.
-            Return CType(Me.GetValueInteger(6009090021, 1), Prices.Product.UpdatePriceCondition)
+            Return CType(Me.GetValueInteger(6009090021, 1), ERP.Prices.Product.UpdatePriceCondition)
         End Get
-        Set(value As Prices.Product.UpdatePriceCondition)
+        Set(value As ERP.Prices.Product.UpdatePriceCondition)
             Me.SetValueInteger(6009090021, value)
         End Set
     End Property

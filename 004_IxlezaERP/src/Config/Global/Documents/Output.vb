@@ -8,6 +8,7 @@ Imports Ixleza.ERP.Payments
 Imports Ixleza.ElvaLia
 Imports Ixleza.ElvaLia.Culture
 Imports Ixleza.ElvaLia.SQLClient
+Imports PaymentMethods = Ixleza.ERP.Payments.PaymentMethods
 Imports System.ComponentModel
 
 Namespace Config.Global.Documents
@@ -654,7 +655,7 @@ Namespace Config.Global.Documents
 
         <DisplayName("Zaokrouhlení (přesnost)"), Category("Zaokrouhlení")>
         <CustomConverter(CustomConverters.EnumDescConverter)>
-        Public Property RoundStyle(Optional IDMena As Currencies = -1) As RoundStyle
+        Public Property RoundStyle(Optional IDMena As NSCore.Culture.Currencies = -1) As RoundStyle
             Get
                 ' -1 means no currency, so the company-wide setting is read. Any other IDMena is
                 ' looked up in the per-currency table first.

@@ -10,6 +10,7 @@ Imports Ixleza.ERP.Entities.UISetting
 Imports Ixleza.ERP.Ecommerce
 Imports Ixleza.ElvaLia.Culture
 Imports Ixleza.ElvaLia.SQLClient
+Imports DateTime = System.DateTime
 
 Namespace Config.Global.Internet
     ''' <summary>

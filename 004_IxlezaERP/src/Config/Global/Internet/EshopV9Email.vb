@@ -425,8 +425,8 @@ Namespace Config.Global.Internet
         ''' reach an object already returned. Every setting added to this class must be added here
         ''' and in FromSMTP.
         ''' </summary>
-        Public Function ToSMTP() As Communication.Email.SMTP
-            Return New Communication.Email.SMTP With {
+        Public Function ToSMTP() As ERP.Communication.Email.SMTP
+            Return New ERP.Communication.Email.SMTP With {
                 .SMTPUseSSL = Me.SMTPUseSSL,
                 .SMTPStartTLS = Me.SMTPStartTLS,
                 .SMTPServerMailFrom = Me.SMTPServerMailFrom,
@@ -441,7 +441,7 @@ Namespace Config.Global.Internet
         ''' Writes all seven settings one by one, each through its own setter. If s is Nothing, the
         ''' first access throws before anything is written.
         ''' </summary>
-        Public Sub FromSMTP(ByVal s As Communication.Email.SMTP)
+        Public Sub FromSMTP(ByVal s As ERP.Communication.Email.SMTP)
             With s
                 Me.SMTPUseSSL = .SMTPUseSSL
                 Me.SMTPStartTLS = .SMTPStartTLS
@@ -458,7 +458,7 @@ Namespace Config.Global.Internet
         <System.ComponentModel.Description("")>
         <CustomEditor(CustomEditors.SMTPTesterEditor)>
         <CustomConverter(CustomConverters.SMTPTesterConverter)>
-        Public ReadOnly Property SMTPTester As Communication.Email.SMTP
+        Public ReadOnly Property SMTPTester As ERP.Communication.Email.SMTP
             Get
                 ' Each read builds a fresh copy, so the tester always works with the currently
                 ' stored values.

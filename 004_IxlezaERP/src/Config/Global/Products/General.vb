@@ -413,7 +413,7 @@ Public Class General
   ''' Určuje způsob uvolnění objednávky při importu objednávky.
   ''' </summary>
   <Obsolete>
-  Public Property UvolneniObjednavky(IDTyp As Documents.Orders.Customer.DruhObjednavky, IDSklad As Integer) As OrderReleaseInterval
+  Public Property UvolneniObjednavky(IDTyp As ERP.Documents.Orders.Customer.DruhObjednavky, IDSklad As Integer) As OrderReleaseInterval
     Get
       ' The key is built as the text "601177", then the numeric value of IDTyp, then IDSklad, and
       ' the result is parsed as Long. For example, IDTyp 2 and IDSklad 15 give "601177215", which
@@ -759,7 +759,7 @@ Public Class General
   ''' <summary>
   ''' Pravidlo pro referenční cenu skupiny
   ''' </summary>
-  Public Property PravidloReferencniCenySkupiny(Level As Prices.Policy.RefferencePriceLevel) As Integer
+  Public Property PravidloReferencniCenySkupiny(Level As ERP.Prices.Policy.RefferencePriceLevel) As Integer
     Get
       ' BaseLevel and any level not listed here use key 105. Price2 uses key 1901905.
       Dim ID As Long = 105

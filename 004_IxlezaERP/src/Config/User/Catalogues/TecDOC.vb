@@ -1,6 +1,6 @@
 Namespace Config.User.Catalogues
 Public Class TecDOC
-    Inherits Config.User.ConfigurationUser(Of TecDOC)
+    Inherits Config.ConfigurationUser(Of TecDOC)
 
     ''' <summary>
     ''' The members have no explicit values, so _Colpased is 0 and _Expanded is 1. These numbers are
