@@ -198,6 +198,37 @@ Namespace SQLClient
             Return Me.ExecuteNonQuery(Attempts, 1)
         End Function
 
+        ''' <summary>
+        ''' ForceWrite runs the command on the primary database, also when it was made for another
+        ''' source.
+        ''' </summary>
+        Public Enum ReadWriteMode
+            ForceWrite = 1
+        End Enum
+
+        Public Function ExecuteNonQuery(ByVal Mode As ReadWriteMode) As Integer
+            If Mode = ReadWriteMode.ForceWrite AndAlso Me.Source <> DataSourceType.Primary Then
+                If Me.Connection IsNot Nothing Then Me.Connection.Dispose()
+                Me._Source = DataSourceType.Primary
+                Me.Connection = New SQLConnection(DataSourceType.Primary)
+            End If
+            Return Me.ExecuteNonQuery()
+        End Function
+
+        ''' <summary>
+        ''' NoTransaction runs the text without the transaction that TransactionEnabled would begin;
+        ''' the text carries its own.
+        ''' </summary>
+        Public Function ExecuteNonQuery(ByVal Mode As TransactionMode) As Integer
+            Dim Enabled As Boolean = Me.TransactionEnabled
+            If Mode = TransactionMode.NoTransaction Then Me.TransactionEnabled = False
+            Try
+                Return Me.ExecuteNonQuery()
+            Finally
+                Me.TransactionEnabled = Enabled
+            End Try
+        End Function
+
         Protected Function ExecuteNonQuery(ByVal Attempts As Integer, ByVal Attempt As Integer) As Integer
             Me.iIsExecuting = True
 

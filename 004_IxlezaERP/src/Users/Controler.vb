@@ -2,7 +2,7 @@ Imports Ixleza.ElvaLia.SQLClient
 Imports Ixleza.ElvaLia.Culture
 Imports Ixleza.ERP.Culture.Translation
 
-Namespace Users
+Namespace Users.Access
 
     Public Class Controler : Inherits UIBase(Of IControler)
 
