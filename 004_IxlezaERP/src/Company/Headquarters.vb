@@ -7,6 +7,7 @@ Imports Ixleza.ERP.Errors
 Imports Ixleza.ElvaLia
 Imports Ixleza.ElvaLia.Culture
 Imports Ixleza.ElvaLia.SQLClient
+Imports CountryList = Ixleza.ERP.Culture.CountryList
 
 Namespace Company
 

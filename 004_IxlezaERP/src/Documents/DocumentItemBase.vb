@@ -12,6 +12,7 @@ Imports Ixleza.ERP.Accounting
 Imports Microsoft.Data.SqlClient
 Imports System.Threading
 Imports Ixleza.ERP.Entities
+Imports SQLCommand = Ixleza.ElvaLia.SQLClient.SQLCommand
 
 Namespace Documents
 ''' <summary>

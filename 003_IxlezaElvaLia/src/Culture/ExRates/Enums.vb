@@ -34,6 +34,13 @@ Namespace Culture.ExRates
         <Description("Interní doklad")> InternalDocument = 700
         <Description("Ostatní doklady")> OtherDocuments = 800
 
+        ' Names the documents use for the purposes above.
+        Invoices = SellInvoice
+        Invoicing = SellInvoice
+        DocumentItemSale = SellPriceCalculation
+        DeliveryNoteIssued = OtherDocuments
+        AveragePortSeasonalityDatabase = BuyPriceCalculation
+
     End Enum
 
     ''' <summary>

@@ -22,6 +22,30 @@ Namespace Documents.Orders
 #Region "Properties"
 
         ''' <summary>
+        ''' A customer order object for an existing order row; its instance properties read that row.
+        ''' </summary>
+        Public Shared Function NewCustomerOrderByID(ID As Integer) As Customer.Order
+            Return New Customer.Order With {.ID = ID}
+        End Function
+
+        ''' <summary>
+        ''' ID of the order row that the instance properties read.
+        ''' </summary>
+        Public Property ID As Integer = -1
+
+        Public ReadOnly Property IDMenaCizi As Integer
+            Get
+                Return OrderBase.IDMenaCizi(Me.ID)
+            End Get
+        End Property
+
+        Public ReadOnly Property IDPartner As Integer
+            Get
+                Return OrderBase.IDPartner(Me.ID)
+            End Get
+        End Property
+
+        ''' <summary>
         ''' Created and Partner are passed to dbo.fn_OrderText as 1 or 0. Any failure is logged and
         ''' returns "---", so callers building log lines never throw here.
         ''' </summary>

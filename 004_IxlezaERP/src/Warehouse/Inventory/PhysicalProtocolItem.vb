@@ -2,6 +2,7 @@ Imports Ixleza.ERP.Database
 Imports Ixleza.ERP.Documents
 Imports Ixleza.ERP.Errors
 Imports Ixleza.ElvaLia.SQLClient
+Imports Utils = Ixleza.ElvaLia.SQLClient.Utils
 
 Namespace Warehouse.Inventory
 	''' <summary>

@@ -7,6 +7,8 @@ Imports Ixleza.ERP.Controls
 Imports Ixleza.ERP.Database
 Imports Ixleza.ERP.Errors
 Imports Ixleza.ERP.Warehouse.Repositories
+Imports SQLCommand = Ixleza.ElvaLia.SQLClient.SQLCommand
+Imports Utils = Ixleza.ElvaLia.SQLClient.Utils
 
 Namespace Warehouse.Locations
 

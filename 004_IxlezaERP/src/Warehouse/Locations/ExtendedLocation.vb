@@ -6,6 +6,7 @@ Imports Ixleza.ERP.Controls
 Imports Ixleza.ElvaLia.TypeExtensions
 Imports Ixleza.ERP.Database
 Imports Ixleza.ERP.Errors
+Imports SQLCommand = Ixleza.ElvaLia.SQLClient.SQLCommand
 
 Namespace Warehouse.Locations
 

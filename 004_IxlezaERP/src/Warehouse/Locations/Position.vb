@@ -8,6 +8,7 @@ Imports Ixleza.ElvaLia.TypeExtensions
 Imports Ixleza.ERP.Database
 Imports Ixleza.ERP.Errors
 Imports Ixleza.ERP.Warehouse.Repositories
+Imports SQLCommand = Ixleza.ElvaLia.SQLClient.SQLCommand
 
 Namespace Warehouse.Locations
 

@@ -3,6 +3,7 @@ Imports Ixleza.ElvaLia
 Imports Ixleza.ElvaLia.Documents.DocumentItemBase
 Imports Ixleza.ElvaLia.Documents
 Imports Ixleza.ERP.Database
+Imports Utils = Ixleza.ElvaLia.SQLClient.Utils
 
 Namespace Documents.Orders.Customer
 
@@ -12,7 +13,7 @@ Namespace Documents.Orders.Customer
     ''' through SaveItem.
     ''' </summary>
     Public Class OrderItem
-        Inherits Ixleza.ERP.Documents.Orders.Items.OrderItemBase
+        Inherits Ixleza.ERP.Documents.Orders.OrderItemBase
 
         ''' <summary>
         ''' Input for CreateService. Everything except IDAction, IDActionItem, IDBusinesCase and
@@ -117,7 +118,7 @@ Namespace Documents.Orders.Customer
                 ' The order's foreign currency and the sale exchange rate are passed to
                 ' DocumentItemBaseData. They decide which price fields the params' currency is
                 ' matched against.
-                Dim IDCurrencyForeign As Integer = Orders.Items.OrderBase.IDMenaCizi(params.IDOrder)
+                Dim IDCurrencyForeign As Integer = Orders.OrderBase.IDMenaCizi(params.IDOrder)
                 Dim ExchangeRate As Double = Culture.ExRates.ExchangeRate.GetExRate( _
                     NSCore.Culture.ExRates.ExRatePurposes.DocumentItemSale, _
                     IDCurrencyForeign, _
@@ -386,7 +387,7 @@ Namespace Documents.Orders.Customer
                         ' taken from it.
                         Dim IDCatalogProduct As Integer = Catalogs.Products.CatalogItemProduct.IDCatalogItem(Params.IDCatalogSubItem)
 
-                        Dim IDCurrencyForeign As Integer = Orders.Items.OrderBase.IDMenaCizi(Params.IDOrder)
+                        Dim IDCurrencyForeign As Integer = Orders.OrderBase.IDMenaCizi(Params.IDOrder)
 
                         ' The rate comes from the order itself, and the same rate is passed to
                         ' DocumentItemBaseData and to the chained items.
@@ -518,7 +519,7 @@ Namespace Documents.Orders.Customer
 
                     ' The chain list depends on the order's partner, so two orders with different
                     ' partners can get different accessories for the same product.
-                    Dim chain As SortedList(Of Integer, Ixleza.ERP.Catalogs.Products.ChainedItem) = Catalogs.Products.CatalogItemBase.ChainedItems(ParentProductID, False, ERP.Documents.Orders.Items.OrderBase.IDPartner(ParentOrderID), False)
+                    Dim chain As SortedList(Of Integer, Ixleza.ERP.Catalogs.Products.ChainedItem) = Catalogs.Products.CatalogItemBase.ChainedItems(ParentProductID, False, ERP.Documents.Orders.OrderBase.IDPartner(ParentOrderID), False)
 
                     For Each chainedItemData As Catalogs.Products.ChainedItem In chain.Values
 
@@ -672,7 +673,7 @@ Namespace Documents.Orders.Customer
                 Try
 
                     Dim text As String = ""
-                    Dim IDSkupina As Integer = Items.OrderItemBase.IDSkupina(ID)
+                    Dim IDSkupina As Integer = OrderItemBase.IDSkupina(ID)
 
                     If IDSkupina > 0 Then
                         text = Catalogs.Products.CatalogItemBase.Code(IDSkupina) _
@@ -687,8 +688,8 @@ Namespace Documents.Orders.Customer
                     ' This costs three more lookups per call: the parent order ID, its number and
                     ' the customer name.
                     If WithParentOrderInfo Then
-                        Dim parentOrderID As Integer = Items.OrderItemBase.IDObjednavka(ID)
-                        Dim orderNumber As String = Orders.Items.OrderBase.Cislo(parentOrderID)
+                        Dim parentOrderID As Integer = OrderItemBase.IDObjednavka(ID)
+                        Dim orderNumber As String = Orders.OrderBase.Cislo(parentOrderID)
                         Dim customerName As String = Order.OdberatelNazev(parentOrderID)
 
                         text &= " (objednávka: " & orderNumber & ", " & customerName & ")"
