@@ -736,7 +736,7 @@ Public Module TypeExtensions
     End Function
 
     <Extension> _
-    Public Function FormatDate(ByVal value As DateTime, ByVal f As Culture.DateTimeFormat) As String
+    Public Function FormatDate(ByVal value As DateTime, Optional ByVal f As Culture.DateTimeFormat = Culture.DateTimeFormat.LongDateTime) As String
         Return Culture.DateTime.Format(value, f)
     End Function
 

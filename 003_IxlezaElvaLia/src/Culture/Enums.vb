@@ -232,6 +232,9 @@ Namespace Culture
         <Description("Španělsko")> Spain = 27
         <Description("Švédsko")> Sweden = 28
         <Description("Velká Británie")> UnitedKingdom = 29
+        ' Models the documents use beside the countries above.
+        <Description("Slovensko / Česká Republika")> SvkCzk = 30
+        <Description("U")> U = 31
     End Enum
     ''' <summary>
     ''' Values are explicit and not contiguous; 0 has no member, so the default is neither _notset

@@ -10,6 +10,9 @@ Public Enum DocumentPosition
     Others1 = 5
     Others2 = 6
     Internal = 8
+    ' Payment kinds (DOKLADY_Uhrady.ID_Uhrada_Typ) that do not count as received payments.
+    UhradaKorekce = 9
+    UhradaCashOut = 10
 End Enum
 
 Public Enum DruhPohybu

@@ -530,6 +530,9 @@ Namespace Payments
         NotSetCashOnly = 0
         CashOnly = 1
         Wiretransfer = 2
+        ' Payment kinds (DOKLADY_Uhrady.ID_Uhrada_Typ) linked to a cash document in DOKLADY_PrijmoveDoklady.
+        PokladniDoklad = 3
+        PrijataZalohovaFaktura = 4
     End Enum
 
 End Namespace
@@ -553,6 +556,8 @@ Namespace Warehouse.Inventory
         <Description("Zkontrolováno")> Checked = &H2
         <Description("K dořešení")> ToSolve = 3
         <Description("Ověřené")> Verified = &H4
+        ' Name the physical protocol uses for a finished (checked) order.
+        Finished = Checked
     End Enum
 
     ''' <summary>

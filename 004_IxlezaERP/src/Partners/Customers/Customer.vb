@@ -375,7 +375,7 @@ Namespace Partners.Customers
                         ' Event IDs from the table that are not members of NotificationEvents are
                         ' ignored.
                         If GetNotificationEvents.ContainsKey(DirectCast(sql.ReadInt32("EventID", -1), Notifier.NotificationEvents)) Then
-                            GetNotificationEvents(DirectCast(sql.ReadInt32("EventID", -1), Notifier.NotificationEvents)) = sql.ReadInt32("NotificationVersionID", -1) = 1
+                            GetNotificationEvents.Item(DirectCast(sql.ReadInt32("EventID", -1), Notifier.NotificationEvents)) = sql.ReadInt32("Enabled", -1) = 1
                         End If
                     Loop
                 End Using

@@ -766,14 +766,14 @@ Namespace Warehouse.Inventory
 					Return New SQLQuery
 				End If
 
-				If Not [Enum].IsDefined(General.WhsLocationSystem.Dynamic.GetType, LocationSystemFromID) Then
+				If Not [Enum].IsDefined(Config.Global.Products.General.WhsLocationSystem.Dynamic.GetType, LocationSystemFromID) Then
 					Return New SQLQuery
 				End If
 
 				Dim Query As New SQLQuery
 
-				Select Case CType(LocationSystemFromID, General.WhsLocationSystem)
-					Case General.WhsLocationSystem.Simple
+				Select Case CType(LocationSystemFromID, Config.Global.Products.General.WhsLocationSystem)
+					Case Config.Global.Products.General.WhsLocationSystem.Simple
 						' An item counts as matched when it has at least one match row, including
 						' a row with PositionID -1.
 						Dim NotMatchedCondition As String = " " & vbNewLine &
@@ -794,9 +794,9 @@ Namespace Warehouse.Inventory
 											  vbTab & " "
 						Query.OrderByPart = "PositionText"
 
-					Case General.WhsLocationSystem.Extended
+					Case Config.Global.Products.General.WhsLocationSystem.Extended
 
-					Case General.WhsLocationSystem.Dynamic
+					Case Config.Global.Products.General.WhsLocationSystem.Dynamic
 
 				End Select
 
@@ -818,14 +818,14 @@ Namespace Warehouse.Inventory
 					Return New SQLQuery
 				End If
 
-				If Not [Enum].IsDefined(General.WhsLocationSystem.Dynamic.GetType, LocationSystemID) Then
+				If Not [Enum].IsDefined(Config.Global.Products.General.WhsLocationSystem.Dynamic.GetType, LocationSystemID) Then
 					Return New SQLQuery
 				End If
 
 				Dim Query As New SQLQuery
 
-				Select Case CType(LocationSystemID, General.WhsLocationSystem)
-					Case General.WhsLocationSystem.Extended
+				Select Case CType(LocationSystemID, Config.Global.Products.General.WhsLocationSystem)
+					Case Config.Global.Products.General.WhsLocationSystem.Extended
 						Query.SelectionPart = vbNewLine &
 											  vbTab & "SELECT		SKLAD_CIS_Pozice.ID, " & vbNewLine &
 											  vbTab & "			v_LOCATIONS_PositionsWithPattern.Position	PositionText " & vbNewLine &
@@ -840,7 +840,7 @@ Namespace Warehouse.Inventory
 											  vbTab & " "
 						Query.OrderByPart = "PositionText"
 
-					Case General.WhsLocationSystem.Dynamic
+					Case Config.Global.Products.General.WhsLocationSystem.Dynamic
 						Query.SelectionPart = vbNewLine &
 											  vbTab & "SELECT		SKLAD_CIS_Pozice.ID, " & vbNewLine &
 											  vbTab & "			v_LOCATIONS_PositionsWithPattern.Position	PositionText " & vbNewLine &
@@ -874,14 +874,14 @@ Namespace Warehouse.Inventory
 					Return New SQLQuery
 				End If
 
-				If Not [Enum].IsDefined(General.WhsLocationSystem.Dynamic.GetType, LocationSystemID) Then
+				If Not [Enum].IsDefined(Config.Global.Products.General.WhsLocationSystem.Dynamic.GetType, LocationSystemID) Then
 					Return New SQLQuery
 				End If
 
 				Dim Query As New SQLQuery
 
-				Select Case CType(LocationSystemID, General.WhsLocationSystem)
-					Case General.WhsLocationSystem.Extended
+				Select Case CType(LocationSystemID, Config.Global.Products.General.WhsLocationSystem)
+					Case Config.Global.Products.General.WhsLocationSystem.Extended
 						Query.SelectionPart = vbNewLine &
 											  vbTab & "SELECT		SKLAD_CIS_Pozice.ID, " & vbNewLine &
 											  vbTab & "			v_LOCATIONS_PositionsWithPattern.Position	PositionText " & vbNewLine &
@@ -896,7 +896,7 @@ Namespace Warehouse.Inventory
 											  vbTab & " "
 						Query.OrderByPart = "PositionText"
 
-					Case General.WhsLocationSystem.Dynamic
+					Case Config.Global.Products.General.WhsLocationSystem.Dynamic
 						Query.SelectionPart = vbNewLine &
 											  vbTab & "SELECT		SKLAD_CIS_Pozice.ID, " & vbNewLine &
 											  vbTab & "			v_LOCATIONS_PositionsWithPattern.Position	PositionText " & vbNewLine &
@@ -930,7 +930,7 @@ Namespace Warehouse.Inventory
 					Return New SQLQuery
 				End If
 
-				If Not [Enum].IsDefined(General.WhsLocationSystem.Dynamic.GetType, LocationSystemID) Then
+				If Not [Enum].IsDefined(Config.Global.Products.General.WhsLocationSystem.Dynamic.GetType, LocationSystemID) Then
 					Return New SQLQuery
 				End If
 

@@ -18,7 +18,7 @@ Namespace Warehouse.Inventory
 					Me.WarehouseID = WarehouseID
 					Me.WarehouseName = Company.Warehouse.Name(Me.WarehouseID, True)
 					Me.CurrentLocationLevel = Config.Configuration(Of Config.Global.Products.General).O().LocationLevel(Me.WarehouseID)
-					Me.CurrentLocationSystem = Config.Configuration(Of Config.Global.Products.General).O()(Me.WarehouseID)
+					Me.CurrentLocationSystem = Config.Configuration(Of Config.Global.Products.General).O().LocationSystem(Me.WarehouseID)
 
 					' If any Init throws, the later ones do not run and IsValidGlobal ends False.
 					FastInventory.Init(WarehouseID, CurrentLocationLevel, CurrentLocationSystem)

@@ -145,7 +145,7 @@ Public Class LocationOrder
         Using Command As New SQLCommand
 
             Try
-                Dim NewLocationOrderID As Integer = AddRow("INVENTURA_Dynamic_LocationOrder")
+                Dim NewLocationOrderID As Integer = Table.AddRow("INVENTURA_Dynamic_LocationOrder")
 
                 ' Closes only open (status 0) orders for the same order and location. Start and
                 ' finish dates and the terminal are filled only where still missing.

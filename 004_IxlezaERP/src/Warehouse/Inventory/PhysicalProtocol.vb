@@ -5,6 +5,7 @@ Imports System.Text.Encoding
 Imports Ixleza.ERP.Database.IxlezaGrid
 Imports Ixleza.ERP.Errors
 Imports Ixleza.ERP.Warehouse.Locations
+Imports DynamicInventoryOrderStatus = Ixleza.ERP.Warehouse.Inventory.OrderStatus
 
 Namespace Warehouse.Inventory
 Public Class PhysicalProtocol

@@ -229,7 +229,7 @@ Namespace Warehouse.Inventory
             Try
                 If PositionProtocolItem.QuantityDifference <> 0 Then
                     'Add Quantity on zero K for difference
-                    Ixleza.ERP.Warehouse.Locations.DynamicLocation.AddQuantity(PositionProtocolItem.LocationID, PositionProtocolItem.QuantityDifference, Ixleza.ERP.Warehouse.Locations.DynamicLocationMovementType.DynamicInventory)
+                    Ixleza.ERP.Warehouse.Locations.DynamicLocation.AddQuantity(PositionProtocolItem.LocationID, PositionProtocolItem.QuantityDifference, Ixleza.ERP.Warehouse.Locations.DynamicLocationMovementType.DynamicInventory, -1, -1, -1, -1, -1)
                     'Quantity applied -> applied = Quantity difference
                     PhysicalProtocolItem.SetQuantityApplied(PositionProtocolItem.ID, PositionProtocolItem.QuantityDifference)
                 End If

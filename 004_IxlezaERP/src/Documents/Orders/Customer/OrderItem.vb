@@ -161,7 +161,7 @@ Namespace Documents.Orders.Customer
                     )
 
                     newItem.LoadDefaults(
-                        itemData:=orderItemBaseData
+                        Data:=orderItemBaseData
                     )
 
                     newItem.Quantity = params.Qty
@@ -469,7 +469,7 @@ Namespace Documents.Orders.Customer
                                 IDUnitBase _
                             )
 
-                            orderItemBase.LoadDefaults(itemData:=orderItemBaseData)
+                            orderItemBase.LoadDefaults(Data:=orderItemBaseData)
                             orderItemBase.UnitPurchasePrice = Catalogs.Products.CatalogItemProduct.NakupniCena(Params.IDCatalogSubItem)
                             orderItemBase.Quantity = Params.Qty
                             orderItemBase.UnitPriceRetailForeign = Params.UnitPriceRetail

@@ -277,7 +277,7 @@ Public Class ChangingLocationSystemProcess
 
                                 ' Group is read before position here, but both branches pass the
                                 ' arguments in the order group, position, warehouse.
-                                Dim LocationID As Integer = Locations.ExtendedLocation.CreateLocationID(intGrp, intPos, intWhs)
+                                Locations.ExtendedLocation.CreateLocationID(intGrp, intPos, intWhs)
 
                                 Count += 1
 
