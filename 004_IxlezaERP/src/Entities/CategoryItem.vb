@@ -98,7 +98,7 @@ Namespace Entities
         ''' Keeps the caller's list itself, so later changes on either side show in both. Passing
         ''' Nothing leaves FullPathNames as Nothing.
         ''' </summary>
-        Public Sub New(ByVal id As Integer, ByVal name As String, ByVal childrenCount As Integer, ByVal fullPathNames As Generic.List(Of String), ByVal ssd As String, ByVal link As String)
+        Public Sub New(ByVal id As Integer, ByVal name As String, ByVal childrenCount As Integer, ByVal fullPathNames As List(Of String), ByVal ssd As String, ByVal link As String)
             Me.ID = id
             Me.Name = name
             Me.ChildrenCount = childrenCount

@@ -194,7 +194,7 @@ Public Class EshopSettings
     ''' sorted by language. Add throws for a language that is already present, while the indexer
     ''' overwrites it. Reading a language that has no entry throws KeyNotFoundException.
     ''' </summary>
-    Public Property OrderEmailSubject As Generic.SortedList(Of Ixleza.ElvaLia.Culture.Languages, String)
+    Public Property OrderEmailSubject As SortedList(Of Ixleza.ElvaLia.Culture.Languages, String)
     Public Property ContactFormEmail As String
     ''' <summary>
     ''' Maximum number of lastbought products

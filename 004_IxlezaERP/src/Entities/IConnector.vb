@@ -27,6 +27,8 @@ Imports Ixleza.ElvaLia.Catalogs
 Imports Ixleza.ElvaLia.Catalogs.TecDOC
 Imports Ixleza.ElvaLia.Culture
 Imports Ixleza.ERP.Entities.Seo
+Imports Branch = Ixleza.ERP.Company.Branch
+Imports BonusPoints = Ixleza.ERP.BonusSystem.BonusPoints
 
 Namespace Entities
 ''' <summary>

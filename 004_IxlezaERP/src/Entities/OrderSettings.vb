@@ -3,6 +3,7 @@ Imports Ixleza.ERP.Stocks
 Imports Ixleza.ERP.Entities.XsltDataSources
 Imports Ixleza.ERP.Orders
 Imports Ixleza.ERP.Payments
+Imports Types = Ixleza.ERP.Entities.Orders.Types
 
 Namespace Entities
 ''' <summary>

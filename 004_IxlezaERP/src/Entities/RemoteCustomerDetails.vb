@@ -1,3 +1,4 @@
+Imports Branch = Ixleza.ERP.Company.Branch
 Namespace Entities
 ''' <summary>
 ''' Binary serialization of this type also needs Branch and Address to be serializable.

@@ -8,6 +8,7 @@ Imports Ixleza.ERP.Entities.Laximo
 Imports Ixleza.ERP.Entities.Zasilkovna
 Imports Ixleza.ElvaLia.Culture
 Imports System.Runtime.Serialization
+Imports Branch = Ixleza.ERP.Company.Branch
 Namespace Entities
 ''' <summary>
 ''' Only members marked DataMember travel through DataContract serialization. Everything else

@@ -1,0 +1,4 @@
+Namespace Entities.Articles
+    Public Class Vehicles
+    End Class
+End Namespace

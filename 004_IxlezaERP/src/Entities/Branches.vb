@@ -1,0 +1,4 @@
+Namespace Entities
+    Public Class Branches
+    End Class
+End Namespace

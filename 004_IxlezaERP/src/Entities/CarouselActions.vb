@@ -1,0 +1,4 @@
+Namespace Entities
+    Public Class CarouselActions
+    End Class
+End Namespace

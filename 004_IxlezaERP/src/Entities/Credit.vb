@@ -1,0 +1,4 @@
+Namespace Entities
+    Public Class Credit
+    End Class
+End Namespace

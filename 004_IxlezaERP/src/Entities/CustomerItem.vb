@@ -1,0 +1,4 @@
+Namespace Entities
+    Public Class CustomerItem
+    End Class
+End Namespace

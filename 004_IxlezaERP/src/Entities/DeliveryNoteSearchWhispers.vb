@@ -1,0 +1,4 @@
+Namespace Entities
+    Public Class DeliveryNoteSearchWhispers
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Entities
+    Public Class InvoiceSearchWhispers
+    End Class
+End Namespace

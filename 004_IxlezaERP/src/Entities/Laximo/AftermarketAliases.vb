@@ -1,0 +1,4 @@
+Namespace Entities.Laximo
+    Public Class AftermarketAliases
+    End Class
+End Namespace

@@ -1,0 +1,7 @@
+Namespace Entities.Laximo
+    Public Class AftermarketParts
+        Public Enum CrossSources
+            _NA = -1
+        End Enum
+    End Class
+End Namespace

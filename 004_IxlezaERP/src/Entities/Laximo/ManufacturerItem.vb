@@ -1,0 +1,4 @@
+Namespace Entities.Laximo
+    Public Class ManufacturerItem
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Entities.Laximo
+    Public Class VehicleItem
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Entities
+    Public Class LicensePlateProductItem
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace Entities
+    <Serializable()>
+    Public Class OpeningHours
+    End Class
+End Namespace

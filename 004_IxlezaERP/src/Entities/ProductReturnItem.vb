@@ -1,0 +1,4 @@
+Namespace Entities
+    Public Class ProductReturnItem
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Entities
+    Public Class ReplacementItem
+    End Class
+End Namespace

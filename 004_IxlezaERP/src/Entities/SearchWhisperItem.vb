@@ -1,0 +1,4 @@
+Namespace Entities
+    Public Class SearchWhisperItem
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace Entities.Seo
+    <Serializable()>
+    Public Class SitemapItem
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Entities
+    Public Class StateItem
+    End Class
+End Namespace

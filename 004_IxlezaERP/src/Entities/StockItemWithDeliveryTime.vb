@@ -1,0 +1,5 @@
+Namespace Entities
+    <Serializable()>
+    Public Class StockItemWithDeliveryTime
+    End Class
+End Namespace

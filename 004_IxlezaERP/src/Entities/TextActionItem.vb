@@ -1,0 +1,4 @@
+Namespace Entities
+    Public Class TextActionItem
+    End Class
+End Namespace

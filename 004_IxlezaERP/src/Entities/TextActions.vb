@@ -1,0 +1,4 @@
+Namespace Entities
+    Public Class TextActions
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Entities
+    Public Class Turnover
+    End Class
+End Namespace
