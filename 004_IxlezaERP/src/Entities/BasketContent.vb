@@ -119,7 +119,7 @@ Public Class BasketContent
             Dim val As Double = 0
 
             For Each Item As BasketContentItem In Me.Items
-                val += Item.Price.AncestorTotalPurchaseWithVAT + Item.Price.TotalSurcharges
+                val += Item.Price.AncestorTotalPurchase + Item.Price.TotalSurcharges
             Next
 
             Return val

@@ -207,13 +207,13 @@ Public Class OrderItem
         Dim resultCSV As New System.Text.StringBuilder
 
         ' Column mapping: OrderID holds Number, Code holds GroupCode, Mark holds Manufacturer, and
-        ' UnitPriceWithoutVAT holds Price.
+        ' UnitPriceWithoutVAT holds PricePerPiece.
         resultCSV.AppendLine("OrderID" & ";" & "Date" & ";" & "Code" & ";" & "Mark" & ";" & "Name" & ";" & "Quantity" & ";" & "UnitPriceWithoutVAT")
         For Each Item As OrderProduct In Me.Products
             ' Fields are joined without quoting, so values must not contain ';' or line breaks or
             ' the columns shift. Amount and Price follow the current culture; a comma decimal
             ' separator does not clash with ';'.
-            resultCSV.AppendLine(Me.Number & ";" & Me.IssueDate.ToShortDateString & ";" & Item.GroupCode & ";" & Item.Manufacturer & ";" & Item.Name & ";" & Item.Amount & ";" & Item.Price.ToString)
+            resultCSV.AppendLine(Me.Number & ";" & Me.IssueDate.ToShortDateString & ";" & Item.GroupCode & ";" & Item.Manufacturer & ";" & Item.Name & ";" & Item.Amount & ";" & Item.PricePerPiece.ToString)
         Next
 
         Return resultCSV.ToString()

@@ -14,6 +14,10 @@ Public Class Modul
     Public Property Blog As Blog
     Public Property ExternalTools As ExternalTools
     Public Property OtherSettings As OtherSettings
+    ''' <summary>
+    ''' Scheme and host that SendZboziConversionRequest posts to.
+    ''' </summary>
+    Public Shared Property ZboziAddress As String = "https://www.zbozi.cz"
 
     Public Sub New()
         Me.Tags = New Tags()
@@ -1083,9 +1087,9 @@ Public Class Modul
         returnValue.AppendLine("}")
 
         Dim webRequest As HttpWebRequest
-        webRequest = DirectCast(HttpWebRequest.Create("https://www.zbozi.cz/action/" + conversionID + "/conversion/backend"), HttpWebRequest)
+        webRequest = DirectCast(HttpWebRequest.Create(ZboziAddress + "/action/" + conversionID + "/conversion/backend"), HttpWebRequest)
         webRequest.Method = "POST"
-        webRequest.Host = "www.zbozi.cz"
+        webRequest.Host = New Uri(ZboziAddress).Authority
         webRequest.ContentType = "application/json"
 
         Dim byteData As Byte() = Text.Encoding.UTF8.GetBytes(returnValue.ToString)
