@@ -247,7 +247,7 @@ End Class
         Me.GroupCode = catalogItem.GroupCode
         Me.ProductCode = catalogItem.ProductCode
         Me.Name = catalogItem.Name
-        Me.AdditionalName = catalogItem.GroupID
+        Me.AdditionalName = catalogItem.AdditionalName
         Me.Manufacturer = catalogItem.Manufacturer
         Me.ShortDescription = catalogItem.ShortDescription
         Me.IsAction = catalogItem.IsAction
