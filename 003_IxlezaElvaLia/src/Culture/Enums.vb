@@ -240,6 +240,7 @@ Namespace Culture
     Public Enum Currencies
         _notset = -1
         _unknown = 143
+        NONE = _notset
 
         <ACurrency("# ### ##0.00", "Kč")> CZK = 144
         <ACurrency("# ### ##0.00", "")> EUR = 15907

@@ -191,5 +191,11 @@ Namespace Logistics
         IllegalOperation = 5
         CoreMethodError = 6
         EmptyResponse = 7
+        Done = OK
+        CriticalError = ExceptionThrowed
+        NoData = EmptyResponse
+        SaveError = UpdateCommandNotExecuted
+        FormatNotCorrect = 8
+        OutOfRange = 9
     End Enum
 End Namespace

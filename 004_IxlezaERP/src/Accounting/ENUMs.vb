@@ -251,6 +251,7 @@ Namespace Accounting
         Reduced2nd = 162212
         Reduced3rd = 16029
         Zero = 15938
+        Reduced = Reduced1st
     End Enum
 
     ''' <summary>

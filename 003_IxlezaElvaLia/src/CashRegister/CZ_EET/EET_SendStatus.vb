@@ -30,6 +30,19 @@ Namespace CashRegister.CZ_EET
         <System.ComponentModel.Description("Web služba nevrátila FIK kód.")> FIKNotReceived = 50
         <System.ComponentModel.Description("Systémová chyba v EET procesu.")> EETSystemError = 99
         <System.ComponentModel.Description("Neevidovat v EET.")> NotInEET = 1000
+        TaxDocOK = SendSuccess
+        EETInactive = EETDisabled
+        CouldNotGetRequestData = DocInfoProblem
+        CertNoMatch = VATProblem
+        ConnectionProblem = ConnProblem
+        RequestExpired = AllowedCreateTimeExp
+        CorrectlySentAlready = SendWasAlreadySuccess
+        CouldNotGetProvozID = EETBranchIDProblem
+        CouldNotGetPokladID = EETCashboxIDProblem
+        EETStorned = TaxDocSumZero
+        NoDocBreak = TaxDocWithEETPD
+        CertOK = FIKNotReceived
+        SystemError = EETSystemError
     End Enum
 
 End Namespace

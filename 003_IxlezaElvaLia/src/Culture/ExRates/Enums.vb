@@ -16,7 +16,7 @@ Namespace Culture.ExRates
     Public Enum ExRatePurposes
         ''' <summary>
         ''' Values are grouped with gaps: buying 1 to 2, selling invoices 10 to 11, pricing 100 and
-        ''' 120, then 500 to 800. 0 is unnamed, so the default is not _base.
+        ''' 120, then 500 to 900. 0 is unnamed, so the default is not _base.
         ''' </summary>
         <Description("(výchozí nastavení)")> _base = -1
         <Description("Nákupní faktura")> BuyInvoice = 1
@@ -33,7 +33,10 @@ Namespace Culture.ExRates
         <Description("Smlouva")> Agreement = 600
         <Description("Interní doklad")> InternalDocument = 700
         <Description("Ostatní doklady")> OtherDocuments = 800
+        <Description("Provize")> Commissions = 900
 
+        BuyDocs = BuyInvoice
+        InvoiceFromTo = SellInvoice
     End Enum
 
     ''' <summary>

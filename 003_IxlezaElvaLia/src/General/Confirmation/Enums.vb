@@ -8,6 +8,10 @@ Namespace General.Confirmation
         <Description("Logistika - zákazník")> LogisticTarget = 2
         <Description("Logistika - dokument")> LogisticDocument = 3
         <Description("Logistika - položka dokumentu")> LogisticDocumentItem = 4
+        TransportOrder = LogisticDriveOrder
+        TransportOrderTarget = LogisticTarget
+        TransportRouteItem = LogisticDocument
+        DocumentItem_CustomInfo = LogisticDocumentItem
     End Enum
 
     ''' <summary>

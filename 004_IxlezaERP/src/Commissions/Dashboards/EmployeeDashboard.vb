@@ -181,9 +181,9 @@ Namespace Commissions.Dashboards
 					SQL += vbNewLine & "		LEFT JOIN "
 					SQL += vbNewLine & "		v_KONTAKTY_Nazev Partneri on Partneri.id = doklady.ID_Kontakt   "
 					SQL += vbNewLine & "WHERE	Doklady.Datum >= " & Utils.DateTime.ToSQLDate(New Date(FromDate.Year, FromDate.Month, 1), True) & "  and  "
-					SQL += vbNewLine & "		Commissions.IDBeneficiaryType = " & Model.UserBeneficiaryTypes.DirectBeneficiary & " and  "
+					SQL += vbNewLine & "		Commissions.IDBeneficiaryType = " & BeneficiaryTypes.InternalDirect & " and  "
 					SQL += vbNewLine & "		Commissions.IDBeneficiary = " & IDBeneficiary & " and   "
-					SQL += vbNewLine & "		Doklady.ID_TypDokladu = " & BSS.DocumentTypes.DoklFAV & "   "
+					SQL += vbNewLine & "		Doklady.ID_TypDokladu = " & Documents.DocumentPosition.Issued & "   "
 
 					cmd.CommandText = SQL
 
@@ -250,9 +250,9 @@ Namespace Commissions.Dashboards
 					SQL += vbNewLine & "		JOIN  "
 					SQL += vbNewLine & "		UZIVATELE_Commissions_Teams_Members TeamMembers ON TeamMembers.IDTeam=Teams.ID "
 					SQL += vbNewLine & "WHERE	Doklady.Datum >= " & Utils.DateTime.ToSQLDate(New Date(FromDate.Year, FromDate.Month, 1), True) & " and  "
-					SQL += vbNewLine & "		Commissions.IDBeneficiaryType = " & Model.UserBeneficiaryTypes.TeamBeneficiary & " and  "
+					SQL += vbNewLine & "		Commissions.IDBeneficiaryType = " & BeneficiaryTypes.InternalTeam & " and  "
 					SQL += vbNewLine & "		TeamMembers.IDUser = " & IDBeneficiary & " and   "
-					SQL += vbNewLine & "		Doklady.ID_TypDokladu = " & BSS.DocumentTypes.DoklFAV & "   "
+					SQL += vbNewLine & "		Doklady.ID_TypDokladu = " & Documents.DocumentPosition.Issued & "   "
 
 					cmd.CommandText = SQL
 

@@ -4,6 +4,8 @@ Imports Ixleza.ElvaLia
 Imports Ixleza.ElvaLia.General
 Imports Ixleza.ElvaLia.General.Confirmation
 Imports Ixleza.ElvaLia.Localization
+Imports Ixleza.ElvaLia.Logistics
+Imports MethodResponseStatus = Ixleza.ElvaLia.Logistics.MethodResponseStatus
 Imports Ixleza.ElvaLia.SQLClient
 
 Namespace General.Confirmation

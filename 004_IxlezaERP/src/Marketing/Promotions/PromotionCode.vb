@@ -4,6 +4,7 @@ Imports Ixleza.ERP.Marketing.Promotions
 Imports Ixleza.ElvaLia
 Imports Ixleza.ElvaLia.Culture
 Imports Ixleza.ElvaLia.SQLClient
+Imports SQLCommand = Ixleza.ElvaLia.SQLClient.SQLCommand
 Namespace Marketing.Promotions
 Public Class PromotionCode
 

@@ -7,6 +7,7 @@ Imports Ixleza.ERP.Culture.ExRates
 Imports Ixleza.ERP.Partners
 Imports Ixleza.ElvaLia.Culture.ExRates
 Imports Ixleza.ElvaLia.SQLClient
+Imports SQLCommand = Ixleza.ElvaLia.SQLClient.SQLCommand
 
 Namespace Marketing.Promotions
 

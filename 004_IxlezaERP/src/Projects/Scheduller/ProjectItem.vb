@@ -88,14 +88,14 @@ Namespace Projects.Scheduller
             End Try
         End Function
 
-        Shared ReadOnly Property ProcessingState(ID As Integer) As Projects.Project.TaskProcessingStates
+        Shared ReadOnly Property ProcessingState(ID As Integer) As TaskProcessingStates
             Get
                 Try
                     Using SQL As New SQLCommand
                         ' The state is computed by the database function. On error this returns
                         ' _notset.
                         SQL.CommandText = "SELECT dbo.fn_PROJECT_TaskProcessingState(" & ID & ")"
-                        Return CType(SQL.ScalarInt32(-1), Projects.Project.TaskProcessingStates)
+                        Return CType(SQL.ScalarInt32(-1), TaskProcessingStates)
                     End Using
                 Catch ex As Exception
                     Errors.Logger.LogEx(ex, Reflection.MethodBase.GetCurrentMethod)

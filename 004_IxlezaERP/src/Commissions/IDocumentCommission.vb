@@ -1,0 +1,4 @@
+Namespace Commissions
+    Public Interface IDocumentCommission
+    End Interface
+End Namespace
