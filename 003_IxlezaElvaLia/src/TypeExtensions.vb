@@ -576,6 +576,7 @@ Public Module TypeExtensions
 
     Public Enum ControlCharType
         Modulo36 = 1
+        Modulo10 = 2
     End Enum
 
     ''' <summary>
@@ -589,9 +590,11 @@ Public Module TypeExtensions
 
         ' Any other Type returns "".
         Select Case Type
-            Case ControlCharType.Modulo36
+            Case ControlCharType.Modulo36, ControlCharType.Modulo10
+                ' Modulo10 runs the same steps with 10 in place of 36 (ISO 7064 MOD 11,10) and
+                ' gives one digit.
                 Dim kontr As Integer
-                Dim lMODUL As Integer = 36
+                Dim lMODUL As Integer = If(Type = ControlCharType.Modulo10, 10, 36)
                 Dim lValue As Integer = lMODUL
 
                 For kontr = 1 To InputString.Length

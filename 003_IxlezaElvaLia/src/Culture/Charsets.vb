@@ -9,6 +9,8 @@ Namespace Culture
         ''' </summary>
         Latin = 0
         Cyrillic
+        Ansi = Latin
+        Unicode = Cyrillic
     End Enum
 
 End Namespace

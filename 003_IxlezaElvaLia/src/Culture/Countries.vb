@@ -17,6 +17,7 @@ Namespace Culture
         ''' as well as _notset wherever a field may keep its default.
         ''' </summary>
         _notset = -1
+        NotDefined = _notset
         ''' <summary>
         ''' The first block holds the countries with a full entry: a real currency and, except for
         ''' Belgium, a real language. EHS marks the European economic area and Other everything

@@ -12,6 +12,7 @@ Namespace General
         <Description("Ends with")> KonecPole = 2
         <Description("Contains")> Kdekoli = 3
         <Description("Exact match")> PresnaHodnota = 4
+        Exact = PresnaHodnota
     End Enum
 
 End Namespace

@@ -6,6 +6,10 @@ Namespace Logistics
         IxlezaMobile = 0
         PastelRainbow = 1
         DistinctColors = 2
+        SoftModern = IxlezaMobile
+        NSABADARK = IxlezaMobile
+        Pastel = PastelRainbow
+        VibrantPowder = DistinctColors
     End Enum
 
     ''' <summary>
@@ -15,6 +19,9 @@ Namespace Logistics
         OnlyDriveOrders = 0
         FromDriveOrderToDocumentItems = 5
         FromDriveOrderIncludedToDocumentItems = 7
+        DriveOrders = OnlyDriveOrders
+        Documents = FromDriveOrderToDocumentItems
+        FullItemize = FromDriveOrderIncludedToDocumentItems
     End Enum
 
     ''' <summary>
@@ -25,6 +32,10 @@ Namespace Logistics
         Both = 0
         Nakladka = 1
         Vykladka = 2
+        Undefined = _NA
+        StandardRoute = Both
+        Receive = Nakladka
+        Delivery = Vykladka
     End Enum
 
     ''' <summary>
@@ -49,6 +60,10 @@ Namespace Logistics
         <Description("Dva pracovní dny nazpět")> FromLast2WD = 1
         <Description("Tři pracovní dny nazpět")> FromLast3WD = 2
         <Description("Všechny doklady")> AllDays = 3
+        Today = FromLast0WD
+        MinusDay = FromLast1WD
+        MinusTwoDay = FromLast2WD
+        MinusThreeDay = FromLast3WD
     End Enum
 
     Public Enum DocType
@@ -57,6 +72,20 @@ Namespace Logistics
         ZpetList = 1
         DanovyDoklad = 2
         SpecialTask = 3
+        DeliveryNote = Vydejka
+        ReturnNote = ZpetList
+        Document = DanovyDoklad
+        SpecialPointAdd = SpecialTask
+        SpecialPoint = SpecialTask
+        PrijemkaMajetkuDoc = Vydejka
+        DopravaDoc = DanovyDoklad
+        ''' <summary>
+        ''' The plan document types of an optimisation model, under the names GetAllowedDocTypes
+        ''' reads them by; they hold PlanDocType values.
+        ''' </summary>
+        Invoice = PlanDocType.DeliveryNote
+        BuyDocument = PlanDocType.ReturnList
+        DocumentWithoutGoods = PlanDocType.DocWithoutGoods
     End Enum
 
     ''' <summary>
@@ -92,6 +121,9 @@ Namespace Logistics
         DeliveryNote = 0
         ReturnList = 2 'Zpětný list
         DocWithoutGoods = 6 ' Doklad bez zboží (bez množství)
+        Delivery = DeliveryNote
+        IssueReceipt = ReturnList
+        Visits = DocWithoutGoods
     End Enum
 
     ''' <summary>
@@ -121,6 +153,8 @@ Namespace Logistics
         <Description("Svoz zboží")> PickUpOfGoods = 1
         <Description("Předání dokumentu")> HandoverOfDocument = 2
         <Description("Speciální úkol")> SpecialTask = 3
+        Confirmed = DeliveryOfGoods
+        Ordered = SpecialTask
     End Enum
 
     Public Enum WaypointDefaultParameterType
@@ -143,7 +177,7 @@ Namespace Logistics
         <Description("Potvrzeno s výhradou")> ConfirmedWithProviso = 3
         <Description("Odmítnuto s výhradou")> NotTaken = 4
         <Description("Přesunuto k dalšímu rozvozu")> MovedToNextRoute = 5
-
+        Unconfirmed = NotConfirmed
     End Enum
 
     ''' <summary>
@@ -191,5 +225,11 @@ Namespace Logistics
         IllegalOperation = 5
         CoreMethodError = 6
         EmptyResponse = 7
+        CommandFailed = 10
+        LocationSetLong = 11
+        UnknownError = ExceptionThrowed
+        ObjectNotFound = EmptyResponse
+        OperationFailed = CoreMethodError
+        DocumentIsNotFree = IllegalOperation
     End Enum
 End Namespace

@@ -9,5 +9,12 @@ Namespace Partners
         <Description("Priorita A")> _PrioritaA = 1
         <Description("Priorita B")> _PrioritaB = 2
         <Description("Priorita C")> _PrioritaC = 3
+        Priorityless = _None
+        PrioritaA = _PrioritaA
+        PrioritaB = _PrioritaB
+        PrioritaC = _PrioritaC
+        Vysoká = _PrioritaA
+        Střední = _PrioritaB
+        Nízká = _PrioritaC
     End Enum
 End Namespace

@@ -198,6 +198,21 @@ Namespace SQLClient
             Return Me.ExecuteNonQuery(Attempts, 1)
         End Function
 
+        ''' <summary>
+        ''' The connection a command is run through; MAIN is the primary data source.
+        ''' </summary>
+        Public Enum Connections
+            MAIN = DataSourceType.Primary
+        End Enum
+
+        ''' <summary>
+        ''' Runs the command through the named connection. MAIN is the primary source that every
+        ''' command opens unless another is given, so this is the plain ExecuteNonQuery.
+        ''' </summary>
+        Public Function ExecuteNonQuery(ByVal Connection As Connections) As Integer
+            Return Me.ExecuteNonQuery()
+        End Function
+
         Protected Function ExecuteNonQuery(ByVal Attempts As Integer, ByVal Attempt As Integer) As Integer
             Me.iIsExecuting = True
 

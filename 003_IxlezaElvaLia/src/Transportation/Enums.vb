@@ -11,6 +11,8 @@ Namespace Transportation
         NepouzivatCiselneRady = 0
         JednotnaCiselnaRada = 1
         RadaDleCiloveDestinace = 2
+        SpolecnaPouzitiProVsechnyTeritoria = JednotnaCiselnaRada
+        RuznePouzitiProVsechnyTeritoria = RadaDleCiloveDestinace
     End Enum
 
     ''' <summary>
@@ -27,6 +29,10 @@ Namespace Transportation
         OPTIMNET_NocniExpres = 6
         PPL_MyAPI = 7
         DPD_GeoAPI = 8
+        CzechPost_DR = CzechPost_ObchodniBalik
+        GEIS = GEIS_Parcel
+        SimpleRoutenEAN = OPTIMNET_NocniExpres
+        PPL = PPL_MyAPI
     End Enum
 
     ''' <summary>

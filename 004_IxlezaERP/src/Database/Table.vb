@@ -33,7 +33,7 @@ Namespace Database
         ''' Contains is used, not StartsWith. A parent's own name has no trailing "_" and so gives
         ''' Tables._NA.
         ''' </summary>
-        Public Shared ReadOnly Property Parent(Type As Ixleza.ERP.Tables) As Ixleza.ERP.Tables
+        Public Shared ReadOnly Property Parent(Type As Ixleza.ERP.Database.Tables) As Ixleza.ERP.Database.Tables
             Get
                 If Type.ToString.Contains(Tables.AUTOMAT.ToString + "_") Then Return Tables.AUTOMAT
                 If Type.ToString.Contains(Tables.BANKA_Prikazy.ToString + "_") Then Return Tables.BANKA_Prikazy

@@ -143,7 +143,7 @@ Namespace Database
         ''' engine judges necessary. Each call builds its own engine from a freshly constructed
         ''' configuration.
         ''' </summary>
-        Public Shared Sub Update(Table As String, Options As NSCore.SQLClient.UpdateStatisticsOptions, EnfforceAll As Boolean)
+        Public Shared Sub Update(Table As String, Options As UpdateStatisticsOptions, EnfforceAll As Boolean)
             Dim MaintenanceEngine As New Ixleza.ERP.Database.Maintenance.Engine(New Ixleza.ERP.Database.Maintenance.EngineConfiguration)
             If EnfforceAll Then
                 MaintenanceEngine.StatisticsUpdateEnforced(Table, Options)

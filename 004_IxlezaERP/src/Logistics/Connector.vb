@@ -5,6 +5,8 @@ Imports Ixleza.ERP.Logistics.Map
 Imports Ixleza.ElvaLia
 Imports Ixleza.ElvaLia.Logistics
 Imports Ixleza.ElvaLia.SQLClient
+Imports SQLCommand = Ixleza.ElvaLia.SQLClient.SQLCommand
+Imports MovementDocType = Ixleza.ElvaLia.Logistics.DocType
 
 Namespace Logistics
 Public Class Connector

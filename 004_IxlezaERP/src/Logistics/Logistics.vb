@@ -18,5 +18,12 @@ Namespace Logistics
             Logistics.InterfaceClass = InterfaceClass
         End Sub
 
+        ''' <summary>
+        ''' State of a drive order as held in the Status of its GLOBAL_Confirmation row.
+        ''' </summary>
+        Public Enum DriveState
+            Unloaded = NSCore.General.Confirmation.ConfirmationState.Finished
+        End Enum
+
     End Class
 End Namespace

@@ -312,7 +312,7 @@ Namespace Logistics
                         NewUserPoint.Country = Culture.CountryList.GetInfo(iReader("CountryID").ToString.ToInt32(-1))
 
                         ' Souřadnice bodu
-                        NewUserPoint.Coordinates = New Logistics.Map.Coordinates
+                        NewUserPoint.Coordinates = New Map.Coordinates
                         NewUserPoint.Coordinates.Lat = iReader("Latitude").ToString.ToDouble
                         ' Pokud zeměpisná šířka je nulová, nechám ji prázdnou
                         If NewUserPoint.Coordinates.Lat = 0 Then NewUserPoint.Coordinates.Lat = Nothing
@@ -432,10 +432,10 @@ Namespace Logistics
                 ' A priority's colour comes from the index of the first item holding that
                 ' priority, so reordering items changes the colours. When no item holds the
                 ' priority, -1 is passed to GetColor.
-                _ColorsForPriorities.Add(Priorita.Priorityless, Logistics.Colors.ColorPalette.GetColor(Me.ColorPalette, GetModelItemIndexForPriority(Priorita.Priorityless)))
-                _ColorsForPriorities.Add(Priorita.PrioritaA, Logistics.Colors.ColorPalette.GetColor(Me.ColorPalette, GetModelItemIndexForPriority(Priorita.PrioritaA)))
-                _ColorsForPriorities.Add(Priorita.PrioritaB, Logistics.Colors.ColorPalette.GetColor(Me.ColorPalette, GetModelItemIndexForPriority(Priorita.PrioritaB)))
-                _ColorsForPriorities.Add(Priorita.PrioritaC, Logistics.Colors.ColorPalette.GetColor(Me.ColorPalette, GetModelItemIndexForPriority(Priorita.PrioritaC)))
+                _ColorsForPriorities.Add(Priorita.Priorityless, Colors.ColorPalette.GetColor(Me.ColorPalette, GetModelItemIndexForPriority(Priorita.Priorityless)))
+                _ColorsForPriorities.Add(Priorita.PrioritaA, Colors.ColorPalette.GetColor(Me.ColorPalette, GetModelItemIndexForPriority(Priorita.PrioritaA)))
+                _ColorsForPriorities.Add(Priorita.PrioritaB, Colors.ColorPalette.GetColor(Me.ColorPalette, GetModelItemIndexForPriority(Priorita.PrioritaB)))
+                _ColorsForPriorities.Add(Priorita.PrioritaC, Colors.ColorPalette.GetColor(Me.ColorPalette, GetModelItemIndexForPriority(Priorita.PrioritaC)))
                 Me.ColorsForPriorities = _ColorsForPriorities
             Catch ex As Exception
                 ' On any failure the map is left empty rather than partially filled.

@@ -1,4 +1,5 @@
 Imports Ixleza.ElvaLia.Culture
+Imports DateTime = System.DateTime
 
 Namespace Notifier
 ''' <summary>

@@ -84,6 +84,7 @@ Public Enum NotificationResults
     ''' </summary>
     <Description("Vynecháno")>
     Skipped = 2
+    Superseded = Skipped
 End Enum
 
 ''' <summary>

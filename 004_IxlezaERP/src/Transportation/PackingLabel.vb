@@ -10,6 +10,7 @@ Imports Ixleza.ElvaLia.SQLClient
 Imports Ixleza.ElvaLia.Transportation
 Imports Ixleza.ERP.Entities
 Imports Ixleza.ElvaLia.SQLClient.Utils
+Imports DateTime = System.DateTime
 Imports Ixleza.ElvaLia.TypeExtensions
 
 Namespace Transportation

@@ -7,6 +7,7 @@ Namespace Catalogs.Products
         _unknown = -1
         Produkt = 1
         Sluzba = 2
+        Zbozi = Produkt
     End Enum
 
 End Namespace

@@ -71,6 +71,7 @@ Namespace Catalogs.TecDOC
     Public Enum CustomTreeNodeType
         folder
         filter = 2
+        [Default] = folder
     End Enum
 
     Public Enum CustomTreeConnectionType

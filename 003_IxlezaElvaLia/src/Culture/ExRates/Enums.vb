@@ -33,6 +33,7 @@ Namespace Culture.ExRates
         <Description("Smlouva")> Agreement = 600
         <Description("Interní doklad")> InternalDocument = 700
         <Description("Ostatní doklady")> OtherDocuments = 800
+        Business = SellPriceCalculation
 
     End Enum
 

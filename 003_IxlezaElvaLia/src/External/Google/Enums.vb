@@ -14,6 +14,7 @@ Namespace External.Google
         <Description("Optimalizovaný")> _BestGuess = -1
         <Description("Pesimistický")> Pessimistic = 0
         <Description("Optimistický")> Optimistic = 1
+        DepartureTime = _BestGuess
     End Enum
 
 End Namespace

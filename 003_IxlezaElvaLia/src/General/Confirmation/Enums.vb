@@ -8,6 +8,8 @@ Namespace General.Confirmation
         <Description("Logistika - zákazník")> LogisticTarget = 2
         <Description("Logistika - dokument")> LogisticDocument = 3
         <Description("Logistika - položka dokumentu")> LogisticDocumentItem = 4
+        DriveOrder = LogisticDriveOrder
+        DeliveryNote = LogisticDocument
     End Enum
 
     ''' <summary>
@@ -31,6 +33,8 @@ Namespace General.Confirmation
         <Description("Přesunuto k dalšímu rozvozu")> PostponedForNextDelivery = 9
         <Description("Předáno kompletně")> HandedComplete = 10
         <Description("Nepředáno kompletně")> HandedIncomplete = 11
+        NoConfirmation = Ready
+        Ordered = Active
     End Enum
 
     ''' <summary>

@@ -60,6 +60,28 @@ Public Module Strings
         Return sb.ToString
     End Function
 
+    ''' <summary>
+    ''' Writes the Cyrillic letters of Russian, Bulgarian, Serbian and Ukrainian in Latin letters;
+    ''' any other character stays. Example: "Щётка" gives "Shchetka".
+    ''' </summary>
+    Public Function CyrilicToLatin(ByVal Text As String) As String
+        Const Cyrillic As String = "абвгдеёжзийклмнопрстуфхцчшщъыьэюяіїєґђјљњћџ"
+        Dim Latin As String() = {"a", "b", "v", "g", "d", "e", "e", "zh", "z", "i", "j", "k", "l", "m", "n", "o", "p", "r", "s", "t", "u", "f", "h", "c", "ch", "sh", "shch", "", "y", "", "e", "yu", "ya",
+                                 "i", "yi", "ye", "g", "dj", "j", "lj", "nj", "c", "dz"}
+        Dim sb As New StringBuilder
+        For Each c As Char In If(Text, "")
+            Dim i As Integer = Cyrillic.IndexOf(Char.ToLowerInvariant(c))
+            If i < 0 Then
+                sb.Append(c)
+            ElseIf Char.IsUpper(c) AndAlso Latin(i).Length > 0 Then
+                sb.Append(Char.ToUpperInvariant(Latin(i)(0)) & Latin(i).Substring(1))
+            Else
+                sb.Append(Latin(i))
+            End If
+        Next
+        Return sb.ToString
+    End Function
+
 End Module
 
 End Namespace

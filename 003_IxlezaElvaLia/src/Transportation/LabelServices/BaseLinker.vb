@@ -43,6 +43,9 @@ Namespace Transportation.LabelServices
             INIT_FAILED = -10
             SERVICE_ERR = -99
             WRONG_REQUEST = -100
+            COMMERR = SERVICE_ERR
+            INSTERR = WRONG_REQUEST
+            MISCONFIG = INIT_FAILED
         End Enum
 
         Private iLastErr As E_BASELINKER_ERRLIST = E_BASELINKER_ERRLIST._NA

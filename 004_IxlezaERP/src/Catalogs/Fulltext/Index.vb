@@ -1,4 +1,5 @@
 Imports Ixleza.ElvaLia.Culture
+Imports DateTime = System.DateTime
 Imports System.Data
 Imports System.Threading
 Imports System.Text

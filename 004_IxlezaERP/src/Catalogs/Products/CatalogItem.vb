@@ -4,6 +4,7 @@ Imports Ixleza.ERP.Database
 Imports Ixleza.ERP.Errors
 Imports Ixleza.ElvaLia
 Imports Ixleza.ElvaLia.SQLClient
+Imports Utils = Ixleza.ElvaLia.SQLClient.Utils
 
 Namespace Catalogs.Products
 ''' <summary>

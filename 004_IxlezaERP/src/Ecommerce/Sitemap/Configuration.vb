@@ -27,7 +27,7 @@ Namespace Ecommerce.Sitemap
         <System.ComponentModel.DisplayName("Verze e-shopu"),
          System.ComponentModel.Category("Ostatní"),
          System.ComponentModel.Description("")>
-        Public Property EshopVersion As Ixleza.ERP.Ecommerce.Sitemap.Version = Ixleza.ERP.Ecommerce.Sitemap.Version._NA
+        Public Property EshopVersion As Ixleza.ERP.Ecommerce.Version = Ixleza.ERP.Ecommerce.Version._NA
 
         <System.ComponentModel.DisplayName("Počet produktů na soubor"),
          System.ComponentModel.Category("Ostatní"),

@@ -1,4 +1,5 @@
 Imports Ixleza.ElvaLia
+Imports Ixleza.ElvaLia.Logistics
 Imports Ixleza.ElvaLia.Partners
 Imports Ixleza.ElvaLia.SQLClient
 Imports Ixleza.ERP.Errors
@@ -82,8 +83,8 @@ Public Class SpecialPoint
   UPDATE      DOPRAVA_RoutePlan_SpecialPoint 
   SET         ID_TransportGroup = " & TransportServiceID & ",
               ID_Kontakt = " & PartnerBranchID & ",
-              ValidFrom = " & Utils.DateTime.ToSQLDate(ValidFrom, True) & ",
-              ValidTo = " & Utils.DateTime.ToSQLDate(ValidTo, False) & ",
+              ValidFrom = " & SQLClient.Utils.DateTime.ToSQLDate(ValidFrom, True) & ",
+              ValidTo = " & SQLClient.Utils.DateTime.ToSQLDate(ValidTo, False) & ",
               TaskDesc = " & SQL.AddParameter("@TaskDesc", SqlDbType.NVarChar, TaskDesc) & ", 
               Deleted = " & IIf(Deleted, 1, 0) & " 
   WHERE       ID = " & ID

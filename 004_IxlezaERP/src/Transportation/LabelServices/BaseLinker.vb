@@ -10,7 +10,9 @@ Imports Ixleza.ERP.Partners
 Imports Ixleza.ERP.Validators
 Imports Ixleza.ElvaLia
 Imports Ixleza.ElvaLia.Culture
+Imports DateTime = System.DateTime
 Imports Ixleza.ElvaLia.SQLClient
+Imports SQLCommand = Ixleza.ElvaLia.SQLClient.SQLCommand
 Imports Ixleza.ElvaLia.Utils.IO
 Imports System.Globalization
 Imports System.IO
@@ -1300,7 +1302,7 @@ Public Class BaseLinker
         Try
             Using Cmd As New SQLCommand
                 Cmd.AddParameter("@ProduktGroupID", SqlDbType.Int, GroupID)
-                Cmd.AddParameter("@IDSklad", SqlDbType.Int, Warehouse.IDHlavniSkladStrediska(CentreID))
+                Cmd.AddParameter("@IDSklad", SqlDbType.Int, Company.Warehouse.IDHlavniSkladStrediska(CentreID))
 
                 ' Picks one child item of the group. Items with more FIFO stock on cards in
                 ' warehouse @IDSklad come first, then more FIFO stock on any card, lower
