@@ -34,6 +34,7 @@ Namespace Culture.ExRates
         <Description("Interní doklad")> InternalDocument = 700
         <Description("Ostatní doklady")> OtherDocuments = 800
         <Description("Provize")> Commissions = 900
+        Business = SellPriceCalculation
 
         ' Names the documents use for the purposes above.
         Invoices = SellInvoice

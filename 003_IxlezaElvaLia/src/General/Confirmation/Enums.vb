@@ -12,6 +12,8 @@ Namespace General.Confirmation
         TransportOrderTarget = LogisticTarget
         TransportRouteItem = LogisticDocument
         DocumentItem_CustomInfo = LogisticDocumentItem
+        DriveOrder = LogisticDriveOrder
+        DeliveryNote = LogisticDocument
     End Enum
 
     ''' <summary>
@@ -35,6 +37,8 @@ Namespace General.Confirmation
         <Description("Přesunuto k dalšímu rozvozu")> PostponedForNextDelivery = 9
         <Description("Předáno kompletně")> HandedComplete = 10
         <Description("Nepředáno kompletně")> HandedIncomplete = 11
+        NoConfirmation = Ready
+        Ordered = Active
     End Enum
 
     ''' <summary>
