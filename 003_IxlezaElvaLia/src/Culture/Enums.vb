@@ -108,11 +108,13 @@ Namespace Culture
 
         ''' <summary>
         ''' The key of a text that stands for every language (the SEO templates, the fallback of a
-        ''' localized text). Undefined and hidden are other names of the same value.
+        ''' localized text). It is -1, the key the localized-text readers fall back to (Seo.Modul
+        ''' reads it as CType(-1, Languages)). Undefined, hidden and End are other names of it.
         ''' </summary>
-        NeutralAndAgnostic = -2
+        NeutralAndAgnostic = _NA
         Undefined = NeutralAndAgnostic
         hidden = NeutralAndAgnostic
+        [End] = NeutralAndAgnostic
 
     End Enum
 
