@@ -83,8 +83,8 @@ Public Class BasketContentItem
         catalogItem.Stocks.MainStock.Amount = Me.Amount
         catalogItem.SystemItem.Name = Me.Name
         catalogItem.SystemItem.Manufacturer = Me.Manufacturer
-        ' GroupCode on the copy gets the numeric GroupID as text, not this item's GroupCode.
-        catalogItem.GroupCode = Me.GroupID.ToString()
+        ' The copy carries this item's GroupID, which the tag-manager data reports as productID.
+        catalogItem.GroupID = Me.GroupID
         catalogItem.Position = Me.PositionBeforeAdded
         ' Replaces the empty Price assigned above, so the event reports this item's price.
         catalogItem.Price = Me.Price
@@ -129,7 +129,7 @@ Public Class BasketContentItem
         catalogItem.Stocks.MainStock.Amount = Me.Amount
         catalogItem.SystemItem.Name = Me.Name
         catalogItem.SystemItem.Manufacturer = Me.Manufacturer
-        catalogItem.GroupCode = Me.GroupID.ToString()
+        catalogItem.GroupID = Me.GroupID
         catalogItem.Position = Me.PositionBeforeAdded
         catalogItem.Price = Me.Price
         catalogItem.SEO = New SeoObject()
