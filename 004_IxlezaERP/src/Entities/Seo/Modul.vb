@@ -1097,6 +1097,8 @@ Public Class Modul
         Dim postStream As IO.Stream = webRequest.GetRequestStream()
         postStream.Write(byteData, 0, byteData.Length)
         postStream.Close()
+        ' The answer is read and closed, so the connection is freed for the next conversion.
+        webRequest.GetResponse().Close()
     End Sub
     Public Function GetFacebookPixelCode(facebookID As String, track As String) As String
         Dim returnValue As New System.Text.StringBuilder
