@@ -1,5 +1,5 @@
 Imports System.ComponentModel
-Imports Ixleza.ERP.Entities.Catalog
+Imports Ixleza.ERP.Entities.WS.Catalog
 
 Namespace Config.Global.Internet
     ''' <summary>
