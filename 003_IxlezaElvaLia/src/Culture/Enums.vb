@@ -248,6 +248,9 @@ Namespace Culture
         <Description("Španělsko")> Spain = 27
         <Description("Švédsko")> Sweden = 28
         <Description("Velká Británie")> UnitedKingdom = 29
+        ' Models the documents use beside the countries above.
+        <Description("Slovensko / Česká Republika")> SvkCzk = 30
+        <Description("U")> U = 31
     End Enum
     ''' <summary>
     ''' Values are explicit and not contiguous; 0 has no member, so the default is neither _notset
@@ -256,6 +259,7 @@ Namespace Culture
     Public Enum Currencies
         _notset = -1
         _unknown = 143
+        NONE = _notset
 
         <ACurrency("# ### ##0.00", "Kč")> CZK = 144
         <ACurrency("# ### ##0.00", "")> EUR = 15907

@@ -550,6 +550,9 @@ Namespace Payments
         ''' Another name of NotSetCashOnly: a customer with no payment type set pays in cash.
         ''' </summary>
         Cash = NotSetCashOnly
+        ' Payment kinds (DOKLADY_Uhrady.ID_Uhrada_Typ) linked to a cash document in DOKLADY_PrijmoveDoklady.
+        PokladniDoklad = 3
+        PrijataZalohovaFaktura = 4
     End Enum
 
 End Namespace
@@ -573,6 +576,8 @@ Namespace Warehouse.Inventory
         <Description("Zkontrolováno")> Checked = &H2
         <Description("K dořešení")> ToSolve = 3
         <Description("Ověřené")> Verified = &H4
+        ' Name the physical protocol uses for a finished (checked) order.
+        Finished = Checked
     End Enum
 
     ''' <summary>
