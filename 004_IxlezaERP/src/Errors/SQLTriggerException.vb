@@ -60,8 +60,9 @@ Namespace Errors
             ElseIf err.Contains("##TRD_001##") Then
                 Return Translator.TranslateObject("Nelze odstranit položku (DOKLADY_Polozky) protože je již aplikován výdej dle FIFO.")
             Else
-                ' The fallback skips Translator, so it stays in English whatever the culture.
-                Return "Other DB LEVEL error."
+                ' Accounting-period triggers (##ACCTR_...##) have their own texts; any other
+                ' message ends in the English fallback there.
+                Return SQLACCErrToText(err)
             End If
         End Function
 

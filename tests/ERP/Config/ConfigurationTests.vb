@@ -1,0 +1,24 @@
+Imports Ixleza.ElvaLia.Culture
+Imports Ixleza.ERP.Config
+Imports Ixleza.ERP.Config.[Global].Internet
+
+Public Class ConfigurationTests
+
+    <Fact>
+    Public Sub BranchReadsTheGlobalValueUntilItHasItsOwn()
+        Dim WasLoaded As Boolean = ConfigurationRepository.Loaded
+        ConfigurationRepository.Loaded = True
+        Try
+            Configuration(Of ACIEmbedded).O.Title = New SortedList(Of Languages, String) From {{Languages.cs, "Katalog"}, {Languages.NeutralAndAgnostic, "Catalog"}}
+            Assert.Equal("Katalog", Configuration(Of ACIEmbedded).O(7).Title(Languages.cs))
+
+            Configuration(Of ACIEmbedded).O(7).Title = New SortedList(Of Languages, String) From {{Languages.cs, "Pobočka"}}
+            Assert.Equal("Pobočka", Configuration(Of ACIEmbedded).O(7).Title(Languages.cs))
+            Assert.Equal("Catalog", Configuration(Of ACIEmbedded).O.Title(Languages.NeutralAndAgnostic))
+        Finally
+            ConfigurationRepository.ResetToDefault(False)
+            ConfigurationRepository.Loaded = WasLoaded
+        End Try
+    End Sub
+
+End Class
