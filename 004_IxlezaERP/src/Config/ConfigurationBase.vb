@@ -30,12 +30,12 @@ Namespace Config
 
 #Region "Methods"
         Protected Sub SetReadOnlyProperty(ByVal propertyName As String, ByVal [readOnly] As Boolean)
-            ' Flips the private isReadOnly field of the ReadOnlyAttribute that TypeDescriptor
-            ' holds for this type. TypeDescriptor keeps that metadata per type, so the change
+            ' Flips the private isReadOnly field (<IsReadOnly>k__BackingField on Mono) of the
+            ' ReadOnlyAttribute that TypeDescriptor holds for this type. TypeDescriptor keeps that metadata per type, so the change
             ' shows on every instance. An unknown propertyName makes the lookup Nothing and
             ' throws.
             Dim attr As ReadOnlyAttribute = TypeDescriptor.GetProperties(Me.GetType())(propertyName).Attributes(GetType(ReadOnlyAttribute))
-            Dim fldReadOnly As FieldInfo = attr.GetType().GetField("isReadOnly", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Dim fldReadOnly As FieldInfo = If(attr.GetType().GetField("isReadOnly", BindingFlags.NonPublic Or BindingFlags.Instance), attr.GetType().GetField("<IsReadOnly>k__BackingField", BindingFlags.NonPublic Or BindingFlags.Instance))
             fldReadOnly.SetValue(attr, [readOnly])
         End Sub
 
