@@ -17,7 +17,7 @@ Public Class TranslatorTests
             Assert.Equal("Zapisz", Translator.TranslateObject("TESTS", "btnOk", "Uložit"))
             Assert.Equal("Save", Translator.TranslateObject("TESTS", "btnCancel", "Save"))
             Assert.Equal("Uložit", Translator.LoadObject(New ObjectLocator("TESTS", "TESTS", "TESTS"), "btnOk", "Uložit", Languages.cs))
-            Assert.Equal("Polski", Translator.EnumItem(Languages.pl, Languages.cs))
+            Assert.Equal("Otevřít", Ixleza.ERP.Texts.cmd_Open.Translate(Languages.cs))
         Finally
             Translator.ActiveLanguage = Translator.BasicLanguage
             Thread.CurrentThread.CurrentCulture = ThreadCulture
