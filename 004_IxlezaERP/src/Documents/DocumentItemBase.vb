@@ -13,6 +13,7 @@ Imports Microsoft.Data.SqlClient
 Imports System.Threading
 Imports Ixleza.ERP.Entities
 Imports SQLCommand = Ixleza.ElvaLia.SQLClient.SQLCommand
+Imports Currency = Ixleza.ERP.Culture.Currency
 
 Namespace Documents
 ''' <summary>

@@ -110,9 +110,9 @@ Namespace Payments
                 Try
                     Using SQL As New NSCore.SQLClient.SQLCommand
                         SQL.CommandText = "UPDATE DOKLADY_Uhrady SET IsTemporary=" & IIf(value, 1, 0) & " WHERE ID=" & ID
-                        ' The write is checked against the AccessRights category. Errors are
-                        ' logged and swallowed, so a failed write is not reported to the caller.
-                        SQL.ExecuteNonQuery(Security.UserAccessCategory.AccessRights)
+                        ' Errors are logged and swallowed, so a failed write is not reported to
+                        ' the caller.
+                        SQL.ExecuteNonQuery()
                     End Using
                 Catch ex As Exception
                     Logger.LogEx(ex, Reflection.MethodBase.GetCurrentMethod())
