@@ -106,6 +106,14 @@ Namespace Culture
         <Description("Švédština")> sv
         <Description("Ukrajina")> ua
 
+        ''' <summary>
+        ''' The key of a text that stands for every language (the SEO templates, the fallback of a
+        ''' localized text). Undefined and hidden are other names of the same value.
+        ''' </summary>
+        NeutralAndAgnostic = -2
+        Undefined = NeutralAndAgnostic
+        hidden = NeutralAndAgnostic
+
     End Enum
 
     ''' <summary>
@@ -183,6 +191,14 @@ Namespace Culture
         Primary_Accessible_Neighbours
         All
         Empty
+
+        ''' <summary>
+        ''' CoreCountries (primary, accessible and neighbouring countries, the ones with a flag) plus
+        ''' CountriesWithoutFlag (the rest of the world) gives All; ISOCodes_ISO3166 is the whole list.
+        ''' </summary>
+        CoreCountries = Primary_Accessible_Neighbours
+        CountriesWithoutFlag = All - Primary_Accessible_Neighbours
+        ISOCodes_ISO3166 = All
     End Enum
 
     'specifies info related to countries
@@ -243,6 +259,7 @@ Namespace Culture
     Public Enum Currencies
         _notset = -1
         _unknown = 143
+        NONE = _notset
 
         <ACurrency("# ### ##0.00", "Kč")> CZK = 144
         <ACurrency("# ### ##0.00", "")> EUR = 15907
