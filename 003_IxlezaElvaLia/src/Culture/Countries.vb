@@ -64,7 +64,7 @@ Namespace Culture
         <Description("Lucembursko")><CountryInfo("LU", CountryGroups.EHS, Currencies.EUR, Languages.lb, "+352")> Luxembourg = 308
         <Description("Malta")><CountryInfo("MT", CountryGroups.EHS, Currencies.EUR, Languages.en, "+356")> Malta = 317
         <Description("Portugalsko")><CountryInfo("PT", CountryGroups.EHS, Currencies.EUR, Languages.pt, "+351")> Portugal = 353
-        <Description("Slovinsko")><CountryInfo("SL", CountryGroups.EHS, Currencies.EUR, Languages.sl, "+386")> Slovenia = 372
+        <Description("Slovinsko")><CountryInfo("SI", CountryGroups.EHS, Currencies.EUR, Languages.sl, "+386")> Slovenia = 372
         <Description("Španělsko")><CountryInfo("ES", CountryGroups.EHS, Currencies.EUR, Languages.es, "+34")> Spain = 388
         <Description("Švédsko")><CountryInfo("SE", CountryGroups.EHS, Currencies.SEK, Languages.sv, "+46")> Sweden = 389
         <Description("Velká Británie")><CountryInfo("GB", CountryGroups.Other, Currencies.GBP, Languages.en, "+44")> UnitedKingdom = 16108
@@ -95,9 +95,8 @@ Namespace Culture
         <Description("Arménie")><CountryInfo("AM", CountryGroups.Other, Currencies._notset, Languages._NA, "+374")> Arménie = 201
         <Description("Aruba")><CountryInfo("AW", CountryGroups.Other, Currencies._notset, Languages._NA, "+297")> Aruba = 202
         ''' <summary>
-        ''' Ascension and Svatá_Helena both carry the code "SH". Two-letter codes repeat elsewhere
-        ''' in this list as well, so the code is not a unique key, and a lookup from code to member
-        ''' can match more than one member.
+        ''' Ascension and Svatá_Helena both carry the code "SH", so the code is not a unique key,
+        ''' and a lookup from code to member can match more than one member.
         ''' </summary>
         <Description("Ascension")><CountryInfo("SH", CountryGroups.Other, Currencies._notset, Languages._NA, "+247")> Ascension = 203
         <Description("Austrálie")><CountryInfo("AU", CountryGroups.Other, Currencies._notset, Languages._NA, "+61")> Austrálie = 204
@@ -149,7 +148,7 @@ Namespace Culture
         <Description("Gibraltar")><CountryInfo("GI", CountryGroups.Other, Currencies._notset, Languages._NA, "+350")> Gibraltar = 251
         <Description("Grenada")><CountryInfo("GD", CountryGroups.Other, Currencies._notset, Languages._NA, "+1473")> Grenada = 252
         <Description("Grónsko")><CountryInfo("GL", CountryGroups.Other, Currencies._notset, Languages._NA, "+299")> Grónsko = 253
-        <Description("Gruzie")><CountryInfo("KG", CountryGroups.Other, Currencies._notset, Languages._NA, "+996")> Gruzie = 254
+        <Description("Gruzie")><CountryInfo("GE", CountryGroups.Other, Currencies._notset, Languages._NA, "+995")> Gruzie = 254
         <Description("Guadeloupe")><CountryInfo("GP", CountryGroups.Other, Currencies._notset, Languages._NA, "+590")> Guadeloupe = 255
         <Description("Guam")><CountryInfo("GU", CountryGroups.Other, Currencies._notset, Languages._NA, "+1671")> Guam = 256
         <Description("Guatemala")><CountryInfo("GT", CountryGroups.Other, Currencies._notset, Languages._NA, "+502")> Guatemala = 257
@@ -184,7 +183,7 @@ Namespace Culture
         ''' <summary>
         ''' Kazachstán shares "+7" with Russia, so a number starting +7 matches both members.
         ''' </summary>
-        <Description("Kazachstán")><CountryInfo("RU", CountryGroups.Other, Currencies._notset, Languages._NA, "+7")> Kazachstán = 286
+        <Description("Kazachstán")><CountryInfo("KZ", CountryGroups.Other, Currencies._notset, Languages._NA, "+7")> Kazachstán = 286
         <Description("Keňa")><CountryInfo("KE", CountryGroups.Other, Currencies._notset, Languages._NA, "+254")> Keňa = 287
         <Description("Kiribati")><CountryInfo("KI", CountryGroups.Other, Currencies._notset, Languages._NA, "+686")> Kiribati = 288
         <Description("Kolumbie")><CountryInfo("CO", CountryGroups.Other, Currencies._notset, Languages._NA, "+57")> Kolumbie = 289
@@ -282,7 +281,7 @@ Namespace Culture
         <Description("Tunisko")><CountryInfo("TN", CountryGroups.Other, Currencies._notset, Languages._NA, "+26")> Tunisko = 399
         <Description("Turecko")><CountryInfo("TR", CountryGroups.Other, Currencies._notset, Languages._NA, "+90")> Turecko = 400
         <Description("Turkmenistán")><CountryInfo("TM", CountryGroups.Other, Currencies._notset, Languages._NA, "+993")> Turkmenistán = 401
-        <Description("Turky")><CountryInfo("TR", CountryGroups.Other, Currencies._notset, Languages._NA, "+1649")> Turky = 402
+        <Description("Turky")><CountryInfo("TC", CountryGroups.Other, Currencies._notset, Languages._NA, "+1649")> Turky = 402
         <Description("Tuvalu")><CountryInfo("TV", CountryGroups.Other, Currencies._notset, Languages._NA, "+688")> Tuvalu = 403
         <Description("Uganda")><CountryInfo("UG", CountryGroups.Other, Currencies._notset, Languages._NA, "+256")> Uganda = 404
         <Description("Uruguay")><CountryInfo("UY", CountryGroups.Other, Currencies._notset, Languages._NA, "+598")> Uruguay = 406

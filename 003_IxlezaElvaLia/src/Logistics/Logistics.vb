@@ -103,12 +103,10 @@ Namespace Logistics
                 Else
                     'inak hlpbod je najskor
                     target.SortID = 1
-                    ' Placing the new target first renumbers every existing target 2, 3, ... in
-                    ' list order, which is insertion order, not by their previous SortID.
-                    Dim i As Integer = 2
+                    ' Placing the new target first moves every existing target one place down,
+                    ' so the order their SortIDs already held is kept.
                     For Each tg As Target In _colTarget
-                        tg.SortID = i
-                        i += 1
+                        tg.SortID += 1
                     Next
                 End If
                 _colTarget.Add(target)

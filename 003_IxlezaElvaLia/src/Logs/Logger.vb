@@ -23,7 +23,8 @@ Public Class Logger
 
             ' Appends to one file per day; this name uses ddMMyyyy, while the exception log uses
             ' yyyyMMdd.
-            Using writer As New StreamWriter(Ixleza.ElvaLia.Application.Directory & "\" & Assembly.GetEntryAssembly().GetName.Name & ".Log_" & Date.Now.Date.ToString("ddMMyyyy") & ".txt", True)
+            ' A host without an entry assembly, such as a web server, logs under its process name.
+            Using writer As New StreamWriter(Ixleza.ElvaLia.Application.Directory & "\" & If(Assembly.GetEntryAssembly()?.GetName.Name, Ixleza.ElvaLia.Application.Name) & ".Log_" & Date.Now.Date.ToString("ddMMyyyy") & ".txt", True)
 
                 writer.WriteLine(Date.Now.ToString("dd.MM.yy HH:mm:ss") & " " & Text)
 
@@ -49,7 +50,7 @@ Public Class Logger
     Private Shared Sub LogException(text As String, exc As Exception, Attempt As Integer)
         Dim record As String = ""
         Try
-            Using writer As New StreamWriter(Ixleza.ElvaLia.Application.Directory & "\" & Assembly.GetEntryAssembly().GetName.Name & ".ExLog_" & Date.Now.Date.ToString("yyyyMMdd") & ".txt", True)
+            Using writer As New StreamWriter(Ixleza.ElvaLia.Application.Directory & "\" & If(Assembly.GetEntryAssembly()?.GetName.Name, Ixleza.ElvaLia.Application.Name) & ".ExLog_" & Date.Now.Date.ToString("yyyyMMdd") & ".txt", True)
                 ' Missing TargetSite or StackTrace is written as an empty string.
                 record = $"{Date.Now.ToString("dd.MM.yy HH:mm:ss")}: {text}{vbCrLf}Request.path: (not available within Ixleza.Core){vbCrLf}Exception: {exc.Message}{vbCrLf}Source: {exc.Source}{vbCrLf}TargetSite: {(If(exc.TargetSite, "")).ToString}{vbCrLf}StackTrace:{(If(exc.StackTrace, "")).ToString}{vbCrLf}"
                 writer.WriteLine(record)

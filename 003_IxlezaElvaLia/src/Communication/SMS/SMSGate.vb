@@ -17,6 +17,11 @@ Namespace Communication.SMS
         Private iInitialized As Boolean = False
         Private DefaultPrefix As String = ""
 
+        ''' <summary>
+        ''' The gateway's address; a setting, so a run can point it at another server.
+        ''' </summary>
+        Public Shared Property GatewayAddress As String = "https://portal.bulkgate.com/api/1.0/advanced/transactional"
+
         Protected Sub New(ByVal AppToken As String, ByVal AppID As Integer, ByVal SenderName As String, ByVal DefaultPrefix As String)
             Me.iAppToken = AppToken
             Me.iAppID = AppID
@@ -102,7 +107,7 @@ Namespace Communication.SMS
                                             ""unicode"": true,
                                             ""flash"": false
                                          }"
-                    Dim responsetext = webtransmitter.UploadString("https://portal.bulkgate.com/api/1.0/advanced/transactional", DataString)
+                    Dim responsetext = webtransmitter.UploadString(GatewayAddress, DataString)
                     ' The JSON reply is converted to XML so the status can be read at data/status.
                     ' If that node is missing an exception is thrown, which ends as SysErr.
                     Dim doc = JsonConvert.DeserializeXmlNode(responsetext)

@@ -343,7 +343,7 @@ Namespace Transportation.LabelServices
                                         ""user_login"": " & Newtonsoft.Json.JsonConvert.ToString(iLoginMarketPlace) & ",
                                         ""currency"": " & Newtonsoft.Json.JsonConvert.ToString(iCurrencyCode) & ",
                                         ""payment_method"": """",
-                                        ""payment_method_cod"": """ & If(iDelivery_Price > 0D, "1", "0") & """,
+                                        ""payment_method_cod"": """ & If(iPaymentCOD, "1", "0") & """,
                                         ""paid"": """ & If(iPaid, "1", "0") & """,
                                         ""delivery_method"": """",
                                         ""delivery_price"": """ & If(iDelivery_Price > 0D, iDelivery_Price.ToString.Replace(",", "."), "") & """,
