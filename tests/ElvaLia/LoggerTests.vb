@@ -1,0 +1,24 @@
+Imports Ixleza.ElvaLia.Logs
+
+Public Class LoggerTests
+
+    Private Shared Function LogText(Pattern As String, Marker As String) As String
+        Return Directory.GetFiles(Ixleza.ElvaLia.Application.Directory, Pattern).Select(Function(F) File.ReadAllText(F)).Single(Function(T) T.Contains(Marker))
+    End Function
+
+    <Fact>
+    Public Sub WritesLinesAndExceptionsIntoTheApplicationFolder()
+        Dim Marker = Guid.NewGuid().ToString()
+        Logger.WriteLog("printing started " & Marker)
+        Logger.WriteLine()
+        Logger.LogException("print failed " & Marker, New InvalidOperationException("no printer", New IOException("offline")))
+
+        Dim Lines = LogText("*.Log_" & Date.Now.ToString("ddMMyyyy") & ".txt", Marker).Split({Environment.NewLine}, StringSplitOptions.None).SkipWhile(Function(L) Not L.Contains(Marker)).ToList()
+        Assert.EndsWith(" printing started " & Marker, Lines(0))
+        Assert.EndsWith(" " & New String("-"c, 60), Lines(1))
+        Dim ExLog = LogText("*.ExLog_" & Date.Now.ToString("yyyyMMdd") & ".txt", Marker)
+        Assert.Contains("Exception: no printer", ExLog)
+        Assert.Contains("InnerException: offline", ExLog)
+    End Sub
+
+End Class
