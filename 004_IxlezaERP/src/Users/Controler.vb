@@ -2,9 +2,9 @@ Imports Ixleza.ElvaLia.SQLClient
 Imports Ixleza.ElvaLia.Culture
 Imports Ixleza.ERP.Culture.Translation
 
-Namespace Users
+Namespace Users.Access
 
-    Public Class Controler : Inherits UIBase(Of IControler)
+    Public Class Controler : Inherits UIBase(Of Access.IControler)
 
         Public Enum enums_TypOpravneniUzivatele
             OpravneniSkupiny = 1

@@ -10,7 +10,9 @@ Imports Ixleza.ERP.Partners
 Imports Ixleza.ERP.Validators
 Imports Ixleza.ElvaLia
 Imports Ixleza.ElvaLia.Culture
+Imports DateTime = System.DateTime
 Imports Ixleza.ElvaLia.SQLClient
+Imports SQLCommand = Ixleza.ElvaLia.SQLClient.SQLCommand
 Imports Ixleza.ElvaLia.Utils.IO
 Imports System.Globalization
 Imports System.IO
@@ -850,7 +852,7 @@ Public Class BaseLinker
                     ' Each language has its own path segment, and an unlisted language uses
                     ' "feed-link". Versions other than 8 and 9 give "".
                     Select Case Language
-                        Case Languages.cz
+                        Case Languages.cs
                             url = EshopURL & "/" & Language.ToString & "/katalog/detail-zbozi/" & TextToUrlFormat(ProductName, CharacterMap) & "/" & TextToUrlFormat(ProductBrandName, CharacterMap) & "/" & TextToUrlFormat(ProductCode, CharacterMap) & "/" & ProductID
 
                         Case Languages.en
@@ -1300,7 +1302,7 @@ Public Class BaseLinker
         Try
             Using Cmd As New SQLCommand
                 Cmd.AddParameter("@ProduktGroupID", SqlDbType.Int, GroupID)
-                Cmd.AddParameter("@IDSklad", SqlDbType.Int, Warehouse.IDHlavniSkladStrediska(CentreID))
+                Cmd.AddParameter("@IDSklad", SqlDbType.Int, Company.Warehouse.IDHlavniSkladStrediska(CentreID))
 
                 ' Picks one child item of the group. Items with more FIFO stock on cards in
                 ' warehouse @IDSklad come first, then more FIFO stock on any card, lower
