@@ -10,6 +10,8 @@ Public MustInherit Class CountryList : Inherits List(Of CountryInfo)
     Private Class CountryListInternal : Inherits SortedList(Of Countries, CountryInfo)
         Public Sub New()
             For Each CrKey As Countries In GetType(Countries).GetEnumValues()
+                ' An alias member (NotDefined = _notset) gives its value a second time.
+                If ContainsKey(CrKey) Then Continue For
                 Dim CrInfo As New CountryInfo(CrKey)
                 Add(CrKey, CrInfo)
             Next
