@@ -8,6 +8,8 @@ Imports Ixleza.ERP.Partners
 Imports Ixleza.ElvaLia.Culture.ExRates
 Imports Ixleza.ElvaLia.SQLClient
 Imports SQLCommand = Ixleza.ElvaLia.SQLClient.SQLCommand
+Imports Currency = Ixleza.ERP.Culture.Currency
+Imports ExchangeRate = Ixleza.ERP.Culture.ExRates.ExchangeRate
 
 Namespace Marketing.Promotions
 
