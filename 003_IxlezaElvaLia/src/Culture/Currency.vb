@@ -18,5 +18,16 @@ Namespace Culture
             End Get
         End Property
 
+        ''' <summary>
+        ''' The currency whose three-letter code is ISO, in any letter case ("czk" gives CZK). An
+        ''' unknown code gives _unknown.
+        ''' </summary>
+        Public Shared Function GetCurrencyByISO(ByVal ISO As String) As CurrencyInfo
+            For Each C As Currencies In [Enum].GetValues(GetType(Currencies))
+                If C > 0 AndAlso String.Equals(C.ToString, If(ISO, "").Trim, StringComparison.OrdinalIgnoreCase) Then Return Info(C)
+            Next
+            Return Info(Currencies._unknown)
+        End Function
+
     End Class
 End Namespace

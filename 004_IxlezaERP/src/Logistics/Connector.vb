@@ -1304,7 +1304,7 @@ Public Class Connector
       If General.Confirmation.Confirmation.ExistsConfirmation(DriveOrderID, NSCore.General.Confirmation.ConfirmationType.DriveOrder) Then
 
         'Načtení potvrzení dodacího listu
-        Dim methodResp As NSCore.General.Confirmation.MethodResponse(Of General.Confirmation.Confirmation) =
+        Dim methodResp As MethodResponse(Of General.Confirmation.Confirmation) =
           General.Confirmation.Confirmation.GetConfirmationByID(General.Confirmation.Confirmation.GetConfirmationIDByConnectedID(DriveOrderID, NSCore.General.Confirmation.ConfirmationType.DriveOrder))
 
         'Pokud byl dodací list nalezen
@@ -1330,7 +1330,7 @@ Public Class Connector
         If executed Then
           ' The new confirmation is added, not written over the old one; ResponseValue is whatever
           ' AddConfirmation returns.
-          Dim mResp As NSCore.General.Confirmation.MethodResponse(Of Integer) = General.Confirmation.Confirmation.AddConfirmation(New General.Confirmation.Confirmation(NSCore.General.Confirmation.ConfirmationType.DriveOrder, Status, [DateTime], UserID), DriveOrderID)
+          Dim mResp As MethodResponse(Of Integer) = General.Confirmation.Confirmation.AddConfirmation(New General.Confirmation.Confirmation(NSCore.General.Confirmation.ConfirmationType.DriveOrder, Status, [DateTime], UserID), DriveOrderID)
 
           If mResp.ResponseStatus.ResponseStatusType = NSCore.General.Confirmation.MethodResponseStatus.OK Then
             'Přidání a čtení
@@ -1462,7 +1462,7 @@ Public Class Connector
         mr.ResponseStatus = New ResponseStatus(MethodResponseStatus.DocumentIsNotFree)
       Else
 
-        Dim methodResp As NSCore.General.Confirmation.MethodResponse(Of Integer) = General.Confirmation.Confirmation.AddConfirmation(New General.Confirmation.Confirmation(NSCore.General.Confirmation.ConfirmationType.DeliveryNote,
+        Dim methodResp As MethodResponse(Of Integer) = General.Confirmation.Confirmation.AddConfirmation(New General.Confirmation.Confirmation(NSCore.General.Confirmation.ConfirmationType.DeliveryNote,
                                                                                                                                                    Status,
                                                                                                                                                    [DateTime],
                                                                                                                                                    Note,

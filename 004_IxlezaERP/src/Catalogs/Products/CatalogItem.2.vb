@@ -154,7 +154,7 @@ Public MustInherit Class CatalogItemBase
 			CMD.ExecuteNonQuery()
 		End Using
 	End Sub
-	Public Shared Function ChainedItemsAdd(ByVal IDProdukt As Integer, ByVal IDVazanyProdukt As Integer, ByVal Typ As BaseDocument.ChainedItemType, ByVal Cena As Double, ByVal Mnozstvi As Double, ByVal IDStatPrijemce As Integer) As Integer
+	Public Shared Function ChainedItemsAdd(ByVal IDProdukt As Integer, ByVal IDVazanyProdukt As Integer, ByVal Typ As ChainedItemType, ByVal Cena As Double, ByVal Mnozstvi As Double, ByVal IDStatPrijemce As Integer) As Integer
 		Try
 			Dim NewID As Integer = Database.Table.AddRow("SKLAD_Produkty_VazaneProdukty")
 			' A country of 0 is stored as -1, so the row matches the "no country" filter in
