@@ -27,14 +27,14 @@ Public Class GlobalSettingClass
     Private iGlobal_ViewMechanicItemDetails As Boolean = False
     Private iGlobal_ViewOrders As Boolean = False
     Private iGlobal_ViewSellInfo As Boolean = False
-    Private iGLOBAL_AdresaSidla As RALMETECPartners.Adresa
-    Private iGLOBAL_AdresaProvozovny As RALMETECPartners.Adresa
+    Private iGLOBAL_AdresaSidla As Adresa
+    Private iGLOBAL_AdresaProvozovny As Adresa
     ''' <summary>
     ''' Serialized, unlike the later flags, so the True default survives in a restored copy. It
     ''' is read through getUseDeliveryTimes.
     ''' </summary>
     Private UseDeliveryTimes As Boolean = True
-    Private iAdresaSidla As New RALMETECPartners.Adresa
+    Private iAdresaSidla As New Adresa
     Private iStockView As New StockViewSetting(False)
 
     Public Property StockControlType As Ecommerce.StockControlTypes = 1
@@ -67,7 +67,7 @@ Public Class GlobalSettingClass
     Private iLoginPageShowRegistrationButton As Boolean = True
     Private iLoginPageShowLostPwdButton As Boolean = False
     Private iLoginPageShowFreeLoginButton As Boolean = False
-    Private iPageAfterLogin As Enums.WebKatalogShowAfterLogin = Enums.WebKatalogShowAfterLogin.WelcomePage
+    Private iPageAfterLogin As WebKatalogShowAfterLogin = WebKatalogShowAfterLogin.WelcomePage
     Private iDenniSleva As RALMETECSetting.DenniSleva = New RALMETECSetting.DenniSleva
 
     Private iSearchRequestLimited As Boolean = False
@@ -1574,11 +1574,11 @@ Public Class GlobalSettingClass
         End Set
     End Property
 
-    Public Property PageAfterLogin() As Enums.WebKatalogShowAfterLogin
+    Public Property PageAfterLogin() As WebKatalogShowAfterLogin
         Get
             Return iPageAfterLogin
         End Get
-        Set(ByVal Value As Enums.WebKatalogShowAfterLogin)
+        Set(ByVal Value As WebKatalogShowAfterLogin)
             iPageAfterLogin = Value
         End Set
     End Property
@@ -1645,11 +1645,11 @@ Public Class GlobalSettingClass
 #End Region
 
 #Region "Adresa a organizace"
-    Public Property AdresaSidla() As RALMETECPartners.Adresa
+    Public Property AdresaSidla() As Adresa
         Get
             Return iAdresaSidla
         End Get
-        Set(ByVal Value As RALMETECPartners.Adresa)
+        Set(ByVal Value As Adresa)
             iAdresaSidla = Value
         End Set
     End Property

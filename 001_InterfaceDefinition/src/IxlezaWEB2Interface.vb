@@ -228,11 +228,11 @@ Public Interface IxlezaWEB2Interface
 
     Sub SaveUserSetting(Setting As UserSettingClass)
 
-    Sub AddEvent(SendEvent As Enums.Events)
+    Sub AddEvent(SendEvent As Events)
 
-    Function CheckEvent(CheckedEvent As Enums.Events) As Boolean
+    Function CheckEvent(CheckedEvent As Events) As Boolean
 
-    Sub ClearEvent(SelectedEvent As Enums.Events)
+    Sub ClearEvent(SelectedEvent As Events)
 
     #Region "TecDoc"
 
@@ -712,7 +712,7 @@ Public Interface IxlezaWEB2Interface
     ''' <param name="IDPartner"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Function GetOrderTypes(IDPartner As Integer, IDProvozovna As Integer, transportId As Integer) As List(Of Enums.DruhObjednavky)
+    Function GetOrderTypes(IDPartner As Integer, IDProvozovna As Integer, transportId As Integer) As List(Of DruhObjednavky)
 
     Function GetPartnerLogos(relPath As String, absPath As String) As List(Of String)
 
@@ -810,28 +810,28 @@ Public Interface IxlezaWEB2Interface
     ''' </summary>
     ''' <returns>ORDERID</returns>
     ''' <remarks></remarks>
-    Function InsertOrder2(ByVal CustomerID As Int32, ByVal CustomerIDBranch As Int32, ByVal CustomerMessage As String, ByVal OrderType As Enums.DruhObjednavky, ByVal ItemsToOrder As WSExchange.WSExchangeOrders.OrderRequest, SearchSimilar As Boolean, SearchRemoveSpace As Boolean, language As Ixleza.ElvaLia.Culture.Languages, globalSetting As GlobalSettingClass) As WSExchange.WSExchangeOrders.OrderRequest.OrderRequestResponse
+    Function InsertOrder2(ByVal CustomerID As Int32, ByVal CustomerIDBranch As Int32, ByVal CustomerMessage As String, ByVal OrderType As DruhObjednavky, ByVal ItemsToOrder As WSExchange.WSExchangeOrders.OrderRequest, SearchSimilar As Boolean, SearchRemoveSpace As Boolean, language As Ixleza.ElvaLia.Culture.Languages, globalSetting As GlobalSettingClass) As WSExchange.WSExchangeOrders.OrderRequest.OrderRequestResponse
 
     ''' <summary>
     ''' Vložení objednávky 2 Ixleza Web
     ''' </summary>
     ''' <returns>ORDERID</returns>
     ''' <remarks></remarks>
-    Function InsertOrder3(ByVal CustomerID As Int32, ByVal CustomerIDBranch As Int32, ByVal CustomerMessage As String, ByVal OrderType As Enums.DruhObjednavky, ByVal ItemsToOrder As WSExchange.WSExchangeOrders.OrderRequest, SearchSimilar As Boolean, SearchRemoveSpace As Boolean) As WSExchange.WSExchangeOrders.OrderRequest.OrderRequestResponse3
+    Function InsertOrder3(ByVal CustomerID As Int32, ByVal CustomerIDBranch As Int32, ByVal CustomerMessage As String, ByVal OrderType As DruhObjednavky, ByVal ItemsToOrder As WSExchange.WSExchangeOrders.OrderRequest, SearchSimilar As Boolean, SearchRemoveSpace As Boolean) As WSExchange.WSExchangeOrders.OrderRequest.OrderRequestResponse3
 
     ''' <summary>
     ''' Vložení objednávky 
     ''' </summary>
     ''' <returns>ORDERID</returns>
     ''' <remarks></remarks>
-    Function InsertOrder4(ByVal CustomerID As Int32, ByVal CustomerIDBranch As Int32, ByVal CustomerMessage As String, ByVal OrderType As Enums.DruhObjednavky, ByVal ItemsToOrder As WSExchange.WSExchangeOrders.OrderRequest, SearchSimilar As Boolean, SearchRemoveSpace As Boolean, ByVal IDTransport As Integer, ByVal globalSetting As GlobalSettingClass) As WSExchange.WSExchangeOrders.OrderRequest.OrderRequestResponse3
+    Function InsertOrder4(ByVal CustomerID As Int32, ByVal CustomerIDBranch As Int32, ByVal CustomerMessage As String, ByVal OrderType As DruhObjednavky, ByVal ItemsToOrder As WSExchange.WSExchangeOrders.OrderRequest, SearchSimilar As Boolean, SearchRemoveSpace As Boolean, ByVal IDTransport As Integer, ByVal globalSetting As GlobalSettingClass) As WSExchange.WSExchangeOrders.OrderRequest.OrderRequestResponse3
 
     ''' <summary>
     ''' Vložení objednávky 
     ''' </summary>
     ''' <returns>ORDERID</returns>
     ''' <remarks></remarks>
-    Function InsertOrder5(ByVal CustomerID As Int32, ByVal CustomerIDBranch As Int32, ByVal CustomerMessage As String, ByVal OrderType As Enums.DruhObjednavky, ByVal ItemsToOrder As WSExchange.WSExchangeOrders.OrderRequest, SearchSimilar As Boolean, SearchRemoveSpace As Boolean, ByVal IDTransport As Integer, ByVal Adresa_ODB_Nazev As String, ByVal Adresa_ODB_Ulice As String, ByVal Adresa_ODB_Mesto As String, ByVal Adresa_ODB_PSC As String, ByVal Adresa_ODB_Stat As String, ByVal Adresa_ODB_ICO As String, ByVal Adresa_ODB_DIC As String, ByVal Adresa_ODB_Tel As String, ByVal Adresa_PRJ_Nazev As String, ByVal Adresa_PRJ_Ulice As String, ByVal Adresa_PRJ_Mesto As String, ByVal Adresa_PRJ_PSC As String, ByVal Adresa_PRJ_Stat As String) As WSExchange.WSExchangeOrders.OrderRequest.OrderRequestResponse3
+    Function InsertOrder5(ByVal CustomerID As Int32, ByVal CustomerIDBranch As Int32, ByVal CustomerMessage As String, ByVal OrderType As DruhObjednavky, ByVal ItemsToOrder As WSExchange.WSExchangeOrders.OrderRequest, SearchSimilar As Boolean, SearchRemoveSpace As Boolean, ByVal IDTransport As Integer, ByVal Adresa_ODB_Nazev As String, ByVal Adresa_ODB_Ulice As String, ByVal Adresa_ODB_Mesto As String, ByVal Adresa_ODB_PSC As String, ByVal Adresa_ODB_Stat As String, ByVal Adresa_ODB_ICO As String, ByVal Adresa_ODB_DIC As String, ByVal Adresa_ODB_Tel As String, ByVal Adresa_PRJ_Nazev As String, ByVal Adresa_PRJ_Ulice As String, ByVal Adresa_PRJ_Mesto As String, ByVal Adresa_PRJ_PSC As String, ByVal Adresa_PRJ_Stat As String) As WSExchange.WSExchangeOrders.OrderRequest.OrderRequestResponse3
 
     Function OrderToDeliveryNote(ByVal IDOrder As Int32, ByVal IDSklad As Int32, ByVal IDStredisko As Int32) As DeliveryNote
 

@@ -209,7 +209,7 @@ Public Class UserSettingClass
     <NonSerialized()>
     Private _RememberLogin As Boolean = False
     <NonSerialized()>
-    Private _CountryInfo As RALMETECCurrency.CountryInfo
+    Private _CountryInfo As CountryInfo
     <NonSerialized()>
     Private _SelbenixProductSimpleBlock As Boolean = False
     <NonSerialized()>
@@ -528,10 +528,10 @@ Public Class UserSettingClass
     End Sub
 
 
-    Function getCountryInfo() As RALMETECCurrency.CountryInfo
+    Function getCountryInfo() As CountryInfo
         Return Me._CountryInfo
     End Function
-    Sub setCountryInfo(value As RALMETECCurrency.CountryInfo)
+    Sub setCountryInfo(value As CountryInfo)
         Me._CountryInfo = value
     End Sub
 

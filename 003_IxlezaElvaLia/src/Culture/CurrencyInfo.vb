@@ -2,6 +2,7 @@ Option Strict On
 Option Explicit On
 Option Infer Off
 Namespace Culture
+<Serializable>
 Public Class CurrencyInfo
     Public ReadOnly Property ID As Currencies = Currencies._notset
     Public ReadOnly Property Zkratka As String

@@ -35,6 +35,16 @@ Public Enum StockViewTypes
     <Description("Číslo do 100 Ks")> NumberTo100 = 100
     <Description("Číslo bez omezení")> ViewAll = 1000
 
+    ''' <summary>
+    ''' Names that the web-shop settings use for the values above: the user's own choice
+    ''' (DefaultIndividual, and Calculated on a new user) follows the global setting.
+    ''' </summary>
+    <Browsable(False)> DefaultIndividual = UseGlobalSetting
+    <Browsable(False)> Calculated = UseGlobalSetting
+    <Browsable(False)> DontShowStockBalance = SymbolImages
+    <Browsable(False)> Top5 = NumerTo5
+    <Browsable(False)> Top10 = NumberTo10
+    <Browsable(False)> ShowStockBalance = ViewAll
 End Enum
 
 ''' <summary>
@@ -51,6 +61,8 @@ Public Enum PriceViewTypes
     'FPP
     View_End_Customer = 15
     HidePrices = 3
+    'name used by the web-shop user settings
+    Client_Price = ViewCustomerPrice
 End Enum
 
 Public Enum ItemViewTypes
@@ -58,6 +70,7 @@ Public Enum ItemViewTypes
     DetailList = 2
     Tiles = 3
     Carousel = 4
+    TecDoc = 5
 
     ElectroProfi = 90
     ElectroHobby = 91

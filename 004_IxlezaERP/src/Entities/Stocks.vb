@@ -2,6 +2,7 @@ Namespace Entities
     ''' <summary>
     ''' List of warehouses. Items starts empty, not Nothing.
     ''' </summary>
+    <Serializable>
     Public Class Stocks
         Public Property Items As List(Of Entities.StockItem)
 
@@ -13,10 +14,19 @@ Namespace Entities
     ''' <summary>
     ''' Plain holder. ID and names are not validated.
     ''' </summary>
+    <Serializable>
     Public Class StockItem
         Public Property ID As Integer
         Public Property Name As String
         Public Property ShortName As String
+        ''' <summary>
+        ''' A distribution warehouse; the web shop totals these apart from the normal ones.
+        ''' </summary>
+        Public Property Distributive As Boolean
+        ''' <summary>
+        ''' The web shop shows only a symbol for this warehouse, never its quantity.
+        ''' </summary>
+        Public Property IconsOnly As Boolean
 
         Public Sub New(ByVal id As Integer, ByVal name As String, ByVal shortName As String)
             Me.ID = id

@@ -3,6 +3,7 @@ Namespace Partners
 ''' Dim fields in a Structure are public. Strings start as Nothing rather than empty, AdrIDStat as 0
 ''' and PlatceDPH as False.
 ''' </summary>
+<Serializable>
 Public Structure Adresa
     Dim Nazev As String
 

@@ -904,6 +904,7 @@ Public Class EshopV8
         CatalogMechanika = 2
         CatalogElektro = 3
         CatalogKarosarina = 4
+        WelcomePage = 5
     End Enum
     Public Enum WebVisualStyles As Integer
         RedPlanet = 1

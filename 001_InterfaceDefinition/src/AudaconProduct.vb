@@ -1,0 +1,3 @@
+Public Enum AudaconProduct
+    _NA = -1
+End Enum

@@ -1,0 +1,4 @@
+Namespace ClassesWS
+    Public Class wsProductInfoRequest
+    End Class
+End Namespace

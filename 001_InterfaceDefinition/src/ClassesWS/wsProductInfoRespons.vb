@@ -1,0 +1,4 @@
+Namespace ClassesWS
+    Public Class wsProductInfoRespons
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace ClassesWS
+    Public Class wsResponsePromotionDetail
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace ClassesWS
+    Public Class wsResponsePromotionsList
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace Enums
+    Public Enum DetailMainSelectedTabID
+        Description = 1
+    End Enum
+End Namespace

@@ -1,0 +1,5 @@
+Namespace Enums
+    Public Enum EshopMode
+        Running = 1
+    End Enum
+End Namespace

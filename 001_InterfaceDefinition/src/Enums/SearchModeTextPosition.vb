@@ -1,0 +1,5 @@
+Namespace Enums
+    Public Enum SearchModeTextPosition
+        StartsWith = 1
+    End Enum
+End Namespace

@@ -1,0 +1,5 @@
+Namespace Enums
+    Public Enum ShipToAdress
+        _NA = -1
+    End Enum
+End Namespace

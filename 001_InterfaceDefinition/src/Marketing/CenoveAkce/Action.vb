@@ -1,0 +1,4 @@
+Namespace Marketing.CenoveAkce
+    Public Class Action
+    End Class
+End Namespace

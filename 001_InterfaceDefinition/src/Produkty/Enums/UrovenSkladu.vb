@@ -1,0 +1,5 @@
+Namespace Produkty.Enums
+    Public Enum UrovenSkladu
+        _NA = -1
+    End Enum
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class ActionProgress
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class Advert
+    End Class
+End Namespace

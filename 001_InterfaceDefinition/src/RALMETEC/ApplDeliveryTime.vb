@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class ApplDeliveryTime
+    End Class
+End Namespace

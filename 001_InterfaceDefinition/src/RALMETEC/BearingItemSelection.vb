@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class BearingItemSelection
+    End Class
+End Namespace

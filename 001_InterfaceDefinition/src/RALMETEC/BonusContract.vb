@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class BonusContract
+    End Class
+End Namespace

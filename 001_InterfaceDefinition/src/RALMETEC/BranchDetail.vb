@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class BranchDetail
+    End Class
+End Namespace

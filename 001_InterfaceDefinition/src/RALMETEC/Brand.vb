@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class Brand
+    End Class
+End Namespace

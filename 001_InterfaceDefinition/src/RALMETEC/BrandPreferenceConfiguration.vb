@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class BrandPreferenceConfiguration
+    End Class
+End Namespace

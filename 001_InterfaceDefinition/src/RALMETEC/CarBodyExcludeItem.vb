@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class CarBodyExcludeItem
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class CatalogItemDetailResult_FullList
+    End Class
+End Namespace

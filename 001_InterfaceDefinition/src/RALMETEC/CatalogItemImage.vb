@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class CatalogItemImage
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class CatalogItemImageList
+    End Class
+End Namespace

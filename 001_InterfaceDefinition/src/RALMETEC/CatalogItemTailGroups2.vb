@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class CatalogItemTailGroups2
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class CatalogItemTailGroupsResult
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class CatalogUniversalPartsFolderList
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class Ciselnik
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class ConnectionParams
+    End Class
+End Namespace

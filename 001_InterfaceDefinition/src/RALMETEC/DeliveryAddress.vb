@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class DeliveryAddress
+    End Class
+End Namespace

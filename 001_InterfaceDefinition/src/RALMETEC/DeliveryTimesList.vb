@@ -1,0 +1,5 @@
+Namespace RALMETEC
+    <Serializable>
+    Public Class DeliveryTimesList
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class DiscountItemsInclValuesList
+    End Class
+End Namespace

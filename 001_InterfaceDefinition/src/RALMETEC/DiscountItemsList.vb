@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class DiscountItemsList
+    End Class
+End Namespace

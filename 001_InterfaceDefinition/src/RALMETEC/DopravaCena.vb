@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class DopravaCena
+    End Class
+End Namespace

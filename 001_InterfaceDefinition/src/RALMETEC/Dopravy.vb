@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class Dopravy
+    End Class
+End Namespace

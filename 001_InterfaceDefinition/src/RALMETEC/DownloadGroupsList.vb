@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class DownloadGroupsList
+    End Class
+End Namespace

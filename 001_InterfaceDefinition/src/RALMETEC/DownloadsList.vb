@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class DownloadsList
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC.Electro3
+    Public Class ElectroCatalogResult
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class ElectroCrossItem
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class EnhancedInfo_SPZ_ListItem
+    End Class
+End Namespace

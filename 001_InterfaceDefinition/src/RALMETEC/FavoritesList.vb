@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class FavoritesList
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class GAOrderHeader
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class GAOrderItem
+    End Class
+End Namespace

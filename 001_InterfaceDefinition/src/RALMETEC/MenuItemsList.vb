@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class MenuItemsList
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class Order
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class OrderCreatingParams
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class OrderList
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC.PrehledProdeje
+    Public Class PrehledProdejeSeznam
+    End Class
+End Namespace

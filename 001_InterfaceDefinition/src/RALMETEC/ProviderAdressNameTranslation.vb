@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class ProviderAdressNameTranslation
+    End Class
+End Namespace

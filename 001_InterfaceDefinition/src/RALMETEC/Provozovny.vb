@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class Provozovny
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class RegistrationResponse
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class RegistrationValidatonResponse
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class ReviewPost
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class SearchHistory2
+    End Class
+End Namespace

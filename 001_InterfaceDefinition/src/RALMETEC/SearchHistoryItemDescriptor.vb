@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class SearchHistoryItemDescriptor
+    End Class
+End Namespace

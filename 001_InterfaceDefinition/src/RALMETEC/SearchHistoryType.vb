@@ -1,0 +1,5 @@
+Namespace RALMETEC
+    Public Enum SearchHistoryType
+        _NA = -1
+    End Enum
+End Namespace

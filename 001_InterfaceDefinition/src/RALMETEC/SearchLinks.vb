@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class SearchLinks
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class SearchLinks2
+    End Class
+End Namespace

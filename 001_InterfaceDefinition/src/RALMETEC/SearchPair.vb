@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class SearchPair
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class SeoInfo
+    End Class
+End Namespace

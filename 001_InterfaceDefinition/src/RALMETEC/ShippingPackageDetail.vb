@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class ShippingPackageDetail
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class ShippingPackageItemList
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class ShippingPackageList
+    End Class
+End Namespace

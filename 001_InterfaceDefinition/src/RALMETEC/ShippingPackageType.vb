@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class ShippingPackageType
+    End Class
+End Namespace

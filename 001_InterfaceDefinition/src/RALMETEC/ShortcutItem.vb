@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class ShortcutItem
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class SpzList
+    End Class
+End Namespace

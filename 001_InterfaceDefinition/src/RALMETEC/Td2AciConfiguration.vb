@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class Td2AciConfiguration
+    End Class
+End Namespace

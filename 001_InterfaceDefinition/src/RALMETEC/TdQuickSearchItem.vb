@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class TdQuickSearchItem
+    End Class
+End Namespace

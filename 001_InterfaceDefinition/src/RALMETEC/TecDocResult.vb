@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class TecDocResult
+    End Class
+End Namespace

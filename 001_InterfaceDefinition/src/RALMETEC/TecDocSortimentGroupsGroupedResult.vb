@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class TecDocSortimentGroupsGroupedResult
+    End Class
+End Namespace

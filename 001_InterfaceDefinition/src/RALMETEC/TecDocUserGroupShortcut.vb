@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class TecDocUserGroupShortcut
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class TransportCountdown
+    End Class
+End Namespace

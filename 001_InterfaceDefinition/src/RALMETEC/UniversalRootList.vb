@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class UniversalRootList
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace RALMETEC
+    <Serializable>
+    Public Class WebCatalogResult
+    End Class
+End Namespace

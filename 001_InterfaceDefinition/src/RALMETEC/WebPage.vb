@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class WebPage
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class Workshop
+    End Class
+End Namespace

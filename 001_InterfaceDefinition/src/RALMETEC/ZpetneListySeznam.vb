@@ -1,0 +1,4 @@
+Namespace RALMETEC
+    Public Class ZpetneListySeznam
+    End Class
+End Namespace

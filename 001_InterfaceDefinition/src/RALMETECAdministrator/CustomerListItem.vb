@@ -1,0 +1,4 @@
+Namespace RALMETECAdministrator
+    Public Class CustomerListItem
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECBasket
+    Public Class AmountProductToDocument
+    End Class
+End Namespace

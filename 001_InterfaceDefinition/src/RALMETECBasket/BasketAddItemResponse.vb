@@ -1,0 +1,4 @@
+Namespace RALMETECBasket
+    Public Class BasketAddItemResponse
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECBasket
+    Public Class BasketContentGrouped
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECBasket
+    Public Class BasketInfo
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECBasket
+    Public Class BasketItem
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECBonusSystem
+    Public Class BonusPoints
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECBonusSystem
+    Public Class LoyaltyAgreement
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace RALMETECCurrency
+    <Serializable>
+    Public Class ExchnageRate
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECCurrency
+    Public Class ParentCurrency
+    End Class
+End Namespace

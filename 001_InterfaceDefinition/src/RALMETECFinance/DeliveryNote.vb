@@ -1,0 +1,4 @@
+Namespace RALMETECFinance
+    Public Class DeliveryNote
+    End Class
+End Namespace

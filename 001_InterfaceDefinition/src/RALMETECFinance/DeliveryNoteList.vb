@@ -1,0 +1,4 @@
+Namespace RALMETECFinance
+    Public Class DeliveryNoteList
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECFinance
+    Public Class InformationAboutPaymentCollection
+    End Class
+End Namespace

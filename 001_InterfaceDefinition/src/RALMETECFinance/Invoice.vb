@@ -1,0 +1,4 @@
+Namespace RALMETECFinance
+    Public Class Invoice
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECFinance
+    Public Class InvoiceList
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECFinance
+    Public Class PartnerDebt
+    End Class
+End Namespace

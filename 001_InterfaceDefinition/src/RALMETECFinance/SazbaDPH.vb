@@ -1,0 +1,4 @@
+Namespace RALMETECFinance
+    Public Class SazbaDPH
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECFinance
+    Public Class UnconfirmedInvoices
+    End Class
+End Namespace

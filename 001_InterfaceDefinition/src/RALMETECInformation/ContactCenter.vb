@@ -1,0 +1,4 @@
+Namespace RALMETECInformation
+    Public Class ContactCenter
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECInformation
+    Public Class PartnerCreditInfo
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECInformation
+    Public Class PartnerSellInfo
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECInformation
+    Public Class ReturnableItem
+    End Class
+End Namespace

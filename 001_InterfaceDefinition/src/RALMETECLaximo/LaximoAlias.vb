@@ -1,0 +1,4 @@
+Namespace RALMETECLaximo
+    Public Class LaximoAlias
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECLaximo
+    Public Class LaximoResult
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECNews
+    Public Class NewsItem
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECNews
+    Public Class NewsList
+    End Class
+End Namespace

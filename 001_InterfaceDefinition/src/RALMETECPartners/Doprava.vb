@@ -1,0 +1,4 @@
+Namespace RALMETECPartners
+    Public Class Doprava
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECPartners
+    Public Class PartnerPaymentType
+    End Class
+End Namespace

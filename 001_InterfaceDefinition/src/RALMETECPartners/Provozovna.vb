@@ -1,0 +1,4 @@
+Namespace RALMETECPartners
+    Public Class Provozovna
+    End Class
+End Namespace

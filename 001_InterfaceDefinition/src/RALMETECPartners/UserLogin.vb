@@ -1,0 +1,4 @@
+Namespace RALMETECPartners
+    Public Class UserLogin
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace RALMETECSetting
+    <Serializable>
+    Public Class DenniSleva
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECSetting
+    Public Class NastaveniPartnera
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECSetting
+    Public Class OrderSendConfigurate
+    End Class
+End Namespace

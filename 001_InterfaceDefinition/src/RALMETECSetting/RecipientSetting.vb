@@ -1,0 +1,4 @@
+Namespace RALMETECSetting
+    Public Class RecipientSetting
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace RALMETECSetting
+    Public Class StockList
+    End Class
+End Namespace

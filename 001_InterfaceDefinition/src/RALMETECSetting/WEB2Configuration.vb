@@ -1,0 +1,4 @@
+Namespace RALMETECSetting
+    Public Class WEB2Configuration
+    End Class
+End Namespace

@@ -1,0 +1,3 @@
+<Serializable>
+Public Class StockViewSettingUser
+End Class

@@ -1,0 +1,4 @@
+Namespace WSExchange.WSExchangeOrders
+    Public Class OrderInfo
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace WSExchange.WSExchangeOrders
+    Public Class OrderItemsValidation
+    End Class
+End Namespace

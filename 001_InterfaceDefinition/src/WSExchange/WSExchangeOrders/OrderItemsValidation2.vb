@@ -1,0 +1,4 @@
+Namespace WSExchange.WSExchangeOrders
+    Public Class OrderItemsValidation2
+    End Class
+End Namespace
