@@ -123,6 +123,7 @@ Public Class GlobalSettingClass
     ''' getEnforceOrderConfirmTradingTerms and setEnforceOrderConfirmTradingTerms.
     ''' </summary>
     Private _EnforceOrderConfirmTradingTerms As Object = False
+    <NonSerialized>
     Private _XmlFeedProperties As Xml.XmlNode
 
     Private _UseToleranceDaysLimitWhenInDebt As Boolean = False
