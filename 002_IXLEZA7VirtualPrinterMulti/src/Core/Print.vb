@@ -755,7 +755,7 @@ Public Class Print
         XAttr.Value = _Now
         MappingXNode.Attributes.Append(XAttr)
 
-        For Each tmpmap In MappingsData.Mappings
+        For Each tmpmap In MappingsData.Col
             Dim aTabNode As XmlNode = XDoc.CreateElement("Mapping")
 
             XAttr = XDoc.CreateAttribute("IDReport")

@@ -272,11 +272,16 @@ Namespace Printing.VirtualPrint
         Simplex = 1
         Vertical = 2
         Horizontal = 3
+        [Default] = Simplex
+        Inherit = Simplex
     End Enum
     Public Enum PrintCopyTypes As Integer
         UseGlobalSettings = 1
         PrintCopyAsStandAloneTask = 2
         PrintCopyViaPrinterDriver = 3
+        Inherit = UseGlobalSettings
+        Separatly = PrintCopyAsStandAloneTask
+        COmplete = PrintCopyViaPrinterDriver
     End Enum
 End Namespace
 Namespace Processing.Scheduller

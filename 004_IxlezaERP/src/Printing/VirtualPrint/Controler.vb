@@ -336,9 +336,9 @@ Public Class Controler
         ' parse under another, and then the whole load returns an empty Mappings.
         xCurrentDateAtt.Value = CStr(MapDate)
         xNodeMappings.Attributes.Append(xCurrentDateAtt)
-        ' Only the Mapping values are written; the string keys of Items are not stored. Loading
+        ' Only the Mapping values are written; the string keys of Col are not stored. Loading
         ' passes each Mapping to Mappings.Add again.
-        For Each CLElement As KeyValuePair(Of String, [Mapping]) In MappingsData.Items
+        For Each CLElement As KeyValuePair(Of String, [Mapping]) In MappingsData.Col
             Dim xNode As XmlNode = xDoc.CreateElement("Mapping")
             xCurrentDateAtt = xDoc.CreateAttribute("IDReport")
             xCurrentDateAtt.Value = CStr(CLElement.Value.IDReport)
@@ -416,7 +416,7 @@ Public Class Controler
         xCurrentDateAtt = xDoc.CreateAttribute("MappingsDate")
         xCurrentDateAtt.Value = CStr(MapDate)
         xNodeMappings.Attributes.Append(xCurrentDateAtt)
-        For Each CLElement As KeyValuePair(Of String, [Mapping]) In MappingsData.Items
+        For Each CLElement As KeyValuePair(Of String, [Mapping]) In MappingsData.Col
             Dim xNode As XmlNode = xDoc.CreateElement("Mapping")
             xCurrentDateAtt = xDoc.CreateAttribute("IDReport")
             xCurrentDateAtt.Value = CStr(CLElement.Value.IDReport)
@@ -491,7 +491,7 @@ Public Class Controler
         xCurrentDateAtt = xDoc.CreateAttribute("MappingsDate")
         xCurrentDateAtt.Value = CStr(MapDate)
         xNodeMappings.Attributes.Append(xCurrentDateAtt)
-        For Each CLElement As KeyValuePair(Of String, [Mapping]) In MappingsData.Items
+        For Each CLElement As KeyValuePair(Of String, [Mapping]) In MappingsData.Col
             Dim xNode As XmlNode = xDoc.CreateElement("Mapping")
             xCurrentDateAtt = xDoc.CreateAttribute("IDReport")
             xCurrentDateAtt.Value = CStr(CLElement.Value.IDReport)
