@@ -8,7 +8,8 @@ Namespace Core.Forms
 ''' <summary>
 ''' The main window: the connection profiles, added and edited in frmSQLConEdit (its OK saves the
 ''' settings file), and the printer mappings of the selected profile, where a report gets a local
-''' printer. The print spoolers of the active profiles run while the window is open.
+''' printer and can be previewed. The print spoolers of the active profiles run while the window is
+''' open.
 ''' </summary>
 Public Class FrmMain
     Inherits Form
@@ -19,6 +20,7 @@ Public Class FrmMain
     Private ReadOnly btnAdd As New UltraButton With {.Text = "Přidat", .Location = New Point(8, 8), .Size = New Size(95, 23)}
     Private ReadOnly btnEdit As New UltraButton With {.Text = "Upravit", .Location = New Point(8, 37), .Size = New Size(95, 23)}
     Private ReadOnly btnSetPrinter As New UltraButton With {.Text = "Uložit mapování", .Location = New Point(420, 9), .Size = New Size(120, 23)}
+    Private ReadOnly btnPreview As New UltraButton With {.Text = "Náhled", .Location = New Point(550, 9), .Size = New Size(95, 23)}
     Private ReadOnly iSpoolers As New List(Of PrintSpooler)
 
     Public Sub New()
@@ -41,7 +43,7 @@ Public Class FrmMain
         connections.Controls.AddRange({lvConnections, connectionButtons})
 
         Dim printerPanel As New Panel With {.Dock = DockStyle.Bottom, .Height = 42}
-        printerPanel.Controls.AddRange({New Label With {.Text = "Tiskárna :", .Location = New Point(8, 13), .AutoSize = True}, cboPrinter, btnSetPrinter})
+        printerPanel.Controls.AddRange({New Label With {.Text = "Tiskárna :", .Location = New Point(8, 13), .AutoSize = True}, cboPrinter, btnSetPrinter, btnPreview})
         Dim mappings As New GroupBox With {.Text = "Mapování sestav na tiskárny", .Dock = DockStyle.Fill}
         mappings.Controls.AddRange({lvMappings, printerPanel})
 
@@ -55,6 +57,7 @@ Public Class FrmMain
         AddHandler lvConnections.SelectedIndexChanged, Sub() ShowMappings()
         AddHandler lvMappings.SelectedIndexChanged, Sub() ShowPrinters()
         AddHandler btnSetPrinter.Click, Sub() SetPrinter()
+        AddHandler btnPreview.Click, Sub() Preview()
         AddHandler FormClosing, Sub() StopSpoolers()
 
         ShowConnections()
@@ -102,6 +105,24 @@ Public Class FrmMain
         SelectedMapping.LocalPrinter = cboPrinter.Items(cboPrinter.SelectedIndex).DisplayText
         UI.SavePrinterMappings(SelectedConnection)
         ShowMappings()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the selected report with its test query (QryType.Testovaci), as text when its mapping
+    ''' prints text. A failure, such as no database, is logged and shown.
+    ''' </summary>
+    Private Sub Preview()
+        If SelectedMapping() Is Nothing Then Exit Sub
+        Try
+            If SelectedMapping.GenerateTextOutput Then
+                Print.PrintPreviewText(SelectedMapping.IDReport, SelectedMapping.ReportName, "", "", "", "", "", QryType.Testovaci, SelectedConnection)
+            Else
+                Print.PrintPreview(SelectedMapping.IDReport, SelectedMapping.ReportName, "", "", "", "", "", QryType.Testovaci, SelectedConnection)
+            End If
+        Catch ex As Exception
+            ErrorLogger.Log(SelectedConnection.Nazev & " : preview of report " & SelectedMapping.IDReport & " failed : " & ex.Message)
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+        End Try
     End Sub
 
     Private Sub EditConnection(ByVal GUID As String, ByVal AddNewMode As Boolean)
