@@ -3,7 +3,7 @@ Imports System.Net.Sockets
 Imports Ixleza.ERP.Config
 Imports ERPEmail = Ixleza.ERP.Communication.Email
 
-Public Class EmailTests
+Public Class ERPEmailTests
 
     ' Sends Msg through Email.SendMessage with the sender configured as an SMTP account on a
     ' listener this test starts on 127.0.0.1, and returns what the listener was told. The settings

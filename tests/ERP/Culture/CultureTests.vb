@@ -1,6 +1,6 @@
 Imports Ixleza.ElvaLia.Culture
 
-Public Class CultureTests
+Public Class ERPCultureTests
 
     <Fact>
     Public Sub LanguageFlagsComeFromTheResources()
