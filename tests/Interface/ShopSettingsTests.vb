@@ -1,6 +1,7 @@
 Imports System.Runtime.Serialization.Formatters.Binary
 Imports InterfaceDefinition
 Imports Ixleza.ERP.Ecommerce
+Imports WebKatalogShowAfterLogin = Ixleza.ERP.Config.Global.Internet.EshopV8.WebKatalogShowAfterLogin
 
 Public Class ShopSettingsTests
 
@@ -29,6 +30,21 @@ Public Class ShopSettingsTests
         Assert.NotNull(usBack.DeliveryTimes2Customer)
         ' a <NonSerialized> session value comes back empty
         Assert.Equal(0, usBack.GetHub())
+
+        Dim gs As New GlobalSettingClass
+        gs.GLOBAL_EshopName = " Shop "
+        gs.SetCountItemForPageUserChange(80)
+        Dim gsBack = RoundTrip(gs)
+        Assert.Equal("Shop", gsBack.GLOBAL_EshopName)
+        Assert.Equal(WebKatalogShowAfterLogin.WelcomePage, gsBack.PageAfterLogin)
+        Assert.True(gsBack.getUseDeliveryTimes())
+        Assert.NotNull(gsBack.StockView)
+        Assert.Equal(0, gsBack.GetCountItemForPageUserChange())
+        ' the shop's languages: only CZ on, SK read in the Czech catalogue
+        Assert.True(gsBack.LocalizationSetting.CZ)
+        Assert.False(gsBack.LocalizationSetting.PL)
+        Assert.Equal(Enums.TecDocLanguages.cs, gsBack.LocalizationSetting.SK_TD)
+        Assert.Equal(Enums.TecDocLanguages.lt, gsBack.LocalizationSetting.LT_TD)
     End Sub
 
 End Class
