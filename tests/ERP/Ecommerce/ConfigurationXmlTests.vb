@@ -15,6 +15,11 @@ Public Class ConfigurationXmlTests
         Dim GroupsCopy As New GroupsTypeConfiguration With {.XML = Groups.XML}
         Assert.Equal(Groups.XML, GroupsCopy.XML)
         Assert.Equal(XmlFeedGroups.Skupina3, GroupsCopy.HeurekaCZ)
+
+        Dim Export As New ExportTypeConfiguration With {.ID = 3, .ExportType = XmlFeedType.BaseLinker, .URLLanguage = Ixleza.ElvaLia.Culture.Languages.pl}
+        Dim ExportCopy As New ExportTypeConfiguration With {.XML = Export.XML}
+        Assert.Equal(Export.XML, ExportCopy.XML)
+        Assert.Equal("3: BaseLinker ()", ExportCopy.ToString)
     End Sub
 
 End Class
