@@ -135,6 +135,8 @@ Public Class BaseLinker
                                 Data.Add("version", "9")
                                 Data.Add("standard", 4)
                                 _InitStatus = E_InitStatus.OK
+                            Case Else
+                                _InitStatus = E_InitStatus.NOACTION
                         End Select
                     End If
                 End If
