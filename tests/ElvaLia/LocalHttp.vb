@@ -4,12 +4,13 @@ Imports System.Text
 Imports System.Threading
 
 ''' <summary>
-''' A small HTTP server on 127.0.0.1 for the tests: it records each request body and answers it
+''' A small HTTP server on 127.0.0.1 for the tests: it records each request line and body and answers it
 ''' with the text that Answer gives for that body (Nothing: status 500), one connection a request.
 ''' </summary>
 Public Class LocalHttp : Implements IDisposable
 
     Public ReadOnly Bodies As New List(Of String)
+    Public ReadOnly RequestLines As New List(Of String)
     Public ReadOnly Url As String
     Private ReadOnly Listener As New TcpListener(IPAddress.Loopback, 0)
     Private ReadOnly Worker As Thread
@@ -23,6 +24,9 @@ Public Class LocalHttp : Implements IDisposable
                                         Using Client = Listener.AcceptTcpClient(), Stream = Client.GetStream(), Reader As New StreamReader(Stream, Encoding.UTF8)
                                             Dim Length = 0
                                             Dim Line = Reader.ReadLine()
+                                            SyncLock Bodies
+                                                RequestLines.Add(Line)
+                                            End SyncLock
                                             While Line <> ""
                                                 If Line.StartsWith("Content-Length:", StringComparison.OrdinalIgnoreCase) Then Length = CInt(Line.Substring(15))
                                                 If Line.StartsWith("Expect: 100", StringComparison.OrdinalIgnoreCase) Then Stream.Write(Encoding.ASCII.GetBytes("HTTP/1.1 100 Continue" & vbCrLf & vbCrLf), 0, 25)

@@ -1,5 +1,3 @@
-Imports System.Net
-Imports System.Net.Sockets
 Imports Ixleza.ElvaLia.Culture
 Imports Ixleza.ERP.Entities
 Imports Ixleza.ERP.Entities.Seo
@@ -45,26 +43,12 @@ Public Class SeoTests
 
     <Fact>
     Public Sub ZboziConversionsArePostedToTheConfiguredAddressOneAfterAnother()
-        Dim probe As New TcpListener(IPAddress.Loopback, 0)
-        probe.Start()
-        Dim port = CType(probe.LocalEndpoint, IPEndPoint).Port
-        probe.Stop()
         Dim address = Modul.ZboziAddress
-        Using listener As New HttpListener()
-            listener.Prefixes.Add("http://127.0.0.1:" & port & "/")
-            listener.Start()
-            Dim requests As New List(Of String)
-            Dim server = Threading.Tasks.Task.Run(Sub()
-                                                      For i = 1 To 3
-                                                          Dim context = listener.GetContext()
-                                                          requests.Add(context.Request.HttpMethod & " " & context.Request.Url.AbsolutePath & " " & New IO.StreamReader(context.Request.InputStream).ReadToEnd())
-                                                          context.Response.Close()
-                                                      Next
-                                                  End Sub)
+        Using server As New LocalHttp(Function(body) "")
             Dim line As New BasketContentItem(1, 7, "ABC-1", "Filter", "Bosch", 2) With {.ProductID = 70}
             line.Price = New Price(10, 12.1, 100, 121, 10, 12.1, 100, 121, 1, "CZK", 1, "CZK", 21, False)
             Try
-                Modul.ZboziAddress = "http://127.0.0.1:" & port
+                Modul.ZboziAddress = server.Url.TrimEnd("/"c)
                 For Each order In {"OBJ1", "OBJ2", "OBJ3"}
                     Call New Modul().SendZboziConversionRequest("55", "key", order, "a@b.cz", "PPL", 99, "card", 0, New List(Of BasketContentItem) From {line}, 1, "", "")
                 Next
@@ -72,11 +56,12 @@ Public Class SeoTests
                 Modul.ZboziAddress = address
             End Try
 
-            Assert.True(server.Wait(10000))
-            Assert.StartsWith("POST /action/55/conversion/backend {", requests(2))
-            Assert.Contains("""orderId"": ""OBJ3"",", requests(2))
-            Assert.Contains("""itemId"": ""70"",", requests(0))
-            Assert.Contains("""unitPrice"": 121,", requests(0))
+            Assert.Equal(3, server.Bodies.Count)
+            Assert.StartsWith("POST /action/55/conversion/backend ", server.RequestLines(2))
+            Assert.StartsWith("{", server.Bodies(2))
+            Assert.Contains("""orderId"": ""OBJ3"",", server.Bodies(2))
+            Assert.Contains("""itemId"": ""70"",", server.Bodies(0))
+            Assert.Contains("""unitPrice"": 121,", server.Bodies(0))
         End Using
         Assert.Equal("https://www.zbozi.cz", address)
     End Sub
