@@ -662,10 +662,8 @@ Public Module TypeExtensions
 
     <Extension()> _
     Public Function FormatBytes(value As Long) As String
-        ' The Double quotient is stored in a Long, so kilobytes are rounded to a whole number,
-        ' halves to even, before any branch: 1536 bytes gives 2.00 KB. The decimal separator
-        ' follows the current culture.
-        Dim _KB As Long = value / 1024
+        ' The decimal separator follows the current culture.
+        Dim _KB As Double = value / 1024
         ' The thresholds are 1000 and 1,000,000 KB while the divisor is 1024, so 1001 KB shows as
         ' 0.98 MB.
         If _KB <= 1000 Then

@@ -44,7 +44,9 @@ Public Class BaseLinkerTests
             Dim Order As New BaseLinker.OrderInfoClass
             Order.InitCommon(1, "CZK", "cod", True, False, "shop")
             Order.InitDeliveryInfo("dpd", 0D, "+420601123456", "a@example.test", "Firma", "Ulice 1", "Praha", "11000", "CZ")
+            Dim Before = DateTimeOffset.UtcNow.ToUnixTimeSeconds()
             Assert.Equal(987, Client.CreateOrder(Order))
+            Dim After = DateTimeOffset.UtcNow.ToUnixTimeSeconds()
             Assert.Equal(BaseLinker.E_BASELINKER_ERRLIST._NA, Client.LastErr)
 
             Assert.All(Server.Bodies, Sub(B) Assert.Equal("secret", Field(B, "token")))
@@ -54,6 +56,8 @@ Public Class BaseLinkerTests
             Assert.Equal(JTokenType.Integer, Package("account_id").Type)
             Dim Sent = JObject.Parse(Field(Server.Bodies(6), "parameters"))
             Assert.Equal({"1", "CZK", "1", "Praha"}, {Sent("payment_method_cod"), Sent("currency"), Sent("order_status_id"), Sent("delivery_city")}.Select(Function(V) V.ToString()))
+            Assert.Equal({"cod", "dpd"}, {Sent("payment_method"), Sent("delivery_method")}.Select(Function(V) V.ToString()))
+            Assert.InRange(Long.Parse(Sent("date_add").ToString(), Globalization.CultureInfo.InvariantCulture), Before, After)
         End Using
     End Sub
 

@@ -18,6 +18,7 @@ Public Class CultureTests
         Assert.Equal({"CZ", "+420"}, {Czech.ISOAlpha2, Czech.PhonePrefix})
         Assert.Equal(Currencies.CZK, Czech.Currency)
         Assert.Equal(CountryGroups.EHS, Czech.Group)
+        Assert.Equal(Languages.ro, New CountryInfo(Countries.Romania).Lang)
         Assert.Equal(New List(Of Countries) From {Countries.Austria, Countries.Germany, Countries.Poland, Countries.Slovakia}, Czech.Neighbours)
 
         Dim List As New NamedCountryList(Countries.CzechRepublic, New List(Of Integer) From {Countries.Hungary}, CountryListOptions.Primary_Accessible_Neighbours)

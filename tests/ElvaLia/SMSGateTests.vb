@@ -17,11 +17,11 @@ Public Class SMSGateTests
     Public Sub SendsAnSmsThroughTheGateway()
         Using Server As New LocalHttp(Function(Body) "{""data"":{""status"":""accepted"",""sms_id"":""x1""}}")
             SMSGate.GatewayAddress = Server.Url
-            Dim Reply = New Gate("token").Send("", "601 123 456", "Dobry den")
+            Dim Reply = New Gate("token").Send("", "601 123 456", "Zásilka č. 5 je připravena")
             Assert.Equal(SMSGateResponseCode.Success, Reply.StatusCode)
             Assert.Equal("", Reply.ErrorDetails)
             Dim Sent = Newtonsoft.Json.Linq.JObject.Parse(Server.Bodies.Single())
-            Assert.Equal({"7", "token", "420601123456", "Dobry den", "Ixleza"},
+            Assert.Equal({"7", "token", "420601123456", "Zasilka c. 5 je pripravena", "Ixleza"},
                          {Sent("application_id"), Sent("application_token"), Sent("number"), Sent("text"), Sent("sender_id_value")}.Select(Function(V) V.ToString()))
         End Using
     End Sub

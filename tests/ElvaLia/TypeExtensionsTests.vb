@@ -16,7 +16,7 @@ Public Class TypeExtensionsTests
         Assert.Equal("W", "12345678".GetControlChar(TypeExtensions.ControlCharType.Modulo36))
         Assert.Equal("Capasyn", "Čáp a syn!".NxNormalize())
         Assert.Equal("+420601123456", "+420 601-123 456".ExtractPhoneNumber())
-        Assert.Equal("2.00 KB", 1536L.FormatBytes())
+        Assert.Equal("1.50 KB", 1536L.FormatBytes())
     End Sub
 
     <Fact>

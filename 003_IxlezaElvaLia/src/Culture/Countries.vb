@@ -45,7 +45,7 @@ Namespace Culture
         <Description("Řecko")><CountryInfo("GR", CountryGroups.EHS, Currencies.EUR, Languages.gr, "+30")> Greece = 360
         <Description("Bulharsko")><CountryInfo("BG", CountryGroups.EHS, Currencies.BGN, Languages.bg, "+359")> Bulgaria = 224
         <Description("Francie")><CountryInfo("FR", CountryGroups.EHS, Currencies.EUR, Languages.fr, "+33")> France = 245
-        <Description("Rumunsko")><CountryInfo("RO", CountryGroups.EHS, Currencies.RON, Languages.ru, "+40")> Romania = 357
+        <Description("Rumunsko")><CountryInfo("RO", CountryGroups.EHS, Currencies.RON, Languages.ro, "+40")> Romania = 357
         <Description("Nizozemsko")><CountryInfo("NL", CountryGroups.EHS, Currencies.EUR, Languages.nl, "+31")> Netherlands = 339
         ''' <summary>
         ''' Belgium has a currency but Languages._NA. Code that picks a language from the country

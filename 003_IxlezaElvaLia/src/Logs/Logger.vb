@@ -57,7 +57,7 @@ Public Class Logger
                 If exc.InnerException IsNot Nothing Then
                     ' The inner details are appended to record, so the second write repeats the
                     ' outer block before them.
-                    record = $"{record}InnerException: {exc.InnerException.Message}{vbCrLf}Source: {exc.Source}{vbCrLf}TargetSite: {(If(exc.TargetSite, "")).ToString}{vbCrLf}StackTrace:{(If(exc.InnerException.StackTrace, "")).ToString}{vbCrLf}"
+                    record = $"{record}InnerException: {exc.InnerException.Message}{vbCrLf}Source: {exc.InnerException.Source}{vbCrLf}TargetSite: {(If(exc.InnerException.TargetSite, "")).ToString}{vbCrLf}StackTrace:{(If(exc.InnerException.StackTrace, "")).ToString}{vbCrLf}"
                     writer.WriteLine(record)
                 End If
             End Using

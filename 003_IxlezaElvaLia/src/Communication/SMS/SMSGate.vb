@@ -71,8 +71,7 @@ Namespace Communication.SMS
 
         Private Function RemoveDiacritics(ByVal InputText As String) As String
             Try
-                Dim bytes As Byte() = Encoding.GetEncoding("ISO-8859-8").GetBytes(InputText)
-                Dim ReturnVal As String = Encoding.UTF8.GetString(bytes)
+                Dim ReturnVal As String = New String(InputText.Normalize(NormalizationForm.FormD).Where(Function(C) Globalization.CharUnicodeInfo.GetUnicodeCategory(C) <> Globalization.UnicodeCategory.NonSpacingMark).ToArray()).Normalize(NormalizationForm.FormC)
                 Return ReturnVal
             Catch ex As Exception
                 Throw ex

@@ -326,7 +326,7 @@ Namespace Transportation.LabelServices
             End Sub
 
             Private Function GetUnixDateTime(SourceDate As Date) As Double
-                Return (DateTime.UtcNow - New DateTime(1970, 1, 1, 0, 0, 0)).TotalSeconds
+                Return Math.Floor((SourceDate.ToUniversalTime() - New DateTime(1970, 1, 1, 0, 0, 0)).TotalSeconds)
             End Function
 
             ''' <summary>
@@ -338,17 +338,17 @@ Namespace Transportation.LabelServices
                 Get
                     Return "{
                                         ""order_status_id"": """ & iOrderStatusID & """,
-                                        ""date_add"": """ & GetUnixDateTime(Now()) & """,
+                                        ""date_add"": """ & GetUnixDateTime(Now()).ToString(Globalization.CultureInfo.InvariantCulture) & """,
                                         ""user_comments"": """",
                                         ""admin_comments"": """",
                                         ""phone"": " & Newtonsoft.Json.JsonConvert.ToString(iDelivery_Phone) & ",
                                         ""email"": " & Newtonsoft.Json.JsonConvert.ToString(iDelivery_Email) & ",
                                         ""user_login"": " & Newtonsoft.Json.JsonConvert.ToString(iLoginMarketPlace) & ",
                                         ""currency"": " & Newtonsoft.Json.JsonConvert.ToString(iCurrencyCode) & ",
-                                        ""payment_method"": """",
+                                        ""payment_method"": " & Newtonsoft.Json.JsonConvert.ToString(iPaymentMethod) & ",
                                         ""payment_method_cod"": """ & If(iPaymentCOD, "1", "0") & """,
                                         ""paid"": """ & If(iPaid, "1", "0") & """,
-                                        ""delivery_method"": """",
+                                        ""delivery_method"": " & Newtonsoft.Json.JsonConvert.ToString(iDelivery_Method) & ",
                                         ""delivery_price"": """ & If(iDelivery_Price > 0D, iDelivery_Price.ToString.Replace(",", "."), "") & """,
                                         ""delivery_fullname"": """",
                                         ""delivery_company"": " & Newtonsoft.Json.JsonConvert.ToString(iDelivery_CompanyName) & ",
