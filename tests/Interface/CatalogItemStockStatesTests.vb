@@ -18,6 +18,7 @@ Public Class CatalogItemStockStatesTests
 
         Assert.Equal(13, st.StavSkladuMimoDS(ss))
         Assert.Equal(7, st.StavDSSkladu(ss))
+        Assert.Equal(20, st.StavSkladu)
         Assert.True(st(ss, False))
         Assert.Equal("1000", st.APSIOnStockSortValue(ss, 99))
         ' DefaultIndividual follows the global type; an IconsOnly warehouse shows no number

@@ -166,7 +166,7 @@ Namespace RALMETEC
                 For Each q As Double In Me.Sklady.Values
                     qtySklady += q
                 Next
-                Return ((qtySklady + Me.Sklad_Dodavatel_Dispozice) > 0)
+                Return qtySklady + Me.Sklad_Dodavatel_Dispozice
             End Get
         End Property
         ''' <summary>

@@ -923,7 +923,7 @@ skip:
     Protected Function GetValueIntegerList(ByVal ID As Long) As System.Collections.Generic.List(Of Integer)
         Dim sl As New System.Collections.Generic.List(Of Integer)
         For Each i As String In GetValueN(ID).ToString.NxSplit("|")
-            sl.Add(i.ToString.ToInt32)
+            If i.Length > 0 Then sl.Add(i.ToString.ToInt32)
         Next
         Return sl
     End Function

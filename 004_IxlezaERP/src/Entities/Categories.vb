@@ -119,6 +119,7 @@ Public Class Categories
         Next
 
         Me.Items = rootCategories
+        Return rootCategories
     End Function
     ''' <summary>
     ''' This overload builds new items in SortedList key order and copies TecdocIDs into TargetIDs.
@@ -170,6 +171,7 @@ Public Class Categories
         Next
 
         Me.Items = rootCategories
+        Return rootCategories
     End Function
     Public Enum ChildrenItemsCounterAppearances
         Hidden = 1

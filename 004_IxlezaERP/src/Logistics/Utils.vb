@@ -227,7 +227,7 @@ Namespace Logistics
                 num = num.ToString.Replace(",", ClientSeparator).Replace(".", ClientSeparator)
                 Dim returnNumber As Double = 0.0
                 If Double.TryParse(num, returnNumber) Then
-                    If returnNumber = Double.NaN Or returnNumber = Double.PositiveInfinity Or returnNumber = Double.NegativeInfinity Then
+                    If Double.IsNaN(returnNumber) Or returnNumber = Double.PositiveInfinity Or returnNumber = Double.NegativeInfinity Then
                         Return Nothing
                     Else
                         Return returnNumber

@@ -211,7 +211,7 @@ Namespace Transportation
 					End If
 
 					SQL.Append("EAN_Dynamic=" & db.AddParameter("@EAN_Dynamic", SqlDbType.NVarChar, sCarovyKod, 35) & ", ")
-					SQL.Append("EAN_Static=" & db.AddParameter("@EAN_Dynamic", SqlDbType.NVarChar, transportInfo.CarovyKodStatic, 30) & ", ")
+					SQL.Append("EAN_Static=" & db.AddParameter("@EAN_Static", SqlDbType.NVarChar, transportInfo.CarovyKodStatic, 30) & ", ")
 					SQL.Append("Poznamka_1='" & CorrectSQLString(Options.Note.Trim, 250) & "', ")
 					SQL.Append("Poznamka_2='" & CorrectSQLString(transportInfo.PickupPlaceName, 250) & "', ")
 					SQL.Append("Poznamka_3='',")

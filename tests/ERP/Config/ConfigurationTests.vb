@@ -21,4 +21,18 @@ Public Class ConfigurationTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AnEmptyIntegerListGivesNoItem()
+        Dim WasLoaded As Boolean = ConfigurationRepository.Loaded
+        ConfigurationRepository.Loaded = True
+        Try
+            Assert.Empty(Configuration(Of [Global].Localization.CountryOptions).O.SupportedCountries)
+            Configuration(Of [Global].Localization.CountryOptions).O.SupportedCountries = New List(Of Integer) From {3, 5}
+            Assert.Equal({3, 5}, Configuration(Of [Global].Localization.CountryOptions).O.SupportedCountries)
+        Finally
+            ConfigurationRepository.ResetToDefault(False)
+            ConfigurationRepository.Loaded = WasLoaded
+        End Try
+    End Sub
+
 End Class

@@ -22,4 +22,18 @@ Public Class ConfigurationXmlTests
         Assert.Equal("3: BaseLinker ()", ExportCopy.ToString)
     End Sub
 
+    <Fact>
+    Public Sub EshopWithoutAReadableVersionKeepsTheDefault()
+        Dim WasLoaded As Boolean = Ixleza.ERP.Config.ConfigurationRepository.Loaded
+        Ixleza.ERP.Config.ConfigurationRepository.Loaded = True
+        Try
+            Ixleza.ERP.Config.Configuration(Of Ixleza.ERP.Config.[Global].Ecommerce.XMLFeed).O.Eshop = "<Eshops><EshopConfiguration ID=""1"" EshopVersion=""Version9"" /><EshopConfiguration ID=""2"" /><EshopConfiguration ID=""3"" EshopVersion=""x"" /></Eshops>"
+            Dim Shops = EshopConfigurations.List
+            Assert.Equal("Version9 _NA _NA", String.Join(" ", Shops.Values.Select(Function(s) s.EshopVersion)))
+        Finally
+            Ixleza.ERP.Config.ConfigurationRepository.ResetToDefault(False)
+            Ixleza.ERP.Config.ConfigurationRepository.Loaded = WasLoaded
+        End Try
+    End Sub
+
 End Class

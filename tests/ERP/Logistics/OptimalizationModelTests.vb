@@ -35,6 +35,7 @@ Public Class OptimalizationModelTests
         Assert.Equal(50.08, Utils.GetDoubleCoordinate("50,08"))
         Assert.Null(Utils.GetDoubleCoordinate(DBNull.Value))
         Assert.Null(Utils.GetDoubleCoordinate("1.234,5"))
+        Assert.Null(Utils.GetDoubleCoordinate("NaN"))
     End Sub
 
 End Class

@@ -30,6 +30,7 @@ Public Class BaseLinkerShopTests
             Dim Controller As New BaseLinker.WebController("", New Dictionary(Of String, String))
             Dim Shop As New EshopConfiguration
             Assert.Equal("Filtr oleje BOSCH", Controller.GetNameSpecific("Filtr", "oleje", "BOSCH", False, "F1", "0451", Shop, New ExportTypeConfiguration))
+            Assert.Equal("Filtr MANN oleje", Controller.GetNameSpecific("Filtr MANN", "oleje", "MANN", False, "F1", "0451", Shop, New ExportTypeConfiguration))
             Assert.Equal("Filtr BOSCH 0451", Controller.GetNameSpecific("Filtr BOSCH", "", "BOSCH", False, "F1", "0451", Shop, New ExportTypeConfiguration With {.UseTecDocCodeInName = True}))
             Dim Texts As New SortedList(Of Languages, String) From {{Languages.pl, " "}, {Languages.hidden, "Opis"}, {Languages.de, "Beschreibung"}}
             Assert.Equal("Beschreibung", Controller.GetLocalizedTranslate(Texts, Languages.de))

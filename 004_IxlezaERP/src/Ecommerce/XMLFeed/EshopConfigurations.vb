@@ -23,7 +23,8 @@ Namespace Ecommerce.XMLFeed
                                                                 .EshopURL = node.GetAttribute("EshopURL"),
                                                                 .SecuredConnection = node.GetAttribute("SecuredConnection").ToBoolean,
                                                                 .WebBranch = node.GetAttribute("WebBranch").ToInt32(-1)}
-                        [Enum].TryParse(node.GetAttribute("EshopVersion"), cfg.EshopVersion)
+                        Dim ver As Ecommerce.Version
+                        If [Enum].TryParse(node.GetAttribute("EshopVersion"), ver) Then cfg.EshopVersion = ver
                         res(cfg.ID) = cfg
                     Next
                 End If

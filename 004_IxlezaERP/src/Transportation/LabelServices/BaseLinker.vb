@@ -971,7 +971,7 @@ Public Class BaseLinker
                 Else
                     Dim sName As String = If(Nazev & " " & NazevDodatecny, "").Trim
                     ' Contains("") is true, so an empty brand never adds a trailing space.
-                    If Not sName.Contains(BrandName) Then CodeName = sName & " " & BrandName
+                    CodeName = sName & If(sName.Contains(BrandName), "", " " & BrandName)
                     If ExportTypeConfiguration.UseTecDocCodeInName Then CodeName = CodeName & " " & TecDocCode
                 End If
                 Return CodeName

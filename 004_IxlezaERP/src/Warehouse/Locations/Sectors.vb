@@ -30,6 +30,7 @@ Namespace Warehouse.Locations
 	WHERE		SKLAD_CIS_Sektory.ID is null 
 	ORDER BY	SKLAD_CIS_Pozice.ID_Sklad, isnull(SKLAD_CIS_Pozice.Sektor, '') 
 	"
+					comm.ExecuteNonQuery()
 
 				Catch ex As Exception
 					Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)

@@ -109,7 +109,7 @@ Public Class ProcessIndex
                 Return f
 
             Case Index.TrackingModes.TrackChanges
-                Dim f As New Index(Index.TrackingModes.TrackChanges)
+                Dim f As New Index(Index.TrackingModes.TrackChanges) With {.RecordSleepTime = CType(Me.Config, ProcessIndexConfiguration).TrackingSleepTime}
                 AppendLog("FULL TEXT Engine maintenance change tracking started")
                 ' The count is read before the process runs, so it may differ from what the run
                 ' handles.
