@@ -9,7 +9,7 @@ Namespace Accounting
     ''' constructor.
     ''' </summary>
     Public Class Buffer
-        Inherits Background
+        Inherits AsyncWorker
 
         Private _IDConfig As Integer = -1
         ReadOnly Property IDConfig As Integer

@@ -8,7 +8,7 @@ Imports Ixleza.ERP.Processing
 
 Namespace Accounting
 Public Class Processor
-    Inherits Processing.Processor
+    Inherits Processing.AsyncWorker
 
     ''' <summary>
     ''' Set these options before the job runs, because Process reads them directly for every

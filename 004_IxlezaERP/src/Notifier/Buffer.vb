@@ -6,7 +6,7 @@ Namespace Notifier
     ''' Background job that works through every row of the notification buffer and logs the rows it
     ''' could not process.
     ''' </summary>
-    Public Class Buffer : Inherits ProcessJob
+    Public Class Buffer : Inherits AsyncWorker
         Public Sub New()
             MyBase.New(True, "Zpracování mezipaměti notifikací", True, PerformanceImpact.low)
         End Sub

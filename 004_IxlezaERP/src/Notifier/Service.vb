@@ -17,7 +17,7 @@ Namespace Notifier
 ''' </summary>
 ''' <remarks></remarks>
 Public Class Service
-  Inherits TaskProcess
+  Inherits AsyncWorker
 
 #Region "PROPERTIES"
   Private _Configuration As ServiceParams = Nothing

@@ -175,9 +175,9 @@ Namespace Payments
                     ' Linked IDs are collected first and de-duplicated. This way every check in
                     ' the first loop runs before the second loop deletes anything.
                     Dim LinkedPayments As New List(Of Int32)
-                    ' Only links of the types PokladniDoklad and PrijataZalohovaFaktura are
+                    ' Only links of the types PrijmovyDoklad and ZalohovaPlatba are
                     ' followed.
-                    SQL.CommandText = "SELECT ID_Uhrada FROM DOKLADY_Uhrady with (nolock) WHERE ID=" & ID & " AND ID_Uhrada_Typ in (" & PaymentTypes.PokladniDoklad & "," & PaymentTypes.PrijataZalohovaFaktura & ") and ID_Uhrada is not null "
+                    SQL.CommandText = "SELECT ID_Uhrada FROM DOKLADY_Uhrady with (nolock) WHERE ID=" & ID & " AND ID_Uhrada_Typ in (" & PaymentDocTypes.PrijmovyDoklad & "," & PaymentDocTypes.ZalohovaPlatba & ") and ID_Uhrada is not null "
                     SQLReader = SQL.ExecuteReader
                     Do While SQLReader.Read
                         If Not LinkedPayments.Contains(SQLReader("ID_Uhrada")) Then
@@ -207,7 +207,7 @@ Namespace Payments
                         If CashDesk.CashDocument.TisknutoFM(PaymenID) Then Return New NSCore.General.DeleteRecordResult(False, "Pokladní doklad je tisknut přes fiskální modul a nelze ho tedy odstranit")
                         ' Counts other payments pointing at the same cash document. Deleting the
                         ' document would leave those payments without it.
-                        SQL.CommandText = "SELECT Count(ID) FROM DOKLADY_Uhrady with (nolock) WHERE ID_Uhrada=" & PaymenID & " AND ID !=" & ID & " AND ID_Uhrada_Typ in (" & PaymentTypes.PokladniDoklad & "," & PaymentTypes.PrijataZalohovaFaktura & ")"
+                        SQL.CommandText = "SELECT Count(ID) FROM DOKLADY_Uhrady with (nolock) WHERE ID_Uhrada=" & PaymenID & " AND ID !=" & ID & " AND ID_Uhrada_Typ in (" & PaymentDocTypes.PrijmovyDoklad & "," & PaymentDocTypes.ZalohovaPlatba & ")"
                         If SQL.ScalarInt32 > 0 Then Return New NSCore.General.DeleteRecordResult(False, "Pokladní doklad má vazbu na více daňových dokladů a nelze ho tedy odstranit.")
                     Next
                     For Each PaymenID As Int32 In LinkedPayments
@@ -243,7 +243,7 @@ Namespace Payments
                     ' Deletes every payment row whose ID_Uhrada equals IDPayment with one of the
                     ' two linked types, not the row whose ID is IDPayment. It also returns True
                     ' when no row matched.
-                    SQL.CommandText = "DELETE DOKLADY_Uhrady  WHERE ID_Uhrada=" & IDPayment & " AND ID_Uhrada_Typ in (" & PaymentTypes.PokladniDoklad & "," & PaymentTypes.PrijataZalohovaFaktura & ")"
+                    SQL.CommandText = "DELETE DOKLADY_Uhrady  WHERE ID_Uhrada=" & IDPayment & " AND ID_Uhrada_Typ in (" & PaymentDocTypes.PrijmovyDoklad & "," & PaymentDocTypes.ZalohovaPlatba & ")"
                     SQL.ExecuteNonQuery()
                 End Using
                 Return True

@@ -555,9 +555,6 @@ Namespace Payments
         ''' Another name of NotSetCashOnly: a customer with no payment type set pays in cash.
         ''' </summary>
         Cash = NotSetCashOnly
-        ' Payment kinds (DOKLADY_Uhrady.ID_Uhrada_Typ) linked to a cash document in DOKLADY_PrijmoveDoklady.
-        PokladniDoklad = 3
-        PrijataZalohovaFaktura = 4
     End Enum
 
 End Namespace

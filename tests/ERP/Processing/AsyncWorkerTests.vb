@@ -3,7 +3,7 @@ Imports Ixleza.ERP.Processing
 Public Class AsyncWorkerTests
 
     Private Class CountingProcess
-        Inherits Process
+        Inherits AsyncWorker
 
         Public Registered As Boolean
 

@@ -20,7 +20,7 @@ Namespace Catalogs.Fulltext
     ''' </summary>
     Public Class Index
 
-        Inherits Ixleza.ERP.Processing.ProcessingBase
+        Inherits Ixleza.ERP.Processing.AsyncWorker
 
         Private Engine As New Engine
 

@@ -1,6 +1,6 @@
 Namespace Culture.Maintenance
     Public Class CountrySynchronizer
-        Inherits Ixleza.ERP.Processing.ProcessUnit
+        Inherits Ixleza.ERP.Processing.AsyncWorker
 
         Public Sub New()
             MyBase.New(True, "Country snychornizing", False, Processing.PerformanceImpact.low)

@@ -19,7 +19,7 @@ Namespace Documents.Orders.Supplier
     ''' </summary>
     Public Class BackOrders
 
-        Inherits ProcessAbstract
+        Inherits AsyncWorker
 
         Private Config As BackOrdersConfiguration
 

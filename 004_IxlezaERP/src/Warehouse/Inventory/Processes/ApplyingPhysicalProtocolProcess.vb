@@ -5,7 +5,7 @@ Namespace Warehouse.Inventory.Processes
 	''' applied.
 	''' </summary>
 	Public Class ApplyingPhysicalProtocolProcess
-		Inherits Processing.BackgroundProcess
+		Inherits Processing.AsyncWorker
 
 		Public ProtocolID As Integer = -1
 		Public WarehouseID As Integer = -1

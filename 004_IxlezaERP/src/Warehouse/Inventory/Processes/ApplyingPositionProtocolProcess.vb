@@ -6,7 +6,7 @@ Namespace Warehouse.Inventory.Processes
 	''' Zápis pozičních rozdílů
 	''' </summary>
 	Public Class ApplyingPositionProtocolProcess
-		Inherits Processing.BackgroundProcess
+		Inherits Processing.AsyncWorker
 
 		Public ProtocolID As Integer = -1
 

@@ -7,7 +7,7 @@ Namespace Warehouse.Inventory.Processes
 	''' Zápis zboží bez pozice na pozici, zapisuje se do karet položky, které v datu inventury nemají zapsánu pozici
 	''' </summary>
 	Public Class AssigningWithoutPositionProcess
-		Inherits Processing.BackgroundProcess
+		Inherits Processing.AsyncWorker
 
 		Public InventoryID As Integer = -1
 		Public WarehouseID As Integer = -1

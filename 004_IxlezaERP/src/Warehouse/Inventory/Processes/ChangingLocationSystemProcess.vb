@@ -9,7 +9,7 @@ Namespace Warehouse.Inventory.Processes
 ''' systems or levels ends after the first progress report and changes no data.
 ''' </summary>
 Public Class ChangingLocationSystemProcess
-    Inherits Processing.Process
+    Inherits Processing.AsyncWorker
 
     ''' <summary>
     ''' Stays -1 until Run sets it. Process does nothing for a value of zero or less.

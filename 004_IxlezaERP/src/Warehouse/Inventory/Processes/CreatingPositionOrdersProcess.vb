@@ -6,7 +6,7 @@ Namespace Warehouse.Inventory.Processes
 ''' those positions blocked, twenty positions per round trip.
 ''' </summary>
 Public Class CreatingPositionOrdersProcess
-    Inherits Processing.Process
+    Inherits Processing.AsyncWorker
 
     Public InventoryID As Integer = -1
     Public PositionIDs As New List(Of Integer)

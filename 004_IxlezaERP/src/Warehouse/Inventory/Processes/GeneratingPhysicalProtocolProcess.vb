@@ -6,7 +6,7 @@ Namespace Warehouse.Inventory.Processes
 ''' PhysicalCorrections protocol, 20 item statements per batch.
 ''' </summary>
 Public Class GeneratingPhysicalProtocolProcess
-    Inherits Processing.Process
+    Inherits Processing.AsyncWorker
 
     Public Inventory As DynamicInventory = Nothing
 

@@ -6,7 +6,7 @@ Namespace Warehouse.Inventory.Processes
 ''' writes them as a PositionCorrections protocol.
 ''' </summary>
 Public Class GeneratingPositionProtocolProcess
-    Inherits Processing.Process
+    Inherits Processing.AsyncWorker
 
     Public InventoryID As Integer = -1
 

@@ -8,7 +8,7 @@ Namespace Warehouse.Inventory.Processes
 	''' and stores the matches.
 	''' </summary>
 	Public Class MatchingAutoMatchPositionsProcess
-		Inherits Processing.Process
+		Inherits Processing.AsyncWorker
 
 
 #	Region "Parametry procesu"

@@ -7,7 +7,7 @@ Namespace Warehouse.Inventory.Processes
 	''' entries, then writes them in batches of 50.
 	''' </summary>
 	Public Class PresetChangesProcess
-		Inherits Processing.Process
+		Inherits Processing.AsyncWorker
 
 
 #	Region "Parametry procesu"
