@@ -3,6 +3,7 @@ Imports System.Net.Sockets
 Imports IXLEZA._7.VirtualPrinterMulti
 Imports IXLEZA._7.VirtualPrinterMulti.Core
 Imports IXLEZA._7.VirtualPrinterMulti.Core.Settings
+Imports Ixleza.ERP.Printing.VirtualPrint
 
 Public Class PrintSpoolerTests
 
@@ -20,6 +21,30 @@ Public Class PrintSpoolerTests
         Call New PrintSpooler(con).ProcessPending()
 
         Assert.Contains("NoServer : print jobs not read", File.ReadAllText(Path.Combine(folder, "Error.log")))
+        Directory.Delete(folder, True)
+    End Sub
+
+    <Fact>
+    Public Sub WithNoDatabaseThePassLogsTheUnreadMappingsAndKeepsTheFile()
+        Dim closed As New TcpListener(IPAddress.Loopback, 0)
+        closed.Start()
+        Dim port As Integer = CType(closed.LocalEndpoint, IPEndPoint).Port
+        closed.Stop()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "h16spool_" & Guid.NewGuid.ToString("N"))
+        UI.LoadSettings(folder)
+        Dim con As New IxlezaConnection With {.GUID = "G4", .Nazev = "NoServer", .SQLServer = "localhost", .SQLPort = port, .SQLDatabase = "x", .SQLUser = "u"}
+        Dim saved As New Mappings(Controler.NullDate)
+        saved.Add(New Mapping(12, "Faktura", "PDF", False, False, "", 0, 0, "", False, False, "", 0, 0))
+        Directory.CreateDirectory(UI.ConnectionFolder("G4"))
+        Print.SavePrinterMappings(UI.MappingsFile("G4"), saved, "VP1", Nothing)
+        UI.LoadConnectionFiles(con)
+        Dim fileText As String = File.ReadAllText(UI.MappingsFile("G4"))
+
+        Call New PrintSpooler(con).ProcessPending()
+
+        Assert.Contains("NoServer : printer mappings not read", File.ReadAllText(Path.Combine(folder, "Error.log")))
+        Assert.Equal("PDF", con.PrinterMappings(12).LocalPrinter)
+        Assert.Equal(fileText, File.ReadAllText(UI.MappingsFile("G4")))
         Directory.Delete(folder, True)
     End Sub
 

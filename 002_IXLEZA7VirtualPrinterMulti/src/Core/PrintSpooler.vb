@@ -60,9 +60,11 @@ Public Class PrintSpooler
     End Sub
 
     ''' <summary>
-    ''' One pass over the waiting jobs. A failure to read them is logged and ends the pass.
+    ''' One pass over the waiting jobs, with the row's mappings taken first (LoadMappings). A
+    ''' failure to read the jobs is logged and ends the pass.
     ''' </summary>
     Public Sub ProcessPending()
+        LoadMappings()
         Dim jobs As New DataTable
         Dim com As New SqlClient.SqlCommand
         Try
@@ -84,6 +86,34 @@ Public Class PrintSpooler
             If iStopped Then Exit For
             PrintJob(job)
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Takes the mappings of this virtual printer's NETCOM_VirtualServers row (written by
+    ''' Print.SavePrinterMappings and by the ERP) to Mappings.xml and loads them when the row's
+    ''' MappingsDate, cut to whole seconds as the file's is, is newer than the profile's. A failure
+    ''' or a row without them is logged, and the file and the mappings stay.
+    ''' </summary>
+    Private Sub LoadMappings()
+        Dim com As New SqlClient.SqlCommand
+        Try
+            com.Connection = Database.Connection(iConnection)
+            com.CommandText = "SELECT Mappings, MappingsDate FROM NETCOM_VirtualServers WHERE LTRIM(RTRIM(VirtualServer))=@VirtualServer"
+            com.Parameters.AddWithValue("@VirtualServer", UI.VirtualPrinterName)
+            Using rd As SqlClient.SqlDataReader = com.ExecuteReader
+                If Not rd.Read Then Throw New Exception("no row of " & UI.VirtualPrinterName & " in NETCOM_VirtualServers")
+                Dim data As XDocument = XDocument.Parse(CStr(rd("Mappings")))
+                Dim rowDate As Date = CDate(rd("MappingsDate"))
+                If rowDate.AddTicks(-(rowDate.Ticks Mod TimeSpan.TicksPerSecond)) > iConnection.PrinterMappings.MappingsDate Then
+                    data.Save(UI.MappingsFile(iConnection.GUID))
+                    iConnection.PrinterMappings = Controler.LoadPrinterMappings(UI.MappingsFile(iConnection.GUID))
+                End If
+            End Using
+        Catch ex As Exception
+            ErrorLogger.Log(iConnection.Nazev & " : printer mappings not read : " & ex.Message)
+        Finally
+            Database.Close(com)
+        End Try
     End Sub
 
     Private Sub PrintJob(ByVal job As DataRow)
