@@ -8,7 +8,7 @@ Imports Ixleza.ERP.Printing.VirtualPrint
 Public Class PrintSpoolerTests
 
     <Fact>
-    Public Sub WithNoDatabaseThePassLogsTheFailureAndReturns()
+    Public Sub WithNoDatabaseThePassLogsItsFailuresAndKeepsTheMappingsFile()
         Dim closed As New TcpListener(IPAddress.Loopback, 0)
         closed.Start()
         Dim port As Integer = CType(closed.LocalEndpoint, IPEndPoint).Port
@@ -17,34 +17,20 @@ Public Class PrintSpoolerTests
         Directory.CreateDirectory(folder)
         UI.LoadSettings(folder)
         Dim con As New IxlezaConnection With {.GUID = "G3", .Nazev = "NoServer", .SQLServer = "localhost", .SQLPort = port, .SQLDatabase = "x", .SQLUser = "u"}
-
-        Call New PrintSpooler(con).ProcessPending()
-
-        Assert.Contains("NoServer : print jobs not read", File.ReadAllText(Path.Combine(folder, "Error.log")))
-        Directory.Delete(folder, True)
-    End Sub
-
-    <Fact>
-    Public Sub WithNoDatabaseThePassLogsTheUnreadMappingsAndKeepsTheFile()
-        Dim closed As New TcpListener(IPAddress.Loopback, 0)
-        closed.Start()
-        Dim port As Integer = CType(closed.LocalEndpoint, IPEndPoint).Port
-        closed.Stop()
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "h16spool_" & Guid.NewGuid.ToString("N"))
-        UI.LoadSettings(folder)
-        Dim con As New IxlezaConnection With {.GUID = "G4", .Nazev = "NoServer", .SQLServer = "localhost", .SQLPort = port, .SQLDatabase = "x", .SQLUser = "u"}
         Dim saved As New Mappings(Controler.NullDate)
         saved.Add(New Mapping(12, "Faktura", "PDF", False, False, "", 0, 0, "", False, False, "", 0, 0))
-        Directory.CreateDirectory(UI.ConnectionFolder("G4"))
-        Print.SavePrinterMappings(UI.MappingsFile("G4"), saved, "VP1", Nothing)
+        Directory.CreateDirectory(UI.ConnectionFolder("G3"))
+        Print.SavePrinterMappings(UI.MappingsFile("G3"), saved, "VP1", Nothing)
         UI.LoadConnectionFiles(con)
-        Dim fileText As String = File.ReadAllText(UI.MappingsFile("G4"))
+        Dim fileText As String = File.ReadAllText(UI.MappingsFile("G3"))
 
         Call New PrintSpooler(con).ProcessPending()
 
-        Assert.Contains("NoServer : printer mappings not read", File.ReadAllText(Path.Combine(folder, "Error.log")))
+        Dim log As String = File.ReadAllText(Path.Combine(folder, "Error.log"))
+        Assert.Contains("NoServer : printer mappings not read", log)
+        Assert.Contains("NoServer : print jobs not read", log)
         Assert.Equal("PDF", con.PrinterMappings(12).LocalPrinter)
-        Assert.Equal(fileText, File.ReadAllText(UI.MappingsFile("G4")))
+        Assert.Equal(fileText, File.ReadAllText(UI.MappingsFile("G3")))
         Directory.Delete(folder, True)
     End Sub
 
