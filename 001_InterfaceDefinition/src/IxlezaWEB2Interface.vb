@@ -1783,11 +1783,11 @@ Public Interface IxlezaWEB2Interface
             iIDPartner = IDPartner
             iIDPartnerProvozovna = IDPartnerProvozovna
             iAdminName = AdminName
-            ' Here only negative values are mapped to -1, so an idParent of 0 is kept as 0.
-            ' For example, -3 gives -1 and 0 gives 0. Code that tests IDParent = -1 will
-            ' therefore answer differently for a parent of 0, depending on which constructor
+            ' Here zero and negative values are mapped to -1, so an idParent of 0 is read back as -1.
+            ' For example, -3 gives -1 and 0 gives -1. Code that tests IDParent = -1 will
+            ' therefore answer the same for a parent of 0, whichever constructor
             ' built the object.
-            _IDParent = CInt(IIf(idParent < 0, -1, idParent))
+            _IDParent = CInt(IIf(idParent <= 0, -1, idParent))
             _EnableRegistration = EnableRegistration
             Roles = New List(Of String)
         End Sub
@@ -1798,9 +1798,9 @@ Public Interface IxlezaWEB2Interface
             iIDPartnerProvozovna = IDPartnerProvozovna
             iAdminName = AdminName
             iAdminSignature = AdminSigniture
-            ' Same rule as the five-argument constructor: only negative values become -1, and
-            ' a parent of 0 is stored as 0.
-            _IDParent = CInt(IIf(idParent < 0, -1, idParent))
+            ' Same rule as the other constructors: zero and negative values become -1, so
+            ' a parent of 0 is stored as -1.
+            _IDParent = CInt(IIf(idParent <= 0, -1, idParent))
             _EnableRegistration = EnableRegistration
             Roles = New List(Of String)
         End Sub
