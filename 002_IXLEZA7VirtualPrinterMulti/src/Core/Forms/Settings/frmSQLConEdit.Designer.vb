@@ -201,7 +201,7 @@ Partial Class frmSQLConEdit
     '
     Me.nmSQLPort.Location = New System.Drawing.Point(134, 46)
     Me.nmSQLPort.MaskInput = "nnnnn"
-    Me.nmSQLPort.MaxValue = 65555
+    Me.nmSQLPort.MaxValue = 65535
     Me.nmSQLPort.MinValue = 0
     Me.nmSQLPort.Name = "nmSQLPort"
     Me.nmSQLPort.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
@@ -485,7 +485,7 @@ Partial Class frmSQLConEdit
     '
     Me.nmSQLFilesPort.Location = New System.Drawing.Point(134, 71)
     Me.nmSQLFilesPort.MaskInput = "nnnnn"
-    Me.nmSQLFilesPort.MaxValue = 65555
+    Me.nmSQLFilesPort.MaxValue = 65535
     Me.nmSQLFilesPort.MinValue = 0
     Me.nmSQLFilesPort.Name = "nmSQLFilesPort"
     Me.nmSQLFilesPort.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
