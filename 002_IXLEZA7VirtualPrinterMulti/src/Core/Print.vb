@@ -355,7 +355,7 @@ Public Class Print
                         End If
 
                         Select Case _DuplexType
-                            Case DuplexType.Default Or DuplexType.Inherit
+                            Case DuplexType.Default, DuplexType.Inherit
                                 rpt.PrintOptions.PrinterDuplex = PrinterDuplex.Default
                             Case DuplexType.Vertical
                                 rpt.PrintOptions.PrinterDuplex = PrinterDuplex.Vertical
@@ -399,7 +399,7 @@ Public Class Print
 
                         ' Trailing CR and LF are stripped so exactly one newline ends the text
                         ' before the configured line feeds are added.
-                        While Mid(PrintText, PrintText.Length, 1) = Chr(10) Or Mid(PrintText, PrintText.Length, 1) = Chr(13)
+                        While PrintText.Length > 0 AndAlso (Mid(PrintText, PrintText.Length, 1) = Chr(10) Or Mid(PrintText, PrintText.Length, 1) = Chr(13))
                             PrintText = Mid(PrintText, 1, PrintText.Length - 1)
                         End While
                         PrintText = PrintText & vbNewLine
@@ -685,16 +685,17 @@ Public Class Print
         CmdStartInfo.RedirectStandardOutput = True
         CmdStartInfo.CreateNoWindow = True
 
-        Dim CmdProcess As Process = Process.Start(CmdStartInfo)
-        Dim CmdStandardInput As StreamWriter = CmdProcess.StandardInput
-        Dim CmdStandardOutput As StreamReader = CmdProcess.StandardOutput
+        Using CmdProcess As Process = Process.Start(CmdStartInfo)
+            Dim CmdStandardInput As StreamWriter = CmdProcess.StandardInput
+            Dim CmdStandardOutput As StreamReader = CmdProcess.StandardOutput
 
-        ' The command reaches cmd through standard input. Closing the stream ends that input, so
-        ' cmd exits after this one command and ReadToEnd can return. The caller blocks until then,
-        ' and Result also holds cmd's banner and prompt lines.
-        CmdStandardInput.WriteLine(Command)
-        CmdStandardInput.Close()
-        Result = CmdStandardOutput.ReadToEnd
+            ' The command reaches cmd through standard input. Closing the stream ends that input, so
+            ' cmd exits after this one command and ReadToEnd can return. The caller blocks until then,
+            ' and Result also holds cmd's banner and prompt lines.
+            CmdStandardInput.WriteLine(Command)
+            CmdStandardInput.Close()
+            Result = CmdStandardOutput.ReadToEnd
+        End Using
 
         Return Result
     End Function
@@ -703,12 +704,14 @@ Public Class Print
     ''' Sends the file line by line to PortName and throws when the file does not exist.
     ''' </summary>
     Public Shared Sub PrintDirectToPort(ByVal FileName As String, ByVal PortName As String)
+        Dim COMPort As SerialPort = Nothing
+        Dim sr As StreamReader = Nothing
         Try
             If System.IO.File.Exists(FileName) = False Then Throw New Exception("DirectPrint : Vstupní soubor nebyl nalezen.")
-            Dim COMPort As New SerialPort(PortName)
+            COMPort = New SerialPort(PortName)
             COMPort.Open()
 
-            Dim sr As StreamReader = New StreamReader(FileName)
+            sr = New StreamReader(FileName)
             Dim line As String
             line = sr.ReadLine()
             Do While (Not (line) Is Nothing)
@@ -732,6 +735,9 @@ Public Class Print
             COMPort = Nothing
         Catch ex As Exception
             Throw ex
+        Finally
+            If sr IsNot Nothing Then sr.Dispose()
+            If COMPort IsNot Nothing Then COMPort.Dispose()
         End Try
     End Sub
 
