@@ -106,7 +106,10 @@ Public MustInherit Class Email
 
                 client.ServerCertificateValidationCallback = Function(mysender, certificate, chain, sslPolicyErrors) sslPolicyErrors = System.Net.Security.SslPolicyErrors.None
                 client.CheckCertificateRevocation = False
-                If Msg.Sender.SMTPUseSSL = True Or Msg.Sender.SMTPStartTLS = True Then
+                client.Timeout = (Msg.ConnectTimeout * 1000)
+                If Msg.Sender.SMTPStartTLS = True And Msg.Sender.SMTPServerPort <> 465 Then
+                    client.Connect(Msg.Sender.SMTPServer, Msg.Sender.SMTPServerPort, MailKit.Security.SecureSocketOptions.StartTls)
+                ElseIf Msg.Sender.SMTPUseSSL = True Or Msg.Sender.SMTPStartTLS = True Then
                     client.Connect(Msg.Sender.SMTPServer, Msg.Sender.SMTPServerPort, MailKit.Security.SecureSocketOptions.Auto)
                 Else
                     client.Connect(Msg.Sender.SMTPServer, Msg.Sender.SMTPServerPort, MailKit.Security.SecureSocketOptions.None)
@@ -115,7 +118,6 @@ Public MustInherit Class Email
                 If Msg.Sender.SMTPServerLogin.Length > 0 And Msg.Sender.SMTPServerPass.Length > 0 Then
                     client.Authenticate(Msg.Sender.SMTPServerLogin, Msg.Sender.SMTPServerPass)
                 End If
-                client.Timeout = (Msg.ConnectTimeout * 1000)
                 client.Send(emailObj)
 
                 If Me.SentInfo IsNot Nothing Then Me.SentInfo.IsSent = True
