@@ -91,8 +91,8 @@ Namespace Communication.Email.Report
                     HTML = HTML & "<tr><td>&nbsp;</td></tr>"
                     HTML = HTML & "</table>"
                 Next
-                HTML = HTML & "</tr>"
                 HTML = HTML & "</td>"
+                HTML = HTML & "</tr>"
                 HTML = HTML & "</table> "
                 HTML = HTML & "</body>"
                 HTML = HTML & "</html>"
