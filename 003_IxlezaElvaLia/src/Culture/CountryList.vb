@@ -45,6 +45,7 @@ Public MustInherit Class CountryList : Inherits List(Of CountryInfo)
                     End Select
                     Dim [Global] As Integer = 0
                     Dim CrInfo As CountryInfo = InternalList(Country)
+                    CrInfo.Flag = CountryInfoFlags.other
                     InitializeCountryInternal(CrInfo)
 
                     If ([Global] = 0) Then
