@@ -344,11 +344,11 @@ Namespace Documents
                 Return iVATRate
             End Get
             Set(ByVal nV As Double)
-                RaiseEvent PropertyChanged(Me)
                 If SuspendReceiveData Then Exit Property
 
                 iVATRate = nV
                 Calculate(nV, ValueType.VatRate)
+                RaiseEvent PropertyChanged(Me)
             End Set
         End Property
 
@@ -928,16 +928,16 @@ Namespace Documents
                                 VATFromBrutto(False)
 
                             Case ValueColumns.ForeignCurrency
-                                iUnitPriceCustomerForeign = Math.Round(iUnitPriceRetailForeign - (((iUnitPriceRetailForeign / 100) * iDiscountPercent)), RoundDigits)
-                                iTotalPriceCustomerForeign = Math.Round(iUnitPriceCustomerForeign * QuantityPositive, RoundDigits)
+                                iUnitPriceCustomerForeign = Math.Round(iUnitPriceRetailForeign - (((iUnitPriceRetailForeign / 100) * iDiscountPercent)), RoundDigitsForeign)
+                                iTotalPriceCustomerForeign = Math.Round(iUnitPriceCustomerForeign * QuantityPositive, RoundDigitsForeign)
                                 iUnitDiscountValueForeign = iUnitPriceRetailForeign - iUnitPriceCustomerForeign
                                 iTotalDiscountValueForeign = iTotalPriceRetailForeign - iTotalPriceCustomerForeign
                                 FromForeignToBase(False, False)
                                 VATFromNetto(False)
 
                             Case ValueColumns.ForeignCurrencyIncVAT
-                                iUnitPriceCustomerIncVATForeign = Math.Round(iUnitPriceRetailIncVATForeign - (((iUnitPriceRetailIncVATForeign / 100) * iDiscountPercent)), RoundDigits)
-                                iTotalPriceCustomerIncVATForeign = Math.Round(iUnitPriceCustomerIncVATForeign * QuantityPositive, RoundDigits)
+                                iUnitPriceCustomerIncVATForeign = Math.Round(iUnitPriceRetailIncVATForeign - (((iUnitPriceRetailIncVATForeign / 100) * iDiscountPercent)), RoundDigitsForeign)
+                                iTotalPriceCustomerIncVATForeign = Math.Round(iUnitPriceCustomerIncVATForeign * QuantityPositive, RoundDigitsForeign)
                                 iUnitDiscountValueIncVATForeign = iUnitPriceRetailIncVATForeign - iUnitPriceCustomerIncVATForeign
                                 iTotalDiscountValueIncVATForeign = iTotalPriceRetailIncVATForeign - iTotalPriceCustomerIncVATForeign
                                 FromForeignToBase(False, True)
@@ -1152,14 +1152,14 @@ Namespace Documents
             iTotalPriceCustomerIncVAT = Math.Round(iTotalPriceCustomer * VatMultiplyer, RoundDigits)
 
             If IncludeRetailPrice Then
-                iTotalPriceRetailIncVATForeign = Math.Round(iTotalPriceRetailForeign * VatMultiplyer, RoundDigits)
-                iUnitPriceRetailIncVATForeign = Math.Round(iUnitPriceRetailForeign * VatMultiplyer, RoundDigits)
+                iTotalPriceRetailIncVATForeign = Math.Round(iTotalPriceRetailForeign * VatMultiplyer, RoundDigitsForeign)
+                iUnitPriceRetailIncVATForeign = Math.Round(iUnitPriceRetailForeign * VatMultiplyer, RoundDigitsForeign)
             End If
 
-            iUnitDiscountValueIncVATForeign = Math.Round(iUnitDiscountValueForeign * VatMultiplyer, RoundDigits)
-            iTotalDiscountValueIncVATForeign = Math.Round(iTotalDiscountValueForeign * VatMultiplyer, RoundDigits)
-            iUnitPriceCustomerIncVATForeign = Math.Round(iUnitPriceCustomerForeign * VatMultiplyer, RoundDigits)
-            iTotalPriceCustomerIncVATForeign = Math.Round(iTotalPriceCustomerForeign * VatMultiplyer, RoundDigits)
+            iUnitDiscountValueIncVATForeign = Math.Round(iUnitDiscountValueForeign * VatMultiplyer, RoundDigitsForeign)
+            iTotalDiscountValueIncVATForeign = Math.Round(iTotalDiscountValueForeign * VatMultiplyer, RoundDigitsForeign)
+            iUnitPriceCustomerIncVATForeign = Math.Round(iUnitPriceCustomerForeign * VatMultiplyer, RoundDigitsForeign)
+            iTotalPriceCustomerIncVATForeign = Math.Round(iTotalPriceCustomerForeign * VatMultiplyer, RoundDigitsForeign)
         End Sub
 
         ''' <summary>
@@ -1180,14 +1180,14 @@ Namespace Documents
             iTotalPriceCustomer = Math.Round(iTotalPriceCustomerIncVAT / VatMultiplyer, RoundDigits)
 
             If IncludeRetailPrice Then
-                iTotalPriceRetailForeign = Math.Round(iTotalPriceRetailIncVATForeign / VatMultiplyer, RoundDigits)
-                iUnitPriceRetailForeign = Math.Round(iUnitPriceRetailIncVATForeign / VatMultiplyer, RoundDigits)
+                iTotalPriceRetailForeign = Math.Round(iTotalPriceRetailIncVATForeign / VatMultiplyer, RoundDigitsForeign)
+                iUnitPriceRetailForeign = Math.Round(iUnitPriceRetailIncVATForeign / VatMultiplyer, RoundDigitsForeign)
             End If
 
-            iUnitDiscountValueForeign = Math.Round(iUnitDiscountValueIncVATForeign / VatMultiplyer, RoundDigits)
-            iTotalDiscountValueForeign = Math.Round(iTotalDiscountValueIncVATForeign / VatMultiplyer, RoundDigits)
-            iUnitPriceCustomerForeign = Math.Round(iUnitPriceCustomerIncVATForeign / VatMultiplyer, RoundDigits)
-            iTotalPriceCustomerForeign = Math.Round(iTotalPriceCustomerIncVATForeign / VatMultiplyer, RoundDigits)
+            iUnitDiscountValueForeign = Math.Round(iUnitDiscountValueIncVATForeign / VatMultiplyer, RoundDigitsForeign)
+            iTotalDiscountValueForeign = Math.Round(iTotalDiscountValueIncVATForeign / VatMultiplyer, RoundDigitsForeign)
+            iUnitPriceCustomerForeign = Math.Round(iUnitPriceCustomerIncVATForeign / VatMultiplyer, RoundDigitsForeign)
+            iTotalPriceCustomerForeign = Math.Round(iTotalPriceCustomerIncVATForeign / VatMultiplyer, RoundDigitsForeign)
         End Sub
 
         ''' <summary>
