@@ -747,15 +747,15 @@ Public MustInherit Class DocumentItemBase
                         FromBaseToForeign(False, True)
                         VATFromBrutto(False)
                     Case ValueColumns.ForeignCurrency
-                        iUnitPriceCustomerForeign = Math.Round(iUnitPriceRetailForeign - (iUnitPriceRetailForeign / 100 * iDiscountPercent), RoundDigits)
-                        iTotalPriceCustomerForeign = Math.Round(iUnitPriceCustomerForeign * iQuantitytmp, RoundDigits)
+                        iUnitPriceCustomerForeign = Math.Round(iUnitPriceRetailForeign - (iUnitPriceRetailForeign / 100 * iDiscountPercent), RoundDigitsForeign)
+                        iTotalPriceCustomerForeign = Math.Round(iUnitPriceCustomerForeign * iQuantitytmp, RoundDigitsForeign)
                         iUnitDiscountValueForeign = iUnitPriceRetailForeign - iUnitPriceCustomerForeign
                         iTotalDiscountValueForeign = iTotalPriceRetailForeign - iTotalPriceCustomerForeign
                         FromForeignToBase(False, False)
                         VATFromNetto(False)
                     Case ValueColumns.ForeignCurrencyIncVAT
-                        iUnitPriceCustomerIncVATForeign = Math.Round(iUnitPriceRetailIncVATForeign - (iUnitPriceRetailIncVATForeign / 100 * iDiscountPercent), RoundDigits)
-                        iTotalPriceCustomerIncVATForeign = Math.Round(iUnitPriceCustomerIncVATForeign * iQuantitytmp, RoundDigits)
+                        iUnitPriceCustomerIncVATForeign = Math.Round(iUnitPriceRetailIncVATForeign - (iUnitPriceRetailIncVATForeign / 100 * iDiscountPercent), RoundDigitsForeign)
+                        iTotalPriceCustomerIncVATForeign = Math.Round(iUnitPriceCustomerIncVATForeign * iQuantitytmp, RoundDigitsForeign)
                         iUnitDiscountValueIncVATForeign = iUnitPriceRetailIncVATForeign - iUnitPriceCustomerIncVATForeign
                         iTotalDiscountValueIncVATForeign = iTotalPriceRetailIncVATForeign - iTotalPriceCustomerIncVATForeign
                         FromForeignToBase(False, True)
@@ -940,13 +940,13 @@ Public MustInherit Class DocumentItemBase
         iUnitPriceCustomerIncVAT = Math.Round(iUnitPriceCustomer * VATFactor, RoundDigits)
         iTotalPriceCustomerIncVAT = Math.Round(iTotalPriceCustomer * VATFactor, RoundDigits)
         If IncludeRetailPrice Then
-            iTotalPriceRetailIncVATForeign = Math.Round(iTotalPriceRetailForeign * VATFactor, RoundDigits)
-            iUnitPriceRetailIncVATForeign = Math.Round(iUnitPriceRetailForeign * VATFactor, RoundDigits)
+            iTotalPriceRetailIncVATForeign = Math.Round(iTotalPriceRetailForeign * VATFactor, RoundDigitsForeign)
+            iUnitPriceRetailIncVATForeign = Math.Round(iUnitPriceRetailForeign * VATFactor, RoundDigitsForeign)
         End If
-        iUnitDiscountValueIncVATForeign = Math.Round(iUnitDiscountValueForeign * VATFactor, RoundDigits)
-        iTotalDiscountValueIncVATForeign = Math.Round(iTotalDiscountValueForeign * VATFactor, RoundDigits)
-        iUnitPriceCustomerIncVATForeign = Math.Round(iUnitPriceCustomerForeign * VATFactor, RoundDigits)
-        iTotalPriceCustomerIncVATForeign = Math.Round(iTotalPriceCustomerForeign * VATFactor, RoundDigits)
+        iUnitDiscountValueIncVATForeign = Math.Round(iUnitDiscountValueForeign * VATFactor, RoundDigitsForeign)
+        iTotalDiscountValueIncVATForeign = Math.Round(iTotalDiscountValueForeign * VATFactor, RoundDigitsForeign)
+        iUnitPriceCustomerIncVATForeign = Math.Round(iUnitPriceCustomerForeign * VATFactor, RoundDigitsForeign)
+        iTotalPriceCustomerIncVATForeign = Math.Round(iTotalPriceCustomerForeign * VATFactor, RoundDigitsForeign)
     End Sub
     ''' <summary>
     ''' Inverse of VATFromNetto: excl-VAT values come from incl-VAT values in both currencies. The
