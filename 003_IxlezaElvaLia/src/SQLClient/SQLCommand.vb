@@ -492,18 +492,14 @@ Namespace SQLClient
                     End If
                 Catch ex As Exception
                     Trans.Rollback()
-                    If Attempt <= Attempts Then
-                        Return Me.ExecuteScalar(Attempts, Attempt + 1)
-                    Else
-                        Throw ex
-                    End If
+                    Throw ex
                 End Try
             End Using
         End Function
 
         ''' <summary>
         ''' This is not asynchronous for the caller. It starts a thread and polls every millisecond
-        ''' while that thread is Running, then returns the thread's result or rethrows its
+        ''' while that thread is alive, then returns the thread's result or rethrows its
         ''' exception. The flags are reset in Finally so the next call starts clean.
         ''' </summary>
         Public Function ExecuteScalarAsync() As Object
@@ -511,7 +507,7 @@ Namespace SQLClient
                 THR = New System.Threading.Thread(AddressOf ExecuteScalarInternal)
                 THR.Start()
 
-                Do While THR.ThreadState = Threading.ThreadState.Running
+                Do While THR.IsAlive
                     System.Threading.Thread.Sleep(1)
                 Loop
 
@@ -554,7 +550,8 @@ Namespace SQLClient
                 End If
             Catch ex As Exception
                 ' An exception raised after Cancel is dropped, and the caller then gets
-                ' ExecuteScalarResult as it stands instead of an error.
+                ' Nothing instead of an error.
+                Me.ExecuteScalarResult = Nothing
                 If Me.THRCanceled = False Then Me.THRException = ex
             Finally
                 Me.iIsExecuting = False
@@ -694,7 +691,7 @@ Namespace SQLClient
                 THR = New System.Threading.Thread(AddressOf ExecuteReaderInternal)
                 THR.Start()
 
-                Do While THR.ThreadState = Threading.ThreadState.Running
+                Do While THR.IsAlive
                     System.Threading.Thread.Sleep(1)
                 Loop
 
@@ -819,8 +816,8 @@ Namespace SQLClient
         End Sub
 
         Private Function ExecuteTableInternal(ByVal TableName As String) As DataTable
+            Dim DRead As SqlDataReader = Nothing
             Try
-                Dim DRead As SqlDataReader = Nothing
                 ' This takes two round trips. A SchemaOnly execution builds typed columns, then a
                 ' full execution fills the rows. In the schema table, column 0 is ColumnName and
                 ' column 12 is DataType. The query must yield unique column names, since DataTable
@@ -845,12 +842,14 @@ Namespace SQLClient
                 Return iReturn
             Catch ex As Exception
                 Throw ex
+            Finally
+                If DRead IsNot Nothing AndAlso Not DRead.IsClosed Then DRead.Close()
             End Try
         End Function
 
         Private Sub ReloadTableInternal(ByRef Table As DataTable)
+            Dim DRead As SqlDataReader = Nothing
             Try
-                Dim DRead As SqlDataReader = Nothing
                 ' Values are added by position, so the table's columns must match the result's
                 ' count and order. BeginLoadData suspends notifications, index upkeep and
                 ' constraints until EndLoadData, which runs in Finally even on failure.
@@ -866,6 +865,7 @@ Namespace SQLClient
             Catch ex As Exception
                 Throw ex
             Finally
+                If DRead IsNot Nothing AndAlso Not DRead.IsClosed Then DRead.Close()
                 Table.EndLoadData()
             End Try
         End Sub
@@ -886,13 +886,13 @@ Namespace SQLClient
         Private Function ExecuteReaderRepeated(ByVal Attempts As Integer, ByVal Attempt As Integer) As SqlDataReader
             Me.iIsExecuting = True
             Try
-                ' Only the underlying SqlConnection is replaced here, without going through
-                ' CheckConnection. The Connection property keeps its previous wrapper.
+                ' The connection is replaced here without going through CheckConnection. The
+                ' Connection property holds the new wrapper, so Dispose releases it.
                 If Me._cm.Connection Is Nothing Then
-                    Me._cm.Connection = New SQLConnection(Me.Source).cn
+                    Me.Connection = New SQLConnection(Me.Source)
                 Else
                     If Not Me._cm.Connection.State = ConnectionState.Open Then
-                        Me._cm.Connection = New SQLConnection(Me.Source).cn
+                        Me.Connection = New SQLConnection(Me.Source)
                     End If
                 End If
                 If Me.Debugger.Enabled Then
@@ -1057,15 +1057,13 @@ Namespace SQLClient
                 Return iReturn
             Catch ex As Exception
                 If Me.TransactionEnabled AndAlso Trans IsNot Nothing Then Trans.Rollback()
-                If Attempt < Attempts Then
-                    Return ExecuteNonQueryAsync(Attempts, Attempt + 1).Result()
-                Else
-                    Throw ex
-                End If
+                If Attempt >= Attempts Then Throw ex
+                ' Otherwise the next attempt is awaited below, since Await cannot appear in Catch.
             Finally
                 Me.iIsExecuting = False
                 If Not Trans Is Nothing Then Trans.Dispose()
             End Try
+            Return Await ExecuteNonQueryAsync(Attempts, Attempt + 1)
         End Function
 
 
@@ -1117,7 +1115,7 @@ Namespace SQLClient
                     Dim TS As TimeSpan = New TimeSpan(Date.Now.Ticks - Start.Ticks)
                     Me.RaiseSQLEvent(TS)
                 Else
-                    iReturn = Me._cm.ExecuteScalar
+                    iReturn = Await Me._cm.ExecuteScalarAsync
                 End If
 
                 If iReturn Is Nothing Then
