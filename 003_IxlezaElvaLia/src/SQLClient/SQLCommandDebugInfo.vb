@@ -24,7 +24,7 @@ Public Class SQLCommandDebugInfo
             Dim mb As System.Reflection.MethodBase = f.GetMethod
             If mb.ReflectedType.FullName.Contains("Ixleza") Or mb.ReflectedType.FullName.Contains("Core.") Then
                 m &= mb.ReflectedType.FullName & "." & mb.Name & vbCrLf
-                If mb.ReflectedType.FullName.Contains("SQLCommand") = False And mb.ReflectedType.FullName.Contains(".get_DBValue") = False Then
+                If mb.ReflectedType.FullName.Contains("SQLCommand") = False And (mb.ReflectedType.FullName & "." & mb.Name).Contains(".get_DBValue") = False Then
                     If m2.Length = 0 Then m2 = mb.ReflectedType.FullName
                 End If
             End If
