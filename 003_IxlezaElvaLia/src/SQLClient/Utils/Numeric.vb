@@ -41,7 +41,7 @@ Public Class Numeric
         If Double.IsNaN(num) Or Double.IsPositiveInfinity(num) Or Double.IsNegativeInfinity(num) Or Double.IsInfinity(num) Then Return "0"
         Dim Text As String = num.ToString.Replace(" ", "")
         If Text.Contains(".") Or Text.Contains(",") Then
-            Return num.ToString("F" & Digits).PadRight(Digits + 4, "0"c).Replace(",", ".")
+            Return num.ToString("F" & Digits).PadRight(If(Digits > 0, Digits + 4, 0), "0"c).Replace(",", ".")
         Else
             Return num.ToString("#0.00").Replace(",", ".")
         End If
