@@ -769,12 +769,12 @@ Public Module TypeExtensions
 
                     ' Graphics.FromImage throws for images with an indexed pixel format, and the
                     ' Catch rethrows that exception.
-                    Dim objGr As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(rtnImg)
+                    Using objGr As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(rtnImg)
 
                     objGr.SmoothingMode = Drawing.Drawing2D.SmoothingMode.AntiAlias
                     objGr.TextRenderingHint = Drawing.Text.TextRenderingHint.ClearTypeGridFit
 
-                    Dim objSF As New Drawing.StringFormat()
+                    Using objSF As New Drawing.StringFormat()
                     objSF.Alignment = Drawing.StringAlignment.Center
                     objSF.LineAlignment = Drawing.StringAlignment.Center
                     objSF.FormatFlags = Drawing.StringFormatFlags.NoWrap
@@ -783,8 +783,12 @@ Public Module TypeExtensions
 
                     ' The text is drawn centred on one line in 24 pt bold white Arial, the same
                     ' size whatever the image size.
-                    objGr.DrawString(Text, New System.Drawing.Font("Arial", 24, Drawing.FontStyle.Bold, Drawing.GraphicsUnit.Point), _
-                    New Drawing.SolidBrush(Drawing.Color.FromArgb(Opacity, Drawing.Color.White)), ImgRect, objSF)
+                    Using objFont As New System.Drawing.Font("Arial", 24, Drawing.FontStyle.Bold, Drawing.GraphicsUnit.Point), _
+                    objBrush As New Drawing.SolidBrush(Drawing.Color.FromArgb(Opacity, Drawing.Color.White))
+                    objGr.DrawString(Text, objFont, objBrush, ImgRect, objSF)
+                    End Using
+                    End Using
+                    End Using
 
                 End If
 
