@@ -29,7 +29,7 @@ Namespace Accounting
         Public Shared Function Delete(ID As Integer) As Boolean
             Try
                 Using SQL As New SQLClient.SQLCommand
-                    SQL.CommandText = "SELECT Count(ID) FROM [UCTO_Predkontace] with (nolock) WHERE ID=" & ID
+                    SQL.CommandText = "DELETE FROM [UCTO_Predkontace] WHERE ID=" & ID
                     Call SQL.ExecuteNonQuery(3)
                     Return True
                 End Using
