@@ -80,13 +80,13 @@ Namespace Accounting
 
                     End If
                 End Using
-                ' -1 means neither side was selected, and 0 means the update threw. Callers can
+                ' -1 means neither side was selected, and -2 means the update threw. Callers can
                 ' tell these apart from the update result.
                 Return -1
 
             Catch ex As Exception
                 Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod())
-                Return 0
+                Return -2
             End Try
         End Function
 
