@@ -136,13 +136,13 @@ Public Class EETProcessBase
                         UI.EETFileLogger(DOCRequest.IDDoc, "CORE: SendTaxDocSingle", "Opakované odeslání", CStr(RepeatCounter))
                     End If
                     RepeatCounter += 1
-                    SendTaxDocSingleBase(DOCRequest, UIActive, ForceEETDisable, RepeatCounter)
+                    Return SendTaxDocSingleBase(DOCRequest, UIActive, ForceEETDisable, RepeatCounter)
                 End If
                 If FileLoggerActive Then
                     UI.EETFileLogger(DOCRequest.IDDoc, "CORE: SendTaxDocSingle", "Update DB", "")
                 End If
-                ' Every attempt that reaches here writes its own response to the DB, including
-                ' attempts that recursed.
+                ' Every attempt that reaches here writes its own response to the DB. Attempts that
+                ' recursed return the retry's response and do not reach here.
                 UI.UpdateEETStatusInDB(Response)
             Else
                 Response.PrintAllowed = True
