@@ -42,8 +42,9 @@ Public Class EETUtils
                         Dim parameters = New CspParameters With {
                             .ProviderName = "Microsoft Enhanced RSA and AES Cryptographic Provider"
                         }
-                        Dim keyPair As New RSACryptoServiceProvider(parameters)
-                        keyPair.ImportParameters(keyInfo)
+                        Using keyPair As New RSACryptoServiceProvider(parameters)
+                            keyPair.ImportParameters(keyInfo)
+                        End Using
                     End If
                 Next
             Catch
