@@ -216,9 +216,9 @@ Namespace Accounting
         Receivables = 2
         Warehouse_Income = 3
         Warehouse_Outcome = 4
-        <Description("Banka")>
-        Treasure = 5
         <Description("Pokladna")>
+        Treasure = 5
+        <Description("Banka")>
         Bank = 6
         AdvancePayments = 7
         <Description("Převodové účty")>
