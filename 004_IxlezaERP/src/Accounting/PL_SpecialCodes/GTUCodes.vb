@@ -13,15 +13,15 @@ Namespace Accounting.PL_SpecialCodes
         ''' </summary>
         Public Shared ReadOnly Property GetGTUCodes(IDDoklad As Int32) As String
             Get
-                ' Returns "" both when the document has no row and when the query fails. The error
-                ' is only logged, so callers cannot tell the two apart.
+                ' Returns "" when the document has no row. When the query fails the error
+                ' is logged and raised to the caller.
                 Try
                     Using cmd = New SQLCommand("SELECT GTUCodes FROM DOKLADY_CustomInfo with (nolock) WHERE ID_Doklad=" & IDDoklad)
                         Return cmd.ScalarString("")
                     End Using
                 Catch ex As Exception
                     Logger.LogEx(ex, MethodBase.GetCurrentMethod)
-                    Return ""
+                    Throw
                 End Try
             End Get
         End Property
@@ -32,7 +32,7 @@ Namespace Accounting.PL_SpecialCodes
             Set(value As String)
                 ' Updates the document's row if one exists. Otherwise it inserts a row whose ID is
                 ' one above the current maximum, so the first row gets ID 1. Failures are logged
-                ' and not raised, so a failed save does not reach the caller.
+                ' and raised to the caller.
                 Try
                     Using cmd = New SQLCommand
                         cmd.CommandText = "
@@ -48,6 +48,7 @@ Namespace Accounting.PL_SpecialCodes
                     End Using
                 Catch ex As Exception
                     Logger.LogEx(ex, MethodBase.GetCurrentMethod)
+                    Throw
                 End Try
             End Set
         End Property
