@@ -152,7 +152,7 @@ Namespace Accounting.PL_SpecialCodes
                             'List all OPP Items
                             For Each tmpItem In tmpOPPList.Split(","c)
                                 If tmpSQLInItems.Length > 0 Then tmpSQLInItems &= ","
-                                tmpSQLInItems &= "'" & SQLClient.Utils.Strings.CorrectSQLString(tmpItem, 400) & "'"
+                                tmpSQLInItems &= "'" & SQLClient.Utils.Strings.CorrectSQLString(tmpItem.Trim, 400) & "'"
                             Next
 
                             'Load details for all Items
