@@ -221,6 +221,7 @@ Public Class Processor
                     If CancelPending Then Return
                 End If
                 ''------------------------------------------------------------------------------------------------
+                If ErrCount > 0 Then Logger.LogEx(New Exception("Počet neúspěšně sestavených dokladů: " & ErrCount), MethodBase.GetCurrentMethod)
 
             End Using
         Catch ex As Exception
