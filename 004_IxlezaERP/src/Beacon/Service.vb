@@ -206,6 +206,7 @@ Friend Class Service
     Friend iState As SyseventsHandlerState = SyseventsHandlerState.Stoped
     Private GenEventsCount As Integer = 0
     Private IsOnline As Boolean = False
+    Private BaselineLoaded As Boolean = False
 
     Public Sub StartControl()
       If iState = SyseventsHandlerState.Stoped Then
@@ -216,7 +217,7 @@ Friend Class Service
         ' ReportProgress throws unless WorkerReportsProgress is set before RunWorkerAsync.
         BG.WorkerSupportsCancellation = True
         BG.WorkerReportsProgress = True
-        BG.RunWorkerAsync()
+        If BG.IsBusy = False Then BG.RunWorkerAsync()
         GenerateEvent_eStartHandling()
         GenerateEvent_eStateChanged(SyseventsHandlerState.Activated)
       End If
@@ -245,6 +246,7 @@ Friend Class Service
             End If
           End While
           odr.Close()
+          BaselineLoaded = True
         End Using
       Catch
 
@@ -255,6 +257,11 @@ Friend Class Service
 
     Private Sub BG_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BG.DoWork
       While Not iState = SyseventsHandlerState.Stoped
+        If Not BaselineLoaded Then
+          PopulateEvents()
+          Thread.Sleep(800)
+          Continue While
+        End If
         Try
           Using cmd As New SQLCommand
             cmd.CommandText = "SELECT Datum,ID_Event,UsersDestination FROM _Sysevents with (nolock) "
