@@ -34,12 +34,17 @@ Namespace BonusSystem
         Public Shared Function AddUsedBonusPointsPurchase(ByVal ERPBasektID As Integer, ByVal ESHOPBasketID As Integer, ByVal OrderItemID As Integer, ByVal DocumentItemID As Integer, ByVal Points As Integer, ByVal CustomerID As Integer) As Boolean
             Try
                 Using SQLClient As New SQLClient.SQLCommand()
-                    ' When a row is being reused, its old points are still subtracted in the
-                    ' balance checked here.
-                    If AvailablePoints(CustomerID) >= Points Then
-                        SQLClient.CommandText = "SELECT ID FROM SYSTEM_Kontakty_BonusPointsUsing WHERE ID_OrderItem = " & OrderItemID & " AND ID_ERPBasketItem = " & ERPBasektID & " AND ID_EshopBasketItem = " & ESHOPBasketID & " AND ID_DocumentItem = " & DocumentItemID
-                        ' -1 means no usage row exists yet for this combination of item IDs.
-                        Dim id As Integer = SQLClient.ScalarInt32(-1)
+                    SQLClient.CommandText = "SELECT ID FROM SYSTEM_Kontakty_BonusPointsUsing WHERE ID_OrderItem = " & OrderItemID & " AND ID_ERPBasketItem = " & ERPBasektID & " AND ID_EshopBasketItem = " & ESHOPBasketID & " AND ID_DocumentItem = " & DocumentItemID
+                    ' -1 means no usage row exists yet for this combination of item IDs.
+                    Dim id As Integer = SQLClient.ScalarInt32(-1)
+                    Dim oldPoints As Double = 0.0
+                    If id >= 0 Then
+                        SQLClient.CommandText = "SELECT isnull(Points,0.0) FROM SYSTEM_Kontakty_BonusPointsUsing WHERE ID = " & id & " AND ID_Partner = " & CustomerID
+                        oldPoints = SQLClient.ScalarDouble(0.0)
+                    End If
+                    ' When a row is being reused, its old points are added back to the
+                    ' balance checked here, since they are about to be overwritten.
+                    If AvailablePoints(CustomerID) + oldPoints >= Points Then
                         ' A new row gets all its columns from the UPDATE below, so new and reused
                         ' rows end in the same state.
                         If id < 0 Then id = Database.Table.AddRow("SYSTEM_Kontakty_BonusPointsUsing")
