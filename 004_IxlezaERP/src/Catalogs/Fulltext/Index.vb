@@ -74,6 +74,7 @@ Namespace Catalogs.Fulltext
 
         Private AsyncTrackID As Integer = -1
         Private AsyncTrackType As RecordType = RecordType.CatalogueCard
+        Private ReadOnly TrackLock As New Object
 
         Protected Overrides Sub Process()
 
@@ -786,16 +787,12 @@ Namespace Catalogs.Fulltext
         End Sub
 
         ''' <summary>
-        ''' The worker thread reads the ID and type from instance fields, so a second call on the
-        ''' same instance before the thread runs replaces the first request. AsyncTrackID is not
-        ''' reset to -1 on this path.
+        ''' The worker thread receives its own ID and type, and requests on the same instance are
+        ''' processed one at a time.
         ''' </summary>
         Public Sub TrackChangeAsync(ByVal ID As Integer, ByVal Type As RecordType)
 
-            Me.AsyncTrackID = ID
-            Me.AsyncTrackType = Type
-
-            Dim Trd As New Thread(AddressOf TrackChange)
+            Dim Trd As New Thread(Sub() Me.TrackChange(ID, Type))
             Trd.Start()
 
         End Sub
@@ -805,11 +802,13 @@ Namespace Catalogs.Fulltext
         ''' </summary>
         Public Sub TrackChange(ByVal ID As Integer, ByVal Type As RecordType)
 
-            Me.AsyncTrackID = ID
-            Me.AsyncTrackType = Type
+            SyncLock Me.TrackLock
+                Me.AsyncTrackID = ID
+                Me.AsyncTrackType = Type
 
-            Me.TrackChange()
-            Me.AsyncTrackID = -1
+                Me.TrackChange()
+                Me.AsyncTrackID = -1
+            End SyncLock
 
         End Sub
 
@@ -827,15 +826,15 @@ Namespace Catalogs.Fulltext
                         ' Appending to the outer WHERE keeps the level-1 and non-empty-name
                         ' filters. A product that no longer qualifies returns no row, and its
                         ' existing index rows stay.
-                        Cmd.CommandText = Me.FullRecordsTextQuery & " AND ID=" & CStr(Me.AsyncTrackID)
+                        Cmd.CommandText = Me.FullRecordsTextQuery & If(Me.AsyncTrackType = RecordType.Name, " AND ID_Nazev=", " AND ID=") & CStr(Me.AsyncTrackID)
 
                         ' The log entry and old index rows are removed before the new words are
                         ' written, so the record is re-indexed from scratch.
-                        If Cmd.Read Then
-                            Me.TrackerRemoveLogItem(Cmd.Reader("ID"), Me.AsyncTrackType)
+                        Do While Cmd.Read
+                            Me.TrackerRemoveLogItem(Cmd.Reader(If(Me.AsyncTrackType = RecordType.Name, "ID_Nazev", "ID")), Me.AsyncTrackType)
                             Me.TrackerRemoveIndexItem(Cmd.Reader("ID"))
                             Me.TrackerUpdateCatalog(Cmd.Reader("ID"), CStr(Cmd.Reader("Nazev")))
-                        End If
+                        Loop
 
                     End Using
 
@@ -910,7 +909,8 @@ Namespace Catalogs.Fulltext
 
 
         ''' <summary>
-        ''' Deletes log rows whose IDRecord is not a level-1 product. Errors are rethrown, so
+        ''' Deletes log rows whose IDRecord is not a level-1 product (IDType 1) or not the name of
+        ''' one (IDType 2). Errors are rethrown, so
         ''' TrackChanges logs them and stops before processing any record.
         ''' </summary>
         Private Sub MaintenanceRemoveLogInvalidItems()
@@ -921,7 +921,7 @@ Namespace Catalogs.Fulltext
 
                     Cmd.CommandTimeout = (60 * 10)
 
-                    Cmd.CommandText = "DELETE GLOBAL_FullTextChangeTrack WHERE IDRecord not in (SELECT ID FROM SKLAD_Produkty WHERE ID_Level=1)"
+                    Cmd.CommandText = "DELETE GLOBAL_FullTextChangeTrack WHERE (IDType=1 AND IDRecord not in (SELECT ID FROM SKLAD_Produkty WHERE ID_Level=1)) OR (IDType=2 AND IDRecord not in (SELECT ID_Nazev FROM SKLAD_Produkty WHERE ID_Level=1 AND ID_Nazev IS NOT NULL))"
 
                     Cmd.ExecuteNonQuery(3)
 
@@ -1017,13 +1017,13 @@ Namespace Catalogs.Fulltext
 
                     If Item.Length = 0 Then Continue For
 
-                    ' Here the charset comes from the active UI language, and Cyrillic words are
-                    ' transliterated before hashing.
-                    Select Case Translator.ActiveLanguageInfo.Charset
+                    ' As in the rebuild, the charset comes from the indexed (default) language, and
+                    ' Cyrillic words are hashed as they stand.
+                    Select Case (New Ixleza.ERP.Culture.Language(Me.Engine.DefaultLanguage)).Charset
                         Case Charsets.Latin
                             Normal = Item.NxNormalize()
                         Case Charsets.Cyrillic
-                            Normal = Utils.CyrilicToLatin(Item)
+                            Normal = Item
                     End Select
 
                     NormalRight = Normal
@@ -1051,7 +1051,7 @@ Namespace Catalogs.Fulltext
                         Else
 
                             ' New rows take IDLanguage and DateCreated from the column defaults.
-                            Cmd.CommandText = vbNewLine & " INSERT INTO	GLOBAL_FullTextCatalog 				(				IsFull, 				IDFullItem, 				TextNormal, 				TextInverted 				) VALUES			( 				1, 				IDENT_CURRENT ('GLOBAL_FullTextCatalog') , 				dbo.fn_Hash('" & NormalRight.ToUpper.Replace("'", "''") & "'), 				dbo.fn_Hash('" & Reversed.ToUpper.Replace("'", "''") & "') 				) SELECT			@@IDENTITY "
+                            Cmd.CommandText = vbNewLine & " INSERT INTO	GLOBAL_FullTextCatalog 				(				IsFull, 				IDFullItem, 				TextNormal, 				TextInverted 				) VALUES			( 				1, 				-1 , 				dbo.fn_Hash('" & NormalRight.ToUpper.Replace("'", "''") & "'), 				dbo.fn_Hash('" & Reversed.ToUpper.Replace("'", "''") & "') 				) UPDATE GLOBAL_FullTextCatalog SET IDFullItem = SCOPE_IDENTITY() WHERE ID = SCOPE_IDENTITY() SELECT			SCOPE_IDENTITY() "
 
                             IDCatalog = CInt(Cmd.ScalarInt32(-1))
 
