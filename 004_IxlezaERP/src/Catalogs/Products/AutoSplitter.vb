@@ -135,9 +135,9 @@ Public Class AutoSplitter
                         End Select
                     End If
                 Catch ex As Exception
-                    ' The error is only logged. SplittedItems keeps the rows added before the
-                    ' failure and may cover less than Qty.
+                    ' The error is logged and rethrown, so no partial split reaches the caller.
                     Errors.Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
+                    Throw
                 End Try
             End Using
         End If
