@@ -317,7 +317,7 @@ Public Class PriorizedProduct
 
                 While oDR.Read
 
-                    Dim newProduct As New PriorizedProduct(CInt(oDR("ID_Skupina")))
+                    Dim newProduct As New PriorizedProduct(If(oDR("ID_Skupina") Is DBNull.Value, -1, CInt(oDR("ID_Skupina"))))
                     ' ID is DBNull when the prioritized product is not a level-2, non-archived
                     ' SKLAD_Produkty row; the entry then keeps IDProdukt and IDDodavatel at -1 and
                     ' both quantities at 0.
