@@ -41,7 +41,7 @@ Public Class CatalogItem
         Get
             Try
                 Using _sql As New SQLCommand("SELECT ID_MJ_Zakladni FROM SKLAD_Produkty with (nolock) where ID=" & ID)
-                    Dim _res As Integer = _sql.ScalarInt32(10).ToString.ToInt32
+                    Dim _res As Integer = _sql.ScalarInt32(0).ToString.ToInt32
                     ' A missing or unset unit (below 1) falls back to the configured default
                     ' product unit. An exception does the same, so callers get that unit instead
                     ' of an error.
@@ -71,7 +71,7 @@ Public Class CatalogItem
         Get
             Try
                 Using _sql As New SQLCommand("SELECT ID_MJ_Prodejni FROM SKLAD_Produkty with (nolock) where ID=" & ID)
-                    Dim _res As Integer = _sql.ScalarInt32(10).ToString.ToInt32
+                    Dim _res As Integer = _sql.ScalarInt32(0).ToString.ToInt32
                     If _res < 1 Then Return Configuration(Of Config.Global.Products.General).O.KartaProduktuMerneJednotky
                     Return _res
                 End Using
@@ -106,9 +106,9 @@ Public Class CatalogItem
         End Get
         Set(ByVal Value As VATRate)
             Try
-                ' Unlike the getter, the ID is used as given, without resolving it through
+                ' Like the getter, the ID is first resolved through
                 ' CatalogItemProduct.IDCatalogItem.
-                Using SQL As New SQLCommand("UPDATE SKLAD_Produkty SET ID_SazbaDPH=" & Value.IDSazba & "  where ID=" & IDCatalogItem)
+                Using SQL As New SQLCommand("UPDATE SKLAD_Produkty SET ID_SazbaDPH=" & Value.IDSazba & "  where ID=" & CatalogItemProduct.IDCatalogItem(IDCatalogItem))
                     SQL.ExecuteNonQuery(SQLCommand.Connections.MAIN)
                 End Using
             Catch ex As Exception
@@ -243,9 +243,8 @@ Public Class CatalogItem
 
     Public Shared ReadOnly Property HasBonusPurchasePriceSetting(ByVal IDSkupina As Integer) As Boolean
         Get
-            ' CType to Integer rounds, so points up to 0.5 count as zero. For example, 0.4 points
-            ' with a price of 10 returns False. Both values must be positive.
-            Dim _BonusOutPoints As Integer = CType(BonusOutPoints(IDSkupina), Integer)
+            ' Both values must be positive.
+            Dim _BonusOutPoints As Double = BonusOutPoints(IDSkupina)
             Dim _BonusOutPrice As Double = BonusOutPrice(IDSkupina)
 
             If _BonusOutPoints > 0 And _BonusOutPrice > 0.0 Then
