@@ -38,7 +38,7 @@ Public Class WhsCardGroup
                         If _SQLC.Reader("MJ_FIFO").ToString.ToDouble >= 0.0 Then
                             ' A repeated card ID makes Add throw, which ends the read and returns
                             ' a partial list.
-                            sl_IDProdukty.Add(_SQLC.Reader("ID").ToString.ToInt32(-1), _SQLC.Reader("MJ_FIFO").ToString.ToInt32)
+                            sl_IDProdukty.Add(_SQLC.Reader("ID").ToString.ToInt32(-1), _SQLC.Reader("MJ_FIFO").ToString.ToDouble)
                         Else
                             sl_IDProdukty.Add(_SQLC.Reader("ID").ToString.ToInt32, 0)
                         End If
@@ -85,6 +85,21 @@ Public Class WhsCardGroup
             End Using
         End Get
     End Property
+    ''' <summary>
+    ''' Sums reservations over the group's level-2 products across all warehouses.
+    ''' </summary>
+    Private Shared Function MJRezervaceVsechnySklady(ByVal IDSkupina As Integer) As Double
+        Using _SQLC As New SQLClient.SQLCommand
+            _SQLC.CommandTimeout = 10
+            _SQLC.CommandText = "
+	SELECT		SUM(isnull(SKLAD_Karty.MJ_Rezervace,0)) as MJ_Rezervace 
+	FROM		SKLAD_Karty with (nolock) 
+  INNER JOIN	SKLAD_Produkty with (nolock) ON SKLAD_Karty.ID_Produkt=SKLAD_Produkty.ID 
+	WHERE		SKLAD_Produkty.ID_Parent=" & IDSkupina & " And SKLAD_Produkty.ID_Level=2 
+ "
+            Return _SQLC.ExecuteScalar(5).ToString.ToDouble
+        End Using
+    End Function
 
 #End Region
 
@@ -118,7 +133,7 @@ GROUP BY		SKLAD_Produkty.ID_Parent
 HAVING			SKLAD_Produkty.ID_Parent=" & IDSkupina & ""
                     End If
                     Zustatek.MJSkladem = _SQLC.ScalarDouble
-                    Zustatek.MJRezervace = MJRezervace(IDSkupina)
+                    Zustatek.MJRezervace = If(VsechnySklady, MJRezervaceVsechnySklady(IDSkupina), MJRezervace(IDSkupina, IDSklad))
                     ' Available is on hand minus reserved, e.g. 50 on hand and 12 reserved give
                     ' 38. It can go negative.
                     Zustatek.MJDispozice = Zustatek.MJSkladem - Zustatek.MJRezervace
