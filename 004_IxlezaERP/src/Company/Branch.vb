@@ -146,7 +146,7 @@ Namespace Company
 
 				Catch ex As Exception
 					Logger.LogEx(ex, MethodBase.GetCurrentMethod)
-					Return False
+					Return ""
 				End Try
 			End Get
 		End Property
