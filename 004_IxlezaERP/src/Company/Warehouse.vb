@@ -43,9 +43,8 @@ Namespace Company
 				Try
 					Using sqlCommand As New SQLClient.SQLCommand()
 
-						' Filters on ID_Parent rather than ID, so the row matched is one whose
-						' parent is the given ID.
-						sqlCommand.CommandText = "SELECT Number FROM PROVOZOVNY_CIS_Sklady with (nolock) where ID_Parent=" & ID
+						' Filters on ID, so the row matched is the warehouse itself.
+						sqlCommand.CommandText = "SELECT Number FROM PROVOZOVNY_CIS_Sklady with (nolock) where ID=" & ID
 						Return sqlCommand.ScalarString.Trim
 					End Using
 				Catch ex As Exception
@@ -60,8 +59,8 @@ Namespace Company
 				Try
 					Using sqlCommand As New SQLClient.SQLCommand()
 
-						' Like Number, this matches on ID_Parent, not ID.
-						sqlCommand.CommandText = "SELECT Popis FROM PROVOZOVNY_CIS_Sklady with (nolock) where ID_Parent=" & ID
+						' Like Number, this matches on ID.
+						sqlCommand.CommandText = "SELECT Popis FROM PROVOZOVNY_CIS_Sklady with (nolock) where ID=" & ID
 						Return sqlCommand.ScalarString.Trim
 					End Using
 				Catch ex As Exception
@@ -222,14 +221,14 @@ Namespace Company
 		''' <param name="IDStredisko"></param>
 		Public Shared Sub PovolitPristupStrediska(ByVal IDSklad As Integer, ByVal IDStredisko As Integer)
 			Try
-				' Table.AddRow runs while this command text is built, before the access check
-				' below.
-				Using sqlCommand As New SQLClient.SQLCommand("UPDATE PROVOZOVNY_Strediska_Sklady " & "SET ID_Stredisko=" & IDStredisko & ", " & "ID_Sklad=" & IDSklad & " " & "WHERE ID=" & Table.AddRow("PROVOZOVNY_Strediska_Sklady"))
-					' Keeps a branch and warehouse pair from getting a second link row.
-					If Not MaPristupStredisko(IDStredisko, IDSklad) Then
+				' Table.AddRow runs while this command text is built, so the access check
+				' comes first.
+				' Keeps a branch and warehouse pair from getting a second link row.
+				If Not MaPristupStredisko(IDStredisko, IDSklad) Then
+					Using sqlCommand As New SQLClient.SQLCommand("UPDATE PROVOZOVNY_Strediska_Sklady " & "SET ID_Stredisko=" & IDStredisko & ", " & "ID_Sklad=" & IDSklad & " " & "WHERE ID=" & Table.AddRow("PROVOZOVNY_Strediska_Sklady"))
 						sqlCommand.ExecuteNonQuery()
-					End If
-				End Using
+					End Using
+				End If
 			Catch ex As Exception
 				Logger.LogEx(ex, MethodBase.GetCurrentMethod)
 			End Try
