@@ -131,6 +131,7 @@ Public MustInherit Class ConfigurationRepository
     ''' </summary>
     Public Shared Sub LoadAllConfiguration()
         Try
+            SyncLock AllPropertiesList
             Using c As New SQLClient.SQLCommand
                 Dim dr As Microsoft.Data.SqlClient.SqlDataReader = Nothing
                 AllPropertiesList.Clear()
@@ -162,6 +163,7 @@ Public MustInherit Class ConfigurationRepository
                 Loop
                 dr.Close()
             End Using
+            End SyncLock
             Loaded = True
         Catch ex As Exception
             Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
@@ -185,6 +187,7 @@ Public MustInherit Class ConfigurationRepository
     ''' </summary>
     Public Shared Sub ReloadConfigurationAsync()
         Try
+            SyncLock AllPropertiesList
             Using c As New SQLClient.SQLCommand
                 Dim dr As Microsoft.Data.SqlClient.SqlDataReader = Nothing
                 c.CommandText = "SELECT SET_ID, isnull(SET_VALUE,'') as SET_VALUE, SET_VALUE_N, XML_Configuration  From Z_SYSTEM_GLOBAL_SETTING with (nolock) WHERE SET_ID is not null AND isnull(SET_BranchID,-1) = -1 "
@@ -224,6 +227,7 @@ Public MustInherit Class ConfigurationRepository
                 Loop
                 dr.Close()
             End Using
+            End SyncLock
         Catch ex As Exception
             Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
         End Try
@@ -276,6 +280,7 @@ Public MustInherit Class ConfigurationRepository
     Public Shared Sub SaveAllConfiguration(ByVal ModifiedOnly As Boolean)
         If Not Loaded Then Throw New Exception("Configuration not loaded! Can't save non-loaded configurations.")
         Try
+            SyncLock AllPropertiesList
             Using c As New SQLClient.SQLCommand
                 For Each Key As Long In AllPropertiesList.Keys
                     ' Modified stays True after the write, and only ReloadConfigurationAsync
@@ -327,6 +332,7 @@ Public MustInherit Class ConfigurationRepository
                     Next
                 Next
             End Using
+            End SyncLock
         Catch ex As Exception
             Throw ex
         Finally
@@ -340,8 +346,10 @@ Public MustInherit Class ConfigurationRepository
     ''' removed from memory are not deleted from the table.
     ''' </summary>
     Public Shared Sub ResetToDefault(ByVal Permanent As Boolean)
-        AllPropertiesList.Clear()
-        AllPropertiesListByBranch.Clear()
+        SyncLock AllPropertiesList
+            AllPropertiesList.Clear()
+            AllPropertiesListByBranch.Clear()
+        End SyncLock
         If Permanent Then SaveAllConfiguration(True)
     End Sub
 #End Region
@@ -354,6 +362,7 @@ Public MustInherit Class ConfigurationRepository
             Call ResetProperty(ID)
             Exit Sub
         End If
+        SyncLock AllPropertiesList
         If Me.IDBranch = -1 Then
             If AllPropertiesList.ContainsKey(ID) Then
                 AllPropertiesList(ID).Value = Val.ToString
@@ -376,6 +385,7 @@ Public MustInherit Class ConfigurationRepository
             End If
             ListByBranch(ID).Modified = True
         End If
+        End SyncLock
     End Sub
     ''' <summary>
     ''' Stored as "1" or "0", and GetValueBoolean treats only 1 as True.
@@ -385,6 +395,7 @@ Public MustInherit Class ConfigurationRepository
             Call ResetProperty(ID)
             Exit Sub
         End If
+        SyncLock AllPropertiesList
         If Me.IDBranch = -1 Then
             If AllPropertiesList.ContainsKey(ID) Then
                 AllPropertiesList(ID).Value = If(Val = True, "1", "0")
@@ -407,6 +418,7 @@ Public MustInherit Class ConfigurationRepository
             End If
             ListByBranch(ID).Modified = True
         End If
+        End SyncLock
     End Sub
     ''' <summary>
     ''' Only Value is written. A new entry gets "" for ValueN and ValueXML, and in a branch that
@@ -417,6 +429,7 @@ Public MustInherit Class ConfigurationRepository
             Call ResetProperty(ID)
             Exit Sub
         End If
+        SyncLock AllPropertiesList
         If Me.IDBranch = -1 Then
             If AllPropertiesList.ContainsKey(ID) Then
                 AllPropertiesList(ID).Value = Val
@@ -439,12 +452,14 @@ Public MustInherit Class ConfigurationRepository
             End If
             ListByBranch(ID).Modified = True
         End If
+        End SyncLock
     End Sub
     Protected Sub SetValueNString(ByVal ID As Long, ByVal Val As String)
         If ResetPropertyMode Then
             Call ResetProperty(ID)
             Exit Sub
         End If
+        SyncLock AllPropertiesList
         If Me.IDBranch = -1 Then
             If AllPropertiesList.ContainsKey(ID) Then
                 AllPropertiesList(ID).ValueN = Val
@@ -467,12 +482,14 @@ Public MustInherit Class ConfigurationRepository
             End If
             ListByBranch(ID).Modified = True
         End If
+        End SyncLock
     End Sub
     Protected Sub SetValueXML(ByVal ID As Long, ByVal Val As String)
         If ResetPropertyMode Then
             Call ResetProperty(ID)
             Exit Sub
         End If
+        SyncLock AllPropertiesList
         If Me.IDBranch = -1 Then
             If AllPropertiesList.ContainsKey(ID) Then
                 AllPropertiesList(ID).ValueXML = Val
@@ -495,12 +512,14 @@ Public MustInherit Class ConfigurationRepository
             End If
             ListByBranch(ID).Modified = True
         End If
+        End SyncLock
     End Sub
     Protected Sub SetValueDouble(ByVal ID As Long, ByVal Val As Double)
         If ResetPropertyMode Then
             Call ResetProperty(ID)
             Exit Sub
         End If
+        SyncLock AllPropertiesList
         If Me.IDBranch = -1 Then
             If AllPropertiesList.ContainsKey(ID) Then
                 AllPropertiesList(ID).Value = Val.ToString
@@ -523,6 +542,7 @@ Public MustInherit Class ConfigurationRepository
             End If
             ListByBranch(ID).Modified = True
         End If
+        End SyncLock
     End Sub
     ''' <summary>
     ''' Val is converted by Culture.DateTime.ToDate and stored in SQLPattern form. GetValueDate
@@ -533,6 +553,7 @@ Public MustInherit Class ConfigurationRepository
             Call ResetProperty(ID)
             Exit Sub
         End If
+        SyncLock AllPropertiesList
         If Me.IDBranch = -1 Then
             Dim dtTemp As Date = NSCore.Culture.DateTime.ToDate(Val)
             Dim strVal As String = dtTemp.ToString(SQLClient.Utils.DateTime.SQLPattern)
@@ -559,6 +580,7 @@ Public MustInherit Class ConfigurationRepository
             End If
             ListByBranch(ID).Modified = True
         End If
+        End SyncLock
     End Sub
     ''' <summary>
     ''' Empty items are dropped and the rest are joined with "##||##" into ValueN. Example: "a", "",
@@ -579,6 +601,7 @@ Public MustInherit Class ConfigurationRepository
                 End If
             End If
         Next
+        SyncLock AllPropertiesList
         If Me.IDBranch = -1 Then
             If AllPropertiesList.ContainsKey(ID) Then
                 AllPropertiesList(ID).ValueN = strVal
@@ -601,6 +624,7 @@ Public MustInherit Class ConfigurationRepository
             End If
             ListByBranch(ID).Modified = True
         End If
+        End SyncLock
     End Sub
     ''' <summary>
     ''' Stored through the integer value of each language. GetValueLanguageList drops values of 0 or
@@ -639,6 +663,7 @@ Public MustInherit Class ConfigurationRepository
                 strVal = strVal & "|" & i
             End If
         Next
+        SyncLock AllPropertiesList
         If Me.IDBranch = -1 Then
             If AllPropertiesList.ContainsKey(ID) Then
                 AllPropertiesList(ID).ValueN = strVal
@@ -661,6 +686,7 @@ Public MustInherit Class ConfigurationRepository
             End If
             ListByBranch(ID).Modified = True
         End If
+        End SyncLock
     End Sub
     ''' <summary>
     ''' Each pair is written as the language's integer value, then "{#&amp;#}", then the text, then
@@ -677,6 +703,7 @@ Public MustInherit Class ConfigurationRepository
         For Each i As NSCore.Culture.Languages In Value.Keys
             val = val & CInt(i) & "{#&#}" & Value(i) & "{#|#}"
         Next
+        SyncLock AllPropertiesList
         If Me.IDBranch = -1 Then
             If AllPropertiesList.ContainsKey(ID) Then
                 AllPropertiesList(ID).ValueN = val
@@ -699,6 +726,7 @@ Public MustInherit Class ConfigurationRepository
             End If
             ListByBranch(ID).Modified = True
         End If
+        End SyncLock
     End Sub
     ''' <summary>
     ''' Removes the entry only from the current scope. For a branch the global value then shows
@@ -706,6 +734,7 @@ Public MustInherit Class ConfigurationRepository
     ''' the next load brings the value back.
     ''' </summary>
     Protected Sub ResetProperty(ID As Long)
+        SyncLock AllPropertiesList
         If Me.IDBranch = -1 Then
             If AllPropertiesList.ContainsKey(ID) Then
                 AllPropertiesList.Remove(ID)
@@ -718,6 +747,7 @@ Public MustInherit Class ConfigurationRepository
                 End If
             End If
         End If
+        End SyncLock
     End Sub
 #End Region
 
@@ -897,6 +927,8 @@ skip:
     End Function
     
     Protected Function GetValueNString(ByVal ID As Long, Optional ByVal DefaultVal As String = "") As String
+        If Not Loaded Then Return LoadValueSpecific(ID, DefaultVal).ValueN
+        If GetValue(ID, Nothing) Is Nothing Then Return DefaultVal
         Return CStr(GetValueN(ID))
     End Function
 
@@ -971,6 +1003,7 @@ skip:
     ''' </summary>
     Protected Function GetValue(ByVal ID As Long, ByVal DefaultVal As Object) As Object
         If Not Loaded Then Return LoadValueSpecific(ID, CStr(DefaultVal)).Value
+        SyncLock AllPropertiesList
         If Me.IDBranch = -1 Then
             'Global
             If AllPropertiesList.ContainsKey(ID) Then
@@ -992,6 +1025,7 @@ skip:
                 Return AllPropertiesList(ID).Value
             End If
         End If
+        End SyncLock
         Return DefaultVal
     End Function
 
@@ -1002,6 +1036,7 @@ skip:
     ''' </summary>
     Protected Function GetValueN(ByVal ID As Long) As Object
         If Not Loaded Then Return LoadValueSpecific(ID, "").ValueN
+        SyncLock AllPropertiesList
         If Me.IDBranch = -1 Then
             'Global
             If AllPropertiesList.ContainsKey(ID) Then
@@ -1023,6 +1058,7 @@ skip:
                 Return AllPropertiesList(ID).ValueN
             End If
         End If
+        End SyncLock
         Return ""
     End Function
     ''' <summary>
@@ -1030,6 +1066,7 @@ skip:
     ''' </summary>
     Protected Function GetValueXML(ByVal ID As Long) As String
         If Not Loaded Then Return LoadValueSpecific(ID, "").ValueXML
+        SyncLock AllPropertiesList
         If Me.IDBranch = -1 Then
             'Global
             If AllPropertiesList.ContainsKey(ID) Then
@@ -1051,6 +1088,7 @@ skip:
                 Return AllPropertiesList(ID).ValueXML
             End If
         End If
+        End SyncLock
         Return ""
     End Function
 #End Region
