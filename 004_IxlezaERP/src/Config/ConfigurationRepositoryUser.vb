@@ -78,6 +78,7 @@ Namespace Config
         ''' <summary>  Load all configuration properties from a new Configuration Values  </summary>
         Public Shared Sub LoadAllConfiguration()
             Try
+                SyncLock AllUsersPropertiesList
                 Using SD = New SQLCommand
                     Dim SDR As Microsoft.Data.SqlClient.SqlDataReader = Nothing
 
@@ -119,6 +120,7 @@ Namespace Config
                     ' table.
                     Loaded = True
                 End Using
+                End SyncLock
 
             Catch ex As Exception
                 ' Log silently 
@@ -137,6 +139,7 @@ Namespace Config
         ''' <summary>  Realod all configuration properties from Configuration Values  </summary>
         Public Shared Sub ReloadConfigurationAsync()
             Try
+                SyncLock AllUsersPropertiesList
                 Using SD = New SQLCommand
 
                     Dim SDR As Microsoft.Data.SqlClient.SqlDataReader = Nothing
@@ -177,6 +180,7 @@ Namespace Config
                     ' the cache nor allows SaveAllConfiguration.
                     SDR.Close()
                 End Using
+                End SyncLock
 
             Catch ex As Exception
                 ' Log silently 
@@ -242,6 +246,7 @@ Namespace Config
 
             Try
 
+                SyncLock AllUsersPropertiesList
                 Using SD = New SQLCommand
 
 
@@ -293,6 +298,7 @@ Namespace Config
 
 
                 End Using
+                End SyncLock
 
 
             Catch ex As Exception
@@ -309,8 +315,14 @@ Namespace Config
         Public Shared Sub ResetToDefault(Permanent As Boolean)
             ' Empties the cache for every user, not only IDUser; while Loaded stays True, every
             ' getter then returns its default.
-            AllUsersPropertiesList.Clear()
+            SyncLock AllUsersPropertiesList
+                AllUsersPropertiesList.Clear()
+            End SyncLock
             If (Permanent) Then
+                Using SD = New SQLCommand
+                    SD.CommandText = "DELETE FROM GLOBAL_Setting_User"
+                    SD.ExecuteNonQuery(3)
+                End Using
                 SaveAllConfiguration(True)
             End If
         End Sub
@@ -327,6 +339,7 @@ Namespace Config
                 Exit Sub
             End If
 
+            SyncLock AllUsersPropertiesList
             Dim SortedV As SortedList(Of Long, StoredValue) = Nothing
             If (AllUsersPropertiesList.ContainsKey(IDUser)) Then
                 SortedV = AllUsersPropertiesList(IDUser)
@@ -344,6 +357,7 @@ Namespace Config
             End If
             ' New value always modified
             SortedV(ID).Modified = True
+            End SyncLock
         End Sub
 
         ''' <summary>  set Specific Value </summary>
@@ -355,6 +369,7 @@ Namespace Config
                 Exit Sub
             End If
 
+            SyncLock AllUsersPropertiesList
             Dim SortedV As SortedList(Of Long, StoredValue) = Nothing
             If (AllUsersPropertiesList.ContainsKey(IDUser)) Then
                 SortedV = AllUsersPropertiesList(IDUser)
@@ -371,6 +386,7 @@ Namespace Config
             End If
             ' New value always modified
             SortedV(ID).Modified = True
+            End SyncLock
         End Sub
 
         ''' <summary>  set Specific Value </summary>
@@ -382,6 +398,7 @@ Namespace Config
                 Exit Sub
             End If
 
+            SyncLock AllUsersPropertiesList
             Dim SortedV As SortedList(Of Long, StoredValue) = Nothing
             If (AllUsersPropertiesList.ContainsKey(IDUser)) Then
                 SortedV = AllUsersPropertiesList(IDUser)
@@ -397,6 +414,7 @@ Namespace Config
             End If
             ' New value always modified
             SortedV(ID).Modified = True
+            End SyncLock
         End Sub
 
         ''' <summary>  set Specific Value </summary>
@@ -408,6 +426,7 @@ Namespace Config
                 Exit Sub
             End If
 
+            SyncLock AllUsersPropertiesList
             Dim SortedV As SortedList(Of Long, StoredValue) = Nothing
             If (AllUsersPropertiesList.ContainsKey(IDUser)) Then
                 SortedV = AllUsersPropertiesList(IDUser)
@@ -424,6 +443,7 @@ Namespace Config
             End If
             ' New value always modified
             SortedV(ID).Modified = True
+            End SyncLock
         End Sub
 
         ''' <summary>  set Specific Value </summary>
@@ -435,6 +455,7 @@ Namespace Config
                 Exit Sub
             End If
 
+            SyncLock AllUsersPropertiesList
             Dim SortedV As SortedList(Of Long, StoredValue) = Nothing
             If (AllUsersPropertiesList.ContainsKey(IDUser)) Then
                 SortedV = AllUsersPropertiesList(IDUser)
@@ -452,6 +473,7 @@ Namespace Config
             End If
             ' New value always modified
             SortedV(ID).Modified = True
+            End SyncLock
         End Sub
 
 
@@ -464,6 +486,7 @@ Namespace Config
                 Exit Sub
             End If
 
+            SyncLock AllUsersPropertiesList
             Dim SortedV As SortedList(Of Long, StoredValue) = Nothing
 
             If (AllUsersPropertiesList.ContainsKey(IDUser)) Then
@@ -484,6 +507,7 @@ Namespace Config
             End If
             ' New value always modified
             SortedV(ID).Modified = True
+            End SyncLock
         End Sub
 
 
@@ -512,6 +536,7 @@ Namespace Config
                 End If
             Next
 
+            SyncLock AllUsersPropertiesList
             Dim SortedV As SortedList(Of Long, StoredValue) = Nothing
 
             If (AllUsersPropertiesList.ContainsKey(IDUser)) Then
@@ -528,6 +553,7 @@ Namespace Config
             End If
             ' New value always modified
             SortedV(ID).Modified = True
+            End SyncLock
         End Sub
 
         ''' <summary>  set Specific Value </summary>
@@ -554,6 +580,7 @@ Namespace Config
 
             Next
 
+            SyncLock AllUsersPropertiesList
             Dim SortedV As SortedList(Of Long, StoredValue) = Nothing
 
             If (AllUsersPropertiesList.ContainsKey(IDUser)) Then
@@ -570,6 +597,7 @@ Namespace Config
             End If
             ' New value always modified
             SortedV(ID).Modified = True
+            End SyncLock
         End Sub
 
         ''' <summary>  set Specific Value </summary>
@@ -591,6 +619,7 @@ Namespace Config
             Next
 
 
+            SyncLock AllUsersPropertiesList
             Dim SortedV As SortedList(Of Long, StoredValue) = Nothing
 
             If (AllUsersPropertiesList.ContainsKey(IDUser)) Then
@@ -607,18 +636,21 @@ Namespace Config
             End If
             ' New value always modified
             SortedV(ID).Modified = True
+            End SyncLock
         End Sub
 
 
         Protected Sub ResetProperty(ID As Long)
 
             ' A missing user slice or ID is ignored.
+            SyncLock AllUsersPropertiesList
             If (AllUsersPropertiesList.ContainsKey(IDUser)) Then
                 Dim SortedV As SortedList(Of Long, StoredValue) = AllUsersPropertiesList(IDUser)
                 If (SortedV.ContainsKey(ID)) Then
                     SortedV.Remove(ID)
                 End If
             End If
+            End SyncLock
 
 
         End Sub
@@ -642,7 +674,15 @@ Namespace Config
 
         ''' <summary>  Returns the Value </summary>
         Protected Function GetValueNString(ID As Long, Optional DefaultVal As String = "") As String
-            Return CType(GetValueN(ID), String)
+            If (Not Loaded) Then
+                Return LoadValueSpecific(ID, DefaultVal).ValueN
+            End If
+            SyncLock AllUsersPropertiesList
+            If (AllUsersPropertiesList.ContainsKey(IDUser) AndAlso AllUsersPropertiesList(IDUser).ContainsKey(ID)) Then
+                Return CType(GetValueN(ID), String)
+            End If
+            End SyncLock
+            Return DefaultVal
         End Function
 
         ''' <summary>  Returns the Value </summary>
@@ -711,6 +751,7 @@ Namespace Config
                 Return LoadValueSpecific(ID, DefaultVal).Value
             End If
 
+            SyncLock AllUsersPropertiesList
             Dim SortedV As SortedList(Of Long, StoredValue) = Nothing
 
             If (AllUsersPropertiesList.ContainsKey(IDUser)) Then
@@ -728,6 +769,7 @@ Namespace Config
             Else
                 Return DefaultVal
             End If
+            End SyncLock
         End Function
 
         ''' <summary>  Returns the N Value from current Idx </summary>
@@ -736,6 +778,7 @@ Namespace Config
                 Return LoadValueSpecific(ID, "").ValueN
             End If
 
+            SyncLock AllUsersPropertiesList
             Dim SortedV As SortedList(Of Long, StoredValue) = Nothing
 
             If (AllUsersPropertiesList.ContainsKey(IDUser)) Then
@@ -751,6 +794,7 @@ Namespace Config
             Else
                 Return ""
             End If
+            End SyncLock
         End Function
 
 #End Region
