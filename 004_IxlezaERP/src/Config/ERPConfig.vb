@@ -288,7 +288,7 @@ Namespace Config
                     Get
                         ' Every currency reads the one general value above, so the fallback to 2
                         ' for zero or negative applies to each of them.
-                        Return CurrencyDigits
+                        Return Me.CurrencyDigits
                     End Get
                     Set(ByVal value As Integer)
                     End Set
