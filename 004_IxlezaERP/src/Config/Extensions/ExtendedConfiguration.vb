@@ -82,17 +82,20 @@ Public MustInherit Class ExtendedConfiguration
                     ' Existing entries take the database values and lose their Modified flag, so
                     ' local changes that were never saved are overwritten. Entries with no row in
                     ' the table are kept as they are.
-                    If AllPropertiesList.ContainsKey(RDR("PropertyName")) Then
-                        With AllPropertiesList(RDR("PropertyName"))
-                            .Modified = False
-                            .Value = RDR("SET_VALUE")
-                            .ValueN = RDR("SET_VALUE_N").ToString.Trim()
-                        End With
-                    Else
-                        AllPropertiesList.Add(RDR("PropertyName"), New StoredValue(RDR("PropertyName"), RDR("SET_VALUE"), RDR("SET_VALUE_N").ToString.Trim()))
-                    End If
+                    SyncLock AllPropertiesList
+                        If AllPropertiesList.ContainsKey(RDR("PropertyName")) Then
+                            With AllPropertiesList(RDR("PropertyName"))
+                                .Modified = False
+                                .Value = RDR("SET_VALUE")
+                                .ValueN = RDR("SET_VALUE_N").ToString.Trim()
+                            End With
+                        Else
+                            AllPropertiesList.Add(RDR("PropertyName"), New StoredValue(RDR("PropertyName"), RDR("SET_VALUE"), RDR("SET_VALUE_N").ToString.Trim()))
+                        End If
+                    End SyncLock
                 End While
                 RDR.Close()
+                Loaded = True
             End Using
         Catch ex As Exception
             Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
@@ -134,6 +137,7 @@ Public MustInherit Class ExtendedConfiguration
                 Dim q As Integer = 0
                 ' The progress event fires for every entry, including skipped ones, with a
                 ' zero-based Index. With 3 entries it fires (3,0), (3,1) and (3,2).
+                SyncLock AllPropertiesList
                 For Each PropKey As String In AllPropertiesList.Keys
                     ' Modified is not cleared here. Only ReloadConfiguration resets it.
                     If AllPropertiesList.Item(PropKey).Modified Or ModifiedOnly = False Then
@@ -162,6 +166,7 @@ Public MustInherit Class ExtendedConfiguration
                     RaiseEvent ConfigurationSaving(AllPropertiesList.Count, q)
                     q += 1
                 Next
+                End SyncLock
             End Using
         Catch ex As Exception
             Throw ex
@@ -180,63 +185,75 @@ Public MustInherit Class ExtendedConfiguration
     ''' it is missing and always mark it Modified.
     ''' </summary>
     Public Sub SetValueInteger(Val As Integer, <CallerMemberName> Optional PropertyName As String = "")
-        If AllPropertiesList.ContainsKey(PropertyName) Then
-            AllPropertiesList(PropertyName).Value = Val.ToString
-        Else
-            AllPropertiesList.Add(PropertyName, New StoredValue(PropertyName, Val.ToString, ""))
-        End If
-        AllPropertiesList(PropertyName).Modified = True
+        SyncLock AllPropertiesList
+            If AllPropertiesList.ContainsKey(PropertyName) Then
+                AllPropertiesList(PropertyName).Value = Val.ToString
+            Else
+                AllPropertiesList.Add(PropertyName, New StoredValue(PropertyName, Val.ToString, ""))
+            End If
+            AllPropertiesList(PropertyName).Modified = True
+        End SyncLock
     End Sub
 
     Public Sub SetValueBoolean(Val As Boolean, <CallerMemberName> Optional PropertyName As String = "")
-        If AllPropertiesList.ContainsKey(PropertyName) Then
-            ' Booleans are stored as 1 or 0. GetValueBoolean treats only 1 as True.
-            AllPropertiesList(PropertyName).Value = If(Val, 1, 0)
-        Else
-            AllPropertiesList.Add(PropertyName, New StoredValue(PropertyName, If(Val, 1, 0), ""))
-        End If
-        AllPropertiesList(PropertyName).Modified = True
+        SyncLock AllPropertiesList
+            If AllPropertiesList.ContainsKey(PropertyName) Then
+                ' Booleans are stored as 1 or 0. GetValueBoolean treats only 1 as True.
+                AllPropertiesList(PropertyName).Value = If(Val, 1, 0)
+            Else
+                AllPropertiesList.Add(PropertyName, New StoredValue(PropertyName, If(Val, 1, 0), ""))
+            End If
+            AllPropertiesList(PropertyName).Modified = True
+        End SyncLock
     End Sub
 
     Public Sub SetValueString(Val As String, <CallerMemberName> Optional PropertyName As String = "")
-        If AllPropertiesList.ContainsKey(PropertyName) Then
-            AllPropertiesList(PropertyName).Value = Val
-        Else
-            AllPropertiesList.Add(PropertyName, New StoredValue(PropertyName, Val, ""))
-        End If
-        AllPropertiesList(PropertyName).Modified = True
+        SyncLock AllPropertiesList
+            If AllPropertiesList.ContainsKey(PropertyName) Then
+                AllPropertiesList(PropertyName).Value = Val
+            Else
+                AllPropertiesList.Add(PropertyName, New StoredValue(PropertyName, Val, ""))
+            End If
+            AllPropertiesList(PropertyName).Modified = True
+        End SyncLock
     End Sub
     ''' <summary>
     ''' Long strings and lists go to ValueN, which maps to SET_VALUE_N. The other setters write
     ''' Value, which maps to SET_VALUE.
     ''' </summary>
     Public Sub SetValueLongString(Val As String, <CallerMemberName> Optional PropertyName As String = "")
-        If AllPropertiesList.ContainsKey(PropertyName) Then
-            AllPropertiesList(PropertyName).ValueN = Val
-        Else
-            AllPropertiesList.Add(PropertyName, New StoredValue(PropertyName, "", Val))
-        End If
-        AllPropertiesList(PropertyName).Modified = True
+        SyncLock AllPropertiesList
+            If AllPropertiesList.ContainsKey(PropertyName) Then
+                AllPropertiesList(PropertyName).ValueN = Val
+            Else
+                AllPropertiesList.Add(PropertyName, New StoredValue(PropertyName, "", Val))
+            End If
+            AllPropertiesList(PropertyName).Modified = True
+        End SyncLock
     End Sub
     Public Sub SetValueDouble(Val As Double, <CallerMemberName> Optional PropertyName As String = "")
-        If AllPropertiesList.ContainsKey(PropertyName) Then
-            AllPropertiesList(PropertyName).Value = Val.ToString
-        Else
-            AllPropertiesList.Add(PropertyName, New StoredValue(PropertyName, Val.ToString, ""))
-        End If
-        AllPropertiesList(PropertyName).Modified = True
+        SyncLock AllPropertiesList
+            If AllPropertiesList.ContainsKey(PropertyName) Then
+                AllPropertiesList(PropertyName).Value = Val.ToString
+            Else
+                AllPropertiesList.Add(PropertyName, New StoredValue(PropertyName, Val.ToString, ""))
+            End If
+            AllPropertiesList(PropertyName).Modified = True
+        End SyncLock
     End Sub
 
     Public Sub SetValueDate(Val As Object, <CallerMemberName> Optional PropertyName As String = "")
         Dim DateVal = NSCore.Culture.DateTime.ToDate(Val)
         ' Dates are stored as text in SQLPattern. GetValueDate parses them with SQLPatterns.
         Dim DateText As String = DateVal.ToString(NSCore.SQLClient.Utils.DateTime.SQLPattern)
-        If AllPropertiesList.ContainsKey(PropertyName) Then
-            AllPropertiesList(PropertyName).Value = DateText
-        Else
-            AllPropertiesList.Add(PropertyName, New StoredValue(PropertyName, DateText, ""))
-        End If
-        AllPropertiesList(PropertyName).Modified = True
+        SyncLock AllPropertiesList
+            If AllPropertiesList.ContainsKey(PropertyName) Then
+                AllPropertiesList(PropertyName).Value = DateText
+            Else
+                AllPropertiesList.Add(PropertyName, New StoredValue(PropertyName, DateText, ""))
+            End If
+            AllPropertiesList(PropertyName).Modified = True
+        End SyncLock
     End Sub
 
     ''' <summary>
@@ -255,12 +272,14 @@ Public MustInherit Class ExtendedConfiguration
             End If
         Next
 
-        If AllPropertiesList.ContainsKey(PropertyName) Then
-            AllPropertiesList(PropertyName).ValueN = VAL
-        Else
-            AllPropertiesList.Add(PropertyName, New StoredValue(PropertyName, "", VAL))
-        End If
-        AllPropertiesList(PropertyName).Modified = True
+        SyncLock AllPropertiesList
+            If AllPropertiesList.ContainsKey(PropertyName) Then
+                AllPropertiesList(PropertyName).ValueN = VAL
+            Else
+                AllPropertiesList.Add(PropertyName, New StoredValue(PropertyName, "", VAL))
+            End If
+            AllPropertiesList(PropertyName).Modified = True
+        End SyncLock
 
     End Sub
     ''' <summary>
@@ -276,12 +295,14 @@ Public MustInherit Class ExtendedConfiguration
             End If
         Next
 
-        If AllPropertiesList.ContainsKey(PropertyName) Then
-            AllPropertiesList(PropertyName).ValueN = VAL
-        Else
-            AllPropertiesList.Add(PropertyName, New StoredValue(PropertyName, "", VAL))
-        End If
-        AllPropertiesList(PropertyName).Modified = True
+        SyncLock AllPropertiesList
+            If AllPropertiesList.ContainsKey(PropertyName) Then
+                AllPropertiesList(PropertyName).ValueN = VAL
+            Else
+                AllPropertiesList.Add(PropertyName, New StoredValue(PropertyName, "", VAL))
+            End If
+            AllPropertiesList(PropertyName).Modified = True
+        End SyncLock
 
     End Sub
 
@@ -289,12 +310,16 @@ Public MustInherit Class ExtendedConfiguration
         Return NSCore.TypeExtensions.ToInt32(GetValue(PropertyName, DefaultVal).ToString())
     End Function
     Public Function GetValueBoolean(Optional DefaultVal As Object = False, <CallerMemberName> Optional PropertyName As String = "") As Boolean
-        Return If(NSCore.TypeExtensions.ToInt32(GetValue(PropertyName, DefaultVal).ToString()) = 1, True, False)
+        Return If(NSCore.TypeExtensions.ToInt32(GetValue(PropertyName, If(TypeOf DefaultVal Is Boolean, If(CBool(DefaultVal), 1, 0), DefaultVal)).ToString()) = 1, True, False)
     End Function
     Public Function GetValueString(Optional DefaultVal As String = "", <CallerMemberName> Optional PropertyName As String = "") As String
         Return GetValue(PropertyName, DefaultVal)
     End Function
     Public Function GetValueLongString(Optional DefaultVal As String = "", <CallerMemberName> Optional PropertyName As String = "") As String
+        If Not Loaded Then Return LoadValueSpecific(PropertyName, DefaultVal).ValueN
+        SyncLock AllPropertiesList
+            If Not AllPropertiesList.ContainsKey(PropertyName) Then Return DefaultVal
+        End SyncLock
         Return GetValueN(PropertyName)
     End Function
     Public Function GetValueDouble(Optional DefaultVal As Double = 0, <CallerMemberName> Optional PropertyName As String = "") As Double
@@ -331,11 +356,13 @@ Public MustInherit Class ExtendedConfiguration
         If Not Loaded Then
             Return LoadValueSpecific(PropertyName, DefaultVal).Value
         Else
-            If AllPropertiesList.ContainsKey(PropertyName) Then
-                Return AllPropertiesList(PropertyName).Value
-            Else
-                Return DefaultVal
-            End If
+            SyncLock AllPropertiesList
+                If AllPropertiesList.ContainsKey(PropertyName) Then
+                    Return AllPropertiesList(PropertyName).Value
+                Else
+                    Return DefaultVal
+                End If
+            End SyncLock
         End If
     End Function
     ''' <summary>
@@ -347,11 +374,13 @@ Public MustInherit Class ExtendedConfiguration
         End If
         If Session.Info.User.InterfaceType = NSCore.Attributes.eUserInterfaceType.reSellerMobile Then
         End If
-        If AllPropertiesList.ContainsKey(PropertyName) Then
-            Return AllPropertiesList(PropertyName).ValueN
-        Else
-            Return ""
-        End If
+        SyncLock AllPropertiesList
+            If AllPropertiesList.ContainsKey(PropertyName) Then
+                Return AllPropertiesList(PropertyName).ValueN
+            Else
+                Return ""
+            End If
+        End SyncLock
     End Function
 
 #End Region
