@@ -141,13 +141,15 @@ Namespace Config
             Me._FileSize = fInfo.Length
             Me.FileDesc = ""
             Me.Inherited = False
-            Dim fStream As New IO.FileStream(File, IO.FileMode.Open, IO.FileAccess.Read)
-            Dim binR As New IO.BinaryReader(fStream)
-            ' ReadBytes takes an Integer count, so files of 2 GB or more overflow when Length is
-            ' narrowed.
-            Me.File = binR.ReadBytes(fStream.Length)
-            binR.Close()
-            fStream.Close()
+            Using fStream As New IO.FileStream(File, IO.FileMode.Open, IO.FileAccess.Read)
+                Using binR As New IO.BinaryReader(fStream)
+                    ' ReadBytes takes an Integer count, so files of 2 GB or more overflow when Length is
+                    ' narrowed.
+                    Me.File = binR.ReadBytes(fStream.Length)
+                    binR.Close()
+                    fStream.Close()
+                End Using
+            End Using
         End Sub
 
         ''' <summary>
@@ -167,9 +169,10 @@ Namespace Config
         Public Function SaveToDisk(ByVal FileName As String) As String
             Try
                 Dim fFileName As String = FileName
-                Dim fStream As New IO.FileStream(fFileName, IO.FileMode.Create)
-                fStream.Write(Me.File, 0, Me.File.Length)
-                fStream.Close()
+                Using fStream As New IO.FileStream(fFileName, IO.FileMode.Create)
+                    fStream.Write(Me.File, 0, Me.File.Length)
+                    fStream.Close()
+                End Using
                 Return FileName
             Catch ex As Exception
                 Errors.Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod())
