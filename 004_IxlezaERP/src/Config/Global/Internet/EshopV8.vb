@@ -58,7 +58,7 @@ Public Class EshopV8
             Return Me.GetValueString(20000004, "")
         End Get
         Set(ByVal value As String)
-            Me.SetValueString(20000004, "")
+            Me.SetValueString(20000004, value)
         End Set
     End Property
 
@@ -930,7 +930,7 @@ Public Class EshopV8
             Return Me.GetValueString(settingCode, defaultValue)
         End Get
         Set(ByVal value As String)
-            Me.SetValueString(settingCode, String.Empty)
+            Me.SetValueString(settingCode, value)
         End Set
     End Property
 
@@ -941,7 +941,7 @@ Public Class EshopV8
             Return Me.GetValueBoolean(settingCode, defaultValue)
         End Get
         Set(ByVal value As Boolean)
-            Me.SetValueBoolean(settingCode, defaultValue)
+            Me.SetValueBoolean(settingCode, value)
         End Set
     End Property
 #End Region
