@@ -583,7 +583,7 @@ Namespace Config.Global.Internet
         End Property
 
         ''' <summary> Maximální počet zobrazených posledních zakoupených položek v košíku </summary>
-        ''' <remarks>Kód: 8110502</remarks>
+        ''' <remarks>Kód: 8110716</remarks>
         <ConfigurableByBranch()>
         <Browsable(True)>
         <DisplayName("Maximální počet zobrazených posledních zakoupených položek v košíku")>
@@ -591,10 +591,10 @@ Namespace Config.Global.Internet
         <DescriptionAttribute("")>
         Public Property MaxLastOrderProductsCount() As Integer
             Get
-                Return Me.GetValueInteger(8110502L, 10)
+                Return Me.GetValueInteger(8110716L, 10)
             End Get
             Set(ByVal Value As Integer)
-                Me.GetValueInteger(8110502L, Value)
+                Me.SetValueInteger(8110716L, Value)
             End Set
         End Property
 
