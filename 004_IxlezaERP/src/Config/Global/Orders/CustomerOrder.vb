@@ -251,8 +251,8 @@ Namespace Config.Global.Orders
 				End Using
 			Catch ex As Exception
 				Errors.Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod())
-				' On an error this returns an empty string, not defaultName.
-				Return ""
+				' On an error this returns defaultName.
+				Return defaultName
 			End Try
 		End Function
 
