@@ -799,7 +799,7 @@ Public Class General
   Public Property OchranaMinimalniMarzeSkupiny As OchranaMinMarzeSkupiny
     Get
       Dim Cislo As Integer = 1
-      Cislo = GetValueInteger(999875602, -1)
+      Cislo = GetValueInteger(999875602, 1)
       ' A stored 0 reads as ProtiNCDodavatele.
       If Cislo = 0 Then Return OchranaMinMarzeSkupiny.ProtiNCDodavatele
       Return Cislo
