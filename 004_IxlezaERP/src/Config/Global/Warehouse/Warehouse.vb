@@ -2177,7 +2177,7 @@ Namespace Config.Global.Warehouse
 					End Set
 				End Property
 
-				<DisplayName("Webcode Subtype"), Category("Trioptic 39"), Description(""), Browsable(True)>
+				<DisplayName("Webcode Subtype"), Category("Webcode"), Description(""), Browsable(True)>
 				Public Property WebcodeSubtype() As Boolean
 					Get
 						Return GetValueBoolean(2010181L, False)
@@ -2427,7 +2427,7 @@ Namespace Config.Global.Warehouse
 					End Set
 				End Property
 
-				<DisplayName("Length2"), Category("Korean 2of5"), Description(""), Browsable(True)>
+				<DisplayName("Length2"), Category("Korean 3of5"), Description(""), Browsable(True)>
 				Public Property Length2() As Integer
 					Get
 						Return GetValueInteger(2010200L, &HC)
@@ -2437,7 +2437,7 @@ Namespace Config.Global.Warehouse
 					End Set
 				End Property
 
-				<DisplayName("Redundancy"), Category("Korean 2of5"), Description(""), Browsable(True)>
+				<DisplayName("Redundancy"), Category("Korean 3of5"), Description(""), Browsable(True)>
 				Public Property Redundancy() As Boolean
 					Get
 						Return GetValueBoolean(2010201L, False)
