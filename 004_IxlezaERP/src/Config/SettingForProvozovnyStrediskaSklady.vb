@@ -14,7 +14,7 @@ Public Class SettingForProvozovnyStrediskaSklady
     ''' <summary>
     ''' Returns the registered address for the session's branch. This is the company headquarters,
     ''' unless the branch is a separate company, in which case it is the branch's own row.
-    ''' Exceptions are logged and not rethrown, so the caller gets no signal beyond the log.
+    ''' Exceptions are logged and then rethrown to the caller.
     ''' </summary>
     Public Shared ReadOnly Property AdresaSidla(CSI As Session) As Adresa
         Get
@@ -145,6 +145,7 @@ Public Class SettingForProvozovnyStrediskaSklady
                         End If
                     Catch ex As Exception
                         Errors.Logger.LogEx(ex, System.Reflection.MethodInfo.GetCurrentMethod)
+                        Throw
                     End Try
                 End Using
             End With
