@@ -56,9 +56,9 @@ Namespace Culture
                 End Select
 
                 If Flg IsNot Nothing Then
-                    Using _MemoryStream As New System.IO.MemoryStream(Flg)
-                        Return System.Drawing.Image.FromStream(_MemoryStream)
-                    End Using
+                    ' The stream must stay open for the lifetime of the returned Image.
+                    Dim _MemoryStream As New System.IO.MemoryStream(Flg)
+                    Return System.Drawing.Image.FromStream(_MemoryStream)
                 Else
                     Return Nothing
                 End If
