@@ -423,7 +423,7 @@ Public Class Translator
 
                 ElseIf ActiveLanguage = BasicLanguage AndAlso Not aRecord.Attributes(Lang.ToString) Is Nothing Then
 
-                    If aRecord.Attributes(BasicLanguage.ToString).Value <> Label Then
+                    If Not aRecord.Attributes(BasicLanguage.ToString) Is Nothing AndAlso aRecord.Attributes(BasicLanguage.ToString).Value <> Label Then
                         aRecord.Attributes("LastModify").Value = CStr(Now)
                     End If
 
