@@ -234,7 +234,7 @@ Public Class IxlezaGrid
                                "                ) DTBL "
 
                     Case Else
-                        Return QrySelection
+                        Return "SELECT COUNT (" & IndexColumnStr & ") as TotalRows FROM (" & QrySelection & ") DTBL "
 
                 End Select
             End If
@@ -408,7 +408,7 @@ Public Class IxlezaGrid
                     Return 1
 
                 ElseIf TotalRows < PageSize Then
-                    Return 0
+                    Return 1
 
                 ElseIf TotalRows Mod PageSize = 0 Then
                     Return TotalRows / PageSize
