@@ -963,7 +963,7 @@ Public Class Engine
                                           "WHERE" &
                                           "		TABLE_TYPE = 'BASE TABLE' AND " &
                                           "			TABLE_CATALOG='" & Replace(SQL.Connection.Database, "'", "''") & "' and " &
-                                          "			TABLE_NAME Like 'EXT_%' OR TABLE_NAME Like '_EXT_%'" &
+                                          "			(TABLE_NAME Like 'EXT_%' OR TABLE_NAME Like '_EXT_%') " &
                                           "ORDER BY" &
                                           "	TABLE_NAME "
                         Do While SQL.Read
