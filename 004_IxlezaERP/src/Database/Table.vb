@@ -152,7 +152,7 @@ SELECT isnull((SELECT TOP 1 ID FROM @NewID ),-1)
         Public Shared Function GetColumnsInfo(TableName As String, ColumnsName As List(Of String)) As SortedList(Of String, Table.ColumnInfo)
             Using SQL As New Ixleza.ElvaLia.SQLClient.SQLCommand
                 Try
-                    Dim ColumnsInfo As New SortedList(Of String, Table.ColumnInfo)
+                    Dim ColumnsInfo As New SortedList(Of String, Table.ColumnInfo)(StringComparer.OrdinalIgnoreCase)
                     Dim ColumnsNameTxt As String = ""
                     For Each ColumnName As String In ColumnsName
                         ' Each requested name gets a default entry before the query runs, so names
@@ -182,11 +182,11 @@ SELECT isnull((SELECT TOP 1 ID FROM @NewID ),-1)
                         ColumnsInfo(SQL.Reader("ColumnName").ToString).IsNullable = SQL.Reader("IsNullable").ToString.ToBoolean
 
                         Select Case ColumnsInfo(SQL.Reader("ColumnName").ToString).DataTypeName
-                            Case "nvarchar"
-                                ' sys.columns.max_length counts bytes and nvarchar stores two
+                            Case "nvarchar", "nchar"
+                                ' sys.columns.max_length counts bytes and nvarchar and nchar store two
                                 ' bytes per character, so a max_length of 200 becomes 100
                                 ' characters.
-                                ColumnsInfo(SQL.Reader("ColumnName").ToString).MaxLength = ColumnsInfo(SQL.Reader("ColumnName").ToString).MaxLength / 2
+                                If ColumnsInfo(SQL.Reader("ColumnName").ToString).MaxLength > 0 Then ColumnsInfo(SQL.Reader("ColumnName").ToString).MaxLength = ColumnsInfo(SQL.Reader("ColumnName").ToString).MaxLength / 2
                         End Select
 
                     End While
