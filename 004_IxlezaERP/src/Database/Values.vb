@@ -117,7 +117,7 @@ Public Class Values
     ) As Double
         Get
             Try
-                Return NSCore.SQLClient.Utils.Numeric.ToDouble((DBValue(ID, Table, "ISNULL(" & Column & "," & DefaultValue & ")", DefaultValue)))
+                Return NSCore.SQLClient.Utils.Numeric.ToDouble((DBValue(ID, Table, "ISNULL(" & Column & "," & NSCore.SQLClient.Utils.Numeric.ToSQLFormat(DefaultValue) & ")", DefaultValue)))
             Catch ex As Exception
                 Return DefaultValue
             End Try
@@ -287,14 +287,17 @@ Public Class Values
                             oSQL.CommandText = " UPDATE DOKLADY SET " & Column & " = " & value & " WHERE ID = " & ID & " "
                         Case TablesForValues.DOKLADY_CustomInfo
                             oSQL.CommandText = "
- IF EXISTS(select ID from DOKLADY_CustomInfo with(nolock) where ID_Doklad = " & ID & ") 
+ SET XACT_ABORT ON
+ BEGIN TRAN
+ IF EXISTS(select ID from DOKLADY_CustomInfo with(tablockx, holdlock) where ID_Doklad = " & ID & ") 
      BEGIN 
          UPDATE DOKLADY_CustomInfo SET " & Column & " = " & value & " WHERE ID_Doklad = " & ID & " 
      END 
  ELSE 
      BEGIN 
          INSERT INTO DOKLADY_CustomInfo(ID, ID_Doklad, " & Column & ") VALUES ((SELECT ISNULL(MAX(ID), 0) FROM DOKLADY_CustomInfo)+1, " & ID & ", " & value & ") 
-     END "
+     END 
+ COMMIT TRAN "
                         Case TablesForValues.DOKLADY_Polozky
                             oSQL.CommandText = " UPDATE DOKLADY_Polozky SET " & Column & " = " & value & " WHERE ID = " & ID & " "
                         Case TablesForValues.DOKLADY_Polozky_CustomInfo
@@ -376,6 +379,7 @@ Public Class Values
                     oSQL.ExecuteNonQuery(5)
                 Catch ex As Exception
                     Errors.Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
+                    Throw
                 End Try
             End Using
         End Set
