@@ -158,9 +158,8 @@ Public Class DeliveryNote
                                 "              AND ISNULL(DOKLADY_Polozky_CustomInfo.AlreadyAddedChainedItems, 0) = 0 "
 
                 ' Only lines with ID_Typ 1 that are not yet flagged AlreadyAddedChainedItems are
-                ' read. The flag is set only when product chained items are created. A line that
-                ' yields only services or text surcharges stays unflagged, and a repeat call adds
-                ' them again.
+                ' read. The flag is set when chained items or text surcharges are created, so a
+                ' repeat call skips the line.
                 While c.Read()
                     Dim IDPolozka As Integer = c.Reader("ID").ToString.ToInt32(-1)
                     If AddChainedItem(CSI, IDVydejka, IDPolozka, ZapsatZbozi, ChainedItemsWithDiffPrice) > 0 Then HasChyba = True
@@ -254,6 +253,7 @@ Public Class DeliveryNote
                             Else
                                 DeliveryNoteItem.CreateItemService(IDVydejka, ChainedItem.IDProdukt, IDPolozka, Qty * ChainedItem.Mnozstvi, False, False, 0, 0, -1, 0, -1, -1)
                             End If
+                            InvoiceItem.AlreadyAddedChainedItems(IDPolozka) = True
                     End Select
                 Next
 
@@ -272,6 +272,7 @@ Public Class DeliveryNote
                 For Each TextovaPoloka As PriplatekTextovy In Textovy
                     DeliveryNoteItem.CreateItemOutText(IDVydejka, TextovaPoloka.Nazev, Qty, TextovaPoloka.Cena, False, IDPolozka, IDProdukt, -1, -1, -1)
                 Next
+                InvoiceItem.AlreadyAddedChainedItems(IDPolozka) = True
             End If
 
         Catch ex As Exception : Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod())
