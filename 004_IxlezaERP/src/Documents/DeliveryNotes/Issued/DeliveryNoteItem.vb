@@ -62,7 +62,8 @@ Namespace Documents.DeliveryNotes.Issued
                     End If
 
                     ' ''Ktery je zaklad vychozi?
-                    Dim rate As Double = Invoices.Issued.Invoice.Kurz(IDDoklad(ID))
+                    Dim rate As Double = DeliveryNote.Kurz(IDSkladovyDoklad(ID))
+                    If rate = 0 Then rate = 1
                     ' ''jako v přijaté faktuře podle nastavení
                     Dim useMultiple As Boolean = Config.Configuration(Of Config.Global.Currencies.Currency).O.RateDivide
 
@@ -135,8 +136,8 @@ Namespace Documents.DeliveryNotes.Issued
                         SqlString &= "Sleva_Castka_Cizi=" & (((CenaMJ_Pult - CenaMJ) * quantityReceive) * rate).ToSQLFormat & ", "
                     End If
 
-                    ' The rate written is the rate of the invoice referenced by the item's
-                    ' ID_Doklad, not the delivery note rate.
+                    ' The rate written is the rate of the delivery note referenced by the item's
+                    ' ID_Prijemka.
                     SqlString &= "Kurz=" & rate.ToSQLFormat & " "
                     SqlString &= "WHERE       ID=" & ID
 
@@ -175,6 +176,7 @@ Namespace Documents.DeliveryNotes.Issued
             '  Nazevnébo name polozky pokud neni natunat z karty produktu
 
             Dim iDVydavka As Integer = -1
+            Dim itemWritten As Boolean = False
             Try
 
                 Dim PohybCenaMJ As Double = 0
@@ -285,7 +287,7 @@ Namespace Documents.DeliveryNotes.Issued
                     End If
 
                     ' The row is inserted empty first and filled by the UPDATE below. If that
-                    ' UPDATE fails, this row stays in the table and the method returns -1.
+                    ' UPDATE fails, this row is removed again and the method returns -1.
                     iDVydavka = Database.Table.AddRow("DOKLADY_Polozky")
 
                     Dim IDDoklad_Vydej As Integer = -1
@@ -450,6 +452,7 @@ Namespace Documents.DeliveryNotes.Issued
                     SqlString &= "           PrijmutoNaSklad=" & If(Zpracovat = True, 1, 0) & ", "
 
                     SqlString &= "           Je_Zaokrouhleni=" & 0 & ", "
+                    SqlString &= "           Poznamka=" & SQL.AddParameter("@Poznamka", SqlDbType.NVarChar, Poznamka) & ", "
 
                     SqlString &= "           ID_Objednavka=" & IDObjednavka & ", "
                     SqlString &= "           ID_Pripad=" & IDPripad & ", "
@@ -469,8 +472,10 @@ Namespace Documents.DeliveryNotes.Issued
                         SQL.CommandText = SqlString
 
                         SQL.ExecuteNonQuery(5)
+                        itemWritten = True
 
                     Catch ex As Exception
+                        RemoveEmptyRow(iDVydavka)
 
                         ' The log message names the product, and for a surcharge also the parent
                         ' product. Then -1 is returned.
@@ -511,12 +516,27 @@ Namespace Documents.DeliveryNotes.Issued
                 Return iDVydavka
             Catch ex As Exception
                 Logger.LogEx(ex, MethodBase.GetCurrentMethod)
-                ' Any exception after the insert returns the row ID instead of -1. The caller
+                If itemWritten = False And iDVydavka > 0 Then
+                    RemoveEmptyRow(iDVydavka)
+                    Return -1
+                End If
+                ' Any exception after the row is filled returns the row ID instead of -1. The caller
                 ' cannot tell a full success from a failure in chained items, promotions or bonus
                 ' points.
                 Return iDVydavka
             End Try
         End Function
+
+        Private Shared Sub RemoveEmptyRow(ID As Integer)
+            Try
+                Using SQL As New SQLClient.SQLCommand
+                    SQL.CommandText = "DELETE FROM DOKLADY_Polozky WHERE ID=" & ID
+                    SQL.ExecuteNonQuery()
+                End Using
+            Catch ex As Exception
+                Logger.LogEx(ex, MethodBase.GetCurrentMethod)
+            End Try
+        End Sub
 
         ''' <summary>
         ''' Adds or updates a service line and returns its ID, or -1 on failure. Unlike CreateItem,
@@ -537,6 +557,8 @@ Namespace Documents.DeliveryNotes.Issued
                     ' Nastaveni vyberu spravneho kurzu
                     Dim useMultiple As Boolean = Config.Configuration(Of Config.Global.Currencies.Currency).O.RateDivide
 
+                    If Negate = True Then Mnozstvi = Math.Abs(Mnozstvi) * -1
+
                     If IDParentItem > 0 Then
                         sql.CommandText = "SELECT ID FROM DOKLADY_Polozky with (nolock) WHERE ID_PolozkaZdroj=" & IDParentItem & " AND ID_Produkt=" & IDSluzba
                         newIDItem = sql.ScalarInt32(0)
@@ -555,6 +577,11 @@ Namespace Documents.DeliveryNotes.Issued
                     ' with SlevaProcenta as the additional discount.
                     If HasDifferentPrice = True Then
                         ' Take diferent price for customer
+                        If IDMenaCeny > 0 And IDMenaCeny <> DeliveryNote.IDMena(IDVydejka) Then
+                            Dim Rate2 As Double = If(IDMenaCeny = DeliveryNote.IDMenaCizi(IDVydejka), Kurz, ERP.Culture.ExRates.ExchangeRate.GetExRate(ElvaLia.Culture.ExRates.ExRatePurposes.Invoicing, IDMenaCeny, -1).exRate)
+                            MOC = If(useMultiple = False, MOC * Rate2, MOC / Rate2)
+                            PC = If(useMultiple = False, PC * Rate2, PC / Rate2)
+                        End If
                         PriceToAdd.CenaPultova = Math.Round(MOC, Configuration(Of Config.Global.Localization.Rounding).O.CurrencyDigits)
                         PriceToAdd.CenaProdejni = Math.Round(PC, Configuration(Of Config.Global.Localization.Rounding).O.CurrencyDigits)
                         PriceToAdd.RabatDodatecny = SlevaProcenta
@@ -583,8 +610,8 @@ Namespace Documents.DeliveryNotes.Issued
                     SQLString &= "ID_PolozkaZdroj = " & IDParentItem & " , "
                     SQLString &= "Mnozstvi_Vydej = " & Mnozstvi.ToSQLFormat & " ,  "
 
-                    ' Prices are negated here, after VATValue was taken from the looked-up price,
-                    ' so the VAT fields keep that price's original sign. Mnozstvi_Vydej was
+                    ' Prices are negated and rounded here, and VATValue is taken again from the
+                    ' result, so the VAT fields carry the prices' sign. Mnozstvi_Vydej was
                     ' already written with its sign.
                     If Mnozstvi < 0 Then
                         PriceToAdd.CenaPultova = Math.Abs(PriceToAdd.CenaPultova) * -1
@@ -594,6 +621,7 @@ Namespace Documents.DeliveryNotes.Issued
                     PriceToAdd.CenaPultova = Math.Round(PriceToAdd.CenaPultova, Configuration(Of Config.Global.Localization.Rounding).O.CurrencyDigits)
 
                     PriceToAdd.CenaProdejni = Math.Round(PriceToAdd.CenaProdejni, Configuration(Of Config.Global.Localization.Rounding).O.CurrencyDigits)
+                    VATValue = NUMERIC_DPH_Vypocet(PriceToAdd.CenaProdejni, UsedVat.Sazba)
 
 
                     If useMultiple = False Then
@@ -729,8 +757,8 @@ Namespace Documents.DeliveryNotes.Issued
                         baseVatRate = 0
                     End If
 
-                    ' VAT is taken before the sign flip and rounding below, so it keeps the sign
-                    ' of the CenaMJ passed in.
+                    ' VAT is taken again after the sign flip and rounding below, so it follows
+                    ' the stored price.
                     Dim VATValue As ElvaLia.Prices.CoreOld.structure_DPH = NUMERIC_DPH_Vypocet(CenaMJ, baseVatRate)
 
                     Dim SQLString As String = ""
@@ -756,6 +784,7 @@ Namespace Documents.DeliveryNotes.Issued
                         Mnozstvi = Math.Abs(Mnozstvi)
                     End If
                     CenaMJ = Math.Round(CenaMJ, Configuration(Of Config.Global.Localization.Rounding).O.CurrencyDigits)
+                    VATValue = NUMERIC_DPH_Vypocet(CenaMJ, baseVatRate)
 
                     If RateDivide = False Then
 
