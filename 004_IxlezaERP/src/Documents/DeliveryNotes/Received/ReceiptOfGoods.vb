@@ -66,7 +66,7 @@ Namespace Documents.DeliveryNotes.Received
                         ' ID is known before any values are written.
                         Dim PID As Integer = Database.Table.AddRow("DOKLADY_Prijemky")
                         ' ID_Typ is 1 and ID_DruhVydeje -1; warehouse and cost centre are taken
-                        ' from the session and the user from Session.Info.
+                        ' from the arguments, or from the session when -1, and the user from Session.Info.
                         CMD.CommandText = "
 	UPDATE		DOKLADY_Prijemky 
 	SET			ID_Typ=" & 1 & ", 
@@ -74,8 +74,8 @@ Namespace Documents.DeliveryNotes.Received
 				ID_Doklad=" & IDDoklad & ", 
 				ID_DruhPrijmu=" & CInt(IDDruhPrijmu) & ", 
 				ID_DruhVydeje=" & -1 & ", 
-				ID_Sklad=" & CSI.IDSklad & ", 
-				ID_Stredisko=" & CSI.IDStredisko & ", 
+				ID_Sklad=" & If(IDSklad = -1, CSI.IDSklad, IDSklad) & ", 
+				ID_Stredisko=" & If(IDStredisko = -1, CSI.IDStredisko, IDStredisko) & ", 
 				ID_Dodavatel=" & IDDodavatel & ",
 				Datum=" & Utils.DateTime.ToSQLDate(Datum) & " , 
 				ID_Uzivatel=" & Session.Info.User.ID & " 
