@@ -23,6 +23,8 @@ Namespace Documents
 ''' </summary>
 Public Class DocumentItemBase
     Inherits NSCore.Documents.DocumentItemBase
+    Private iLoadFailed As Boolean
+
     ''' <summary>
     ''' These values are stored as IDType in PRICES_ItemPriceDetails, so changing a number orphans
     ''' the rows that were saved under it.
@@ -99,6 +101,7 @@ Public Class DocumentItemBase
         ' SuspendCalculation stays True for the whole load and is reset in Finally. It is
         ' therefore cleared even when loading fails.
         MyBase.SuspendCalculation = True
+        iLoadFailed = False
         Try
             Call ResetPrices()
             ' Defaults are applied before the document currency is read. Types with no header
@@ -241,10 +244,8 @@ SELECT  isnull(ID_Mena_Cizi,-1) as ID_Mena_Cizi , isnull(Kurz,1.0000) as Kurz FR
                         ' Order lines carry no VAT rate column, so the fallback uses the basic
                         ' rate from Accounting.VATRate.
                         CMD.CommandText += vbCrLf & "        " & Numeric.ToSQLFormat(Accounting.VATRate.DPHSazbaZakladni) & " as VATRate,"
-                        ' The rate is embedded as a literal after conversion to Single. Single
-                        ' keeps about 7 significant digits, so a rate such as 25.123456789 is
-                        ' written as roughly 25.12346.
-                        CMD.CommandText += vbCrLf & "        " & CSng(iExRate).ToSQLFormat() & " as ExRate,"
+                        ' The rate is embedded as a literal from the header rate read above.
+                        CMD.CommandText += vbCrLf & "        " & iExRate.ToSQLFormat() & " as ExRate,"
                         CMD.CommandText += vbCrLf & "        isnull(Sleva_Procenta,0.0000) as DiscountPercent,"
                         CMD.CommandText += vbCrLf & "        isnull(Cena_MJ,0.00) as                 UnitPriceRetail, "
                         CMD.CommandText += vbCrLf & "        0.00 as                                 UnitPriceRetailIncVAT, "
@@ -417,6 +418,7 @@ SELECT  isnull(ID_Mena_Cizi,-1) as ID_Mena_Cizi , isnull(Kurz,1.0000) as Kurz FR
             ' Errors are logged and not rethrown. A failed load leaves the item with the defaults
             ' and whatever values had been assigned before the failure.
             Call Logger.LogEx(exc, Reflection.MethodBase.GetCurrentMethod)
+            iLoadFailed = True
         Finally
             MyBase.SuspendCalculation = False
         End Try
@@ -615,7 +617,7 @@ SELECT  isnull(ID_Mena_Cizi,-1) as ID_Mena_Cizi , isnull(Kurz,1.0000) as Kurz FR
                 Select Case Type
                     Case PriceDetailItemType.Order
                         CMD.CommandText += vbCrLf & "UPDATE      OBJEDNAVKY_Polozky "
-                        CMD.CommandText += vbCrLf & "SET         Sleva_Procenta=" & iDiscountPercent.ToSQLFormat & ", "
+                        CMD.CommandText += vbCrLf & "SET         Sleva_Procenta=" & (iDiscountPercent * If(iQuantityNegative, -1, 1)).ToSQLFormat & ", "
                         CMD.CommandText += vbCrLf & "            Mnozstvi=" & Me.Quantity.ToSQLFormat & ", "
                         CMD.CommandText += vbCrLf & "            Cena_MJ=" & (iUnitPriceRetail * If(iQuantityNegative, -1, 1)).ToSQLFormat & ", "
                         CMD.CommandText += vbCrLf & "            Cena_MJ_Cizi=" & (iUnitPriceRetailForeign * If(iQuantityNegative, -1, 1)).ToSQLFormat & ", "
@@ -825,6 +827,9 @@ SELECT  isnull(ID_Mena_Cizi,-1) as ID_Mena_Cizi , isnull(Kurz,1.0000) as Kurz FR
                     ' This single instance is reloaded and saved for every line. After the call it
                     ' holds the values of the last line processed.
                     LoadItem(CType(DR("ID"), Integer), Type)
+                    If iLoadFailed Then
+                        Throw New Exception("The document item could not be loaded")
+                    End If
                     ' ExRateBehavior and ExRate are set only after LoadItem because LoadItem calls
                     ' LoadDefaults, which reloads the rate behavior from CalculationsConfiguration
                     ' and resets the rate. Set them before LoadItem and they are overwritten.
