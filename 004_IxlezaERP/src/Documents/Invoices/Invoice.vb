@@ -137,8 +137,8 @@ Public Class Invoice
                         ret.Kurz = 1.0
                     End If
                 Catch ex As Exception
-                    ' Any failure is logged and returns the same zeroed Uhrazeno result as a
-                    ' missing row.
+                    ' Any failure is logged, the result is cleared and the exception is passed
+                    ' on to the caller.
                     Logger.LogEx(ex, MethodBase.GetCurrentMethod())
 
                     ret.Castka = 0
@@ -156,6 +156,7 @@ Public Class Invoice
                     ret.Castka_ZbyvaUhradit_Cizi = 0
                     ret.Uhrada = StavDokladu.Uhrazeno
                     ret.Kurz = 1.0
+                    Throw
                 End Try
             End Using
 
