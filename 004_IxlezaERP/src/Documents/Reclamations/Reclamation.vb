@@ -8,7 +8,7 @@ Namespace Documents.Reclamations
         ''' </summary>
         Public Sub New(ID As Integer)
             _ID = ID
-            ' Zero counts as new here, but SQLStore adds a row only when _ID is below zero.
+            ' Zero counts as new here, and SQLStore adds a row when _ID is zero or below.
             _IsNew = If(ID > 0, False, True)
             SQLLoad()
             ' Cleared after SQLLoad so that a freshly built object reports Edited as False.
@@ -738,7 +738,7 @@ Namespace Documents.Reclamations
         Public Sub SQLStore(CSI As Session) Implements iReclamation.SQLStore
             ' The UPDATE below matches only by ID, so a new complaint needs its row to exist
             ' first.
-            If _ID < 0 Then
+            If _ID <= 0 Then
                 _ID = CInt(Ixleza.ERP.Database.Table.AddRow("REKLAMACE"))
             End If
             ' Runs on every call while IsNew is True. A store that fails inside the Try leaves
