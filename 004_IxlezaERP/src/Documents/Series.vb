@@ -134,11 +134,12 @@ Namespace Documents
                 Do
                     Using SQL As New Ixleza.ElvaLia.SQLClient.SQLCommand
                         Dim Rdr As SqlDataReader = Nothing
-                        SQL.Parameters.AddWithValue("@Date", RequestedDate)
+                        SQL.Parameters.AddWithValue("@Date", CurrentDate)
+                        SQL.Parameters.AddWithValue("@DateTo", Previous)
                         SQL.CommandText = $"SELECT Count(ID) from GLOBAL_CiselneRady WHERE
                                                         ID_Typ={CInt(DocType)} AND 
                                                         isnull(SpecModeNumber,0) = {SerNum} AND 
-                                                        Datum_Od<=@Date AND 
+                                                        Datum_Od<=@DateTo AND 
                                                         Datum_Do>=@Date  AND  
                                                         ID_Stredisko={CSI.IDStredisko}"
                         POC_Serii = SQL.ScalarInt32
@@ -147,7 +148,7 @@ Namespace Documents
                             SQL.CommandText = $"SELECT ID from GLOBAL_CiselneRady WHERE
                                                         ID_Typ={CInt(DocType)} AND 
                                                         isnull(SpecModeNumber,0) = {SerNum} AND 
-                                                        Datum_Od<=@Date AND 
+                                                        Datum_Od<=@DateTo AND 
                                                         Datum_Do>=@Date AND 
                                                         ID_Stredisko={CSI.IDStredisko}"
                             Serie_Aktual = SQL.ScalarInt32
@@ -159,7 +160,7 @@ Namespace Documents
                             If UI Is Nothing Or AutomationModeEnabled Then
                                 SQL.CommandText = $"SELECT TOP 1 ID from GLOBAL_CiselneRady  WHERE  ID_Typ={CInt(DocType)} AND 
                                                          isnull(SpecModeNumber,0) = {SerNum} AND 
-                                                        Datum_Od<=@Date AND 
+                                                        Datum_Od<=@DateTo AND 
                                                         Datum_Do>=@Date AND 
                                                         ID_Stredisko={CSI.IDStredisko}
                                                          ORDER BY isnull(AutomatPreferred,0) Desc , ID Desc "
@@ -174,7 +175,7 @@ Namespace Documents
                             '// Poctar serie je nula
                             SQL.CommandText = $"SELECT Count(ID) from GLOBAL_CiselneRady WHERE  ID_Typ={CInt(DocType)} AND 
                                         isnull(SpecModeNumber,0) = {SerNum} AND 
-                                        Datum_Od<=@Date AND 
+                                        Datum_Od<=@DateTo AND 
                                         Datum_Do>=@Date AND 
                                         ID_Stredisko=-1"
                             ' No branch series exists, so the same one-or-many rules are applied
@@ -183,7 +184,7 @@ Namespace Documents
                             If POC_Serii = 1 Then
                                 SQL.CommandText = $"SELECT ID from GLOBAL_CiselneRady WHERE  ID_Typ={CInt(DocType)} AND 
                                         isnull(SpecModeNumber,0) = {SerNum} AND 
-                                        Datum_Od<=@Date AND 
+                                        Datum_Od<=@DateTo AND 
                                         Datum_Do>=@Date AND 
                                         ID_Stredisko=-1 "
                                 Serie_Aktual = SQL.ScalarInt32
@@ -191,7 +192,7 @@ Namespace Documents
                                 If UI Is Nothing Or AutomationModeEnabled Then
                                     SQL.CommandText = $"SELECT TOP 1 ID from GLOBAL_CiselneRady with (nolock) WHERE  ID_Typ={CInt(DocType)} AND 
                                         isnull(SpecModeNumber,0) = {SerNum} AND 
-                                        Datum_Od<=@Date AND 
+                                        Datum_Od<=@DateTo AND 
                                         Datum_Do>=@Date AND 
                                         ID_Stredisko=-1 ORDER BY	isnull(AutomatPreferred,0) Desc , ID Desc "
                                     Serie_Aktual = SQL.ScalarInt32
@@ -363,11 +364,13 @@ WHERE		ID=" & _ID
                     ' Sets the counter to 1 for every series of this type in the session branch
                     ' whose range covers Datum, special lines included. Global series are not
                     ' touched. Errors are only logged, and the caller gets no result.
+                    SQL.Parameters.AddWithValue("@DateTo", New Date(Datum.Year, Datum.Month, Datum.Day, 23, 59, 59))
+                    SQL.Parameters.AddWithValue("@DateFrom", New Date(Datum.Year, Datum.Month, Datum.Day, 0, 0, 0))
                     SQL.CommandText = "UPDATE		GLOBAL_CiselneRady 
 SET				ID_Aktual=1 
 WHERE		ID_Typ=" & DruhDokladuID & " AND 
-					Datum_Od<='" & New Date(Datum.Year, Datum.Month, Datum.Day, 23, 59, 59) & "' AND 
-					Datum_Do>='" & New Date(Datum.Year, Datum.Month, Datum.Day, 0, 0, 0) & "' AND 
+					Datum_Od<=@DateTo AND 
+					Datum_Do>=@DateFrom AND 
 					ID_Stredisko=" & CSI.IDStredisko & " "
                     SQL.ExecuteNonQuery()
                 End Using
