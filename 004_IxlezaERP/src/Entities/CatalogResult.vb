@@ -256,10 +256,9 @@ Public Class CatalogResult
                 ' in at the top. Example: matches at indexes 4 and 7 become items 0 and 1, in that
                 ' order.
                 For Each item In sortedItemsRaw
-                    ' Items are found again by GroupID, so the first remaining item with that
-                    ' GroupID is moved. With duplicate GroupIDs, every match is still moved
-                    ' exactly once.
-                    Dim sortedItemID = Items.FindIndex(Function(x) x.GroupID = item.GroupID)
+                    ' Items are found again by reference, so exactly the matched item is moved.
+                    ' With duplicate GroupIDs, every match is still moved exactly once.
+                    Dim sortedItemID = Items.FindIndex(Function(x) x Is item)
                     Dim tempItem As CatalogItem = Items(sortedItemID)
                     Items.RemoveAt(sortedItemID)
                     sortedItems.Insert(0, tempItem)
@@ -270,12 +269,12 @@ Public Class CatalogResult
                 Dim sortedItems As New List(Of CatalogItem)
                 Dim sortedItemsRaw As List(Of CatalogItem)
                 If preferProductsWithCodeStartingWithSearchedPhrase Then
-                    sortedItemsRaw = Items.FindAll(Function(x) x.TecDocItem.CodePair.ToLower.StartsWith(Ixleza.ERP.Catalogs.Connector.CodeToCodePair(searchedBy.ToLower)))
+                    sortedItemsRaw = Items.FindAll(Function(x) x.TecDocItem.CodePair IsNot Nothing AndAlso x.TecDocItem.CodePair.ToLower.StartsWith(Ixleza.ERP.Catalogs.Connector.CodeToCodePair(searchedBy.ToLower)))
                 Else
-                    sortedItemsRaw = Items.FindAll(Function(x) x.TecDocItem.CodePair.ToLower = Ixleza.ERP.Catalogs.Connector.CodeToCodePair(searchedBy.ToLower))
+                    sortedItemsRaw = Items.FindAll(Function(x) x.TecDocItem.CodePair IsNot Nothing AndAlso x.TecDocItem.CodePair.ToLower = Ixleza.ERP.Catalogs.Connector.CodeToCodePair(searchedBy.ToLower))
                 End If
                 For Each item In sortedItemsRaw
-                    Dim sortedItemID = Items.FindIndex(Function(x) x.GroupID = item.GroupID)
+                    Dim sortedItemID = Items.FindIndex(Function(x) x Is item)
                     Dim tempItem As CatalogItem = Items(sortedItemID)
                     Items.RemoveAt(sortedItemID)
                     sortedItems.Insert(0, tempItem)
@@ -293,7 +292,7 @@ Public Class CatalogResult
     ''' Filtruje katalog podle vstupnich pozadavku (full results verze)
     ''' </summary>
     Public Sub Filter(ByVal onStockOnly As Boolean, ByVal showProductsWithoutSuppliers As Boolean)
-        If onStockOnly Then Me.Items = Me.Items.FindAll(Function(x) x.Stocks.IsOnStock).ToList
+        If onStockOnly Then Me.Items = Me.Items.FindAll(Function(x) x.Stocks IsNot Nothing AndAlso x.Stocks.IsOnStock).ToList
         If Not showProductsWithoutSuppliers Then Me.Items = Me.Items.FindAll(Function(x) x.SortedProductIDs.Count > 0)
         Me.Manufacturers.Clear()
         ' The manufacturer list is rebuilt from the items left after filtering. The first item of
@@ -431,7 +430,7 @@ Public Class CatalogResult
             ' ConversionCodes is replaced, so any AddToCart code set earlier on the item is
             ' dropped.
             docItem.ConversionCodes = New Ixleza.ERP.Entities.Seo.ConversionCodesObject
-            docItem.ConversionCodes.RemoveFromCart = m.GetGAEvent("add_to_cart", "", "", "", m.GetGAItemsCode(l, category, listName, True, docItem.HasSurcharge))
+            docItem.ConversionCodes.RemoveFromCart = m.GetGAEvent("remove_from_cart", "", "", "", m.GetGAItemsCode(l, category, listName, True, docItem.HasSurcharge))
             resultItems.Add(docItem)
         Next
         Me.Items = resultItems
@@ -441,7 +440,7 @@ Public Class CatalogResult
         For Each i As CatalogItem In Me.Items
             ' Matching uses CodePair case-insensitively plus BrandID. Items without a matching
             ' article keep their current IDs.
-            Dim tecdoc_article_item = articles.Items.Find(Function(x) x.CodePair.ToLower = i.TecDocItem.CodePair.ToLower AndAlso x.BrandID = i.TecDocItem.BrandID)
+            Dim tecdoc_article_item = If(i.TecDocItem.CodePair Is Nothing, Nothing, articles.Items.Find(Function(x) x.CodePair.ToLower = i.TecDocItem.CodePair.ToLower AndAlso x.BrandID = i.TecDocItem.BrandID))
             If tecdoc_article_item IsNot Nothing Then
                 i.TecDocItem.GenericArticleID = tecdoc_article_item.GenericID
                 i.TecDocItem.ArticleID = tecdoc_article_item.ID
