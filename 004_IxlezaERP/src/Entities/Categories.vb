@@ -166,7 +166,7 @@ Public Class Categories
 
                 tc.Parent = pc
 
-                tc.FullCategoryIDsPath = pc.FullCategoryIDsPath.ToString & "~" & tc.FullCategoryIDsPath
+                If pc.FullCategoryIDsPath <> Nothing Then tc.FullCategoryIDsPath = pc.FullCategoryIDsPath.ToString & "~" & tc.FullCategoryIDsPath
             End If
         Next
 
@@ -217,6 +217,7 @@ Public Class Categories
             ' twice.
             If i.FullPathNames Is Nothing OrElse i.FullPathNames.Count = 0 Then
                 Dim j As CategoryItem = i.Parent
+                If j IsNot Nothing Then i.FullCategoryIDsPath = CStr(i.ID)
 
                 While j IsNot Nothing
                     i.FullPathNames.Insert(0, j.Name)
