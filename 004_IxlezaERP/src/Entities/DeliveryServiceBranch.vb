@@ -124,6 +124,7 @@ Namespace Entities
             Me.Street = street
             Me.City = city
             Me.State = state
+            Me.Url = url
         End Sub
 
         Public Sub New(id As Integer,
