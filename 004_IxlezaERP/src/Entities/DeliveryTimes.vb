@@ -167,14 +167,13 @@ Namespace Entities
         ''' Přidá položky bez duplikátů
         ''' </summary>
         Public Sub AddWithoutDuplicates(ByVal personalPickups As PersonalPickups)
-            ' Merges by branch ID. An unknown ID is appended as the same object, not a copy. For a
-            ' known ID, the amount is added to the existing entry, which may be an object taken
-            ' from an earlier argument.
+            ' Merges by branch ID. An unknown ID is appended as a copy of the item. For a
+            ' known ID, the amount is added to the existing entry, which is owned by this set.
             For Each item In personalPickups.Items
                 If Me.Items.Exists(Function(x) x.ID = item.ID) Then
                     ' Pokud se v polích už nachází daná pobočka a přidávaná pobočka je pobočka z nadjající skupiny, nezapočte ji do základní nabídky
                     If item.ID = -1 And item.IsUsableForSum Then
-                        Me.Items.Add(item)
+                        Me.Items.Add(CopyItem(item))
                     Else
                         ' Find returns the first match. Amounts for a repeated ID always go to the
                         ' earliest entry.
@@ -184,10 +183,16 @@ Namespace Entities
                     End If
 
                 Else
-                    Me.Items.Add(item)
+                    Me.Items.Add(CopyItem(item))
                 End If
             Next
         End Sub
+
+        Private Shared Function CopyItem(ByVal item As PersonalPickupItem) As PersonalPickupItem
+            Dim copy As New PersonalPickupItem(item.ID, item.Name, item.ShortName, item.Amount, item.IsUsableForSum, item.IsVisible)
+            copy.OpeningHours = item.OpeningHours
+            Return copy
+        End Function
         ''' <summary>
         ''' Upraví zadané množství, případně vrátí limit
         ''' </summary>
