@@ -19,9 +19,9 @@ Public Class DeliveryTimesToCustomer
                 If earliestTime Is Nothing Then
                     earliestTime = item
                 Else
-                    ' The candidate's start is shifted by its OnHour and OnMinute before
-                    ' comparing, while the current best is compared without that shift.
-                    If DateTime.Compare(temp.AddHours(item.OnHour).AddMinutes(item.OnMinute), earliestTime.GetFirstValidStartStopTime(time).StartTime) < 0 Then
+                    ' Both starts already include their own OnHour and OnMinute, so they are
+                    ' compared as they are.
+                    If DateTime.Compare(temp, earliestTime.GetFirstValidStartStopTime(time).StartTime) < 0 Then
                         earliestTime = item
                     End If
                 End If
@@ -30,7 +30,7 @@ Public Class DeliveryTimesToCustomer
                         firstValidDeliveryAfterSelectedTime = item
                     End If
                 Else
-                    If DateTime.Compare(temp, firstValidDeliveryAfterSelectedTime.GetFirstValidStartStopTime(time).StartTime) < 0 Then
+                    If DateTime.Compare(time, temp) < 0 AndAlso DateTime.Compare(temp, firstValidDeliveryAfterSelectedTime.GetFirstValidStartStopTime(time).StartTime) < 0 Then
                         firstValidDeliveryAfterSelectedTime = item
                     End If
                 End If
