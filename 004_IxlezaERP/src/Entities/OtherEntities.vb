@@ -28,7 +28,7 @@ Namespace Entities
 
             ' If the stock ID is the main stock's but the product isn't there, the other stocks
             ' are still searched.
-            If Me.MainStock.StockID = stockID AndAlso Me.MainStock.Items.Exists(Function(x) x.ProductID = productID) Then
+            If Me.MainStock IsNot Nothing AndAlso Me.MainStock.StockID = stockID AndAlso Me.MainStock.Items.Exists(Function(x) x.ProductID = productID) Then
 
                 ' Find returns only the first item for the product; further items for the same
                 ' product are not looked at.
@@ -220,15 +220,15 @@ Namespace Entities
 
                 If stock.IsDistributive Then
 
-                    ' Existence is checked by supplier and branch only, not by product.
-                    If stock.Items.Exists(Function(x) x.SupplierID = supplierID AndAlso x.SupplierBranchID = supplierBranchID) Then
+                    ' Existence is checked by supplier, branch and product.
+                    If stock.Items.Exists(Function(x) x.SupplierID = supplierID AndAlso x.SupplierBranchID = supplierBranchID AndAlso x.ProductID = productID) Then
 
-                        ' One item is updated only if it matches on product within a supplier
-                        ' branch that already exists in this stock. This runs for every
+                        ' Only items matching on product, supplier and supplier branch are
+                        ' updated. This runs for every
                         ' distributive stock, so with two such stocks the amount goes into each.
                         For Each item As StockDispositionByProductIDItem In stock.Items
 
-                            If item.ProductID = productID Then item.Amount += amount
+                            If item.ProductID = productID AndAlso item.SupplierID = supplierID AndAlso item.SupplierBranchID = supplierBranchID Then item.Amount += amount
 
                         Next
 
