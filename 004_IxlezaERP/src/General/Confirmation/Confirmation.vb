@@ -202,8 +202,9 @@ Namespace General.Confirmation
                     cmd.AddParameter("@SOLUTION", SqlDbType.NVarChar, Solution)
                     cmd.AddParameter("@USERID", SqlDbType.NVarChar, UserID)
 
-                    ' ResponseValue is set only when this update hits a row. The status set here
-                    ' is replaced by the status of the link update below.
+                    ' ResponseValue is kept only when this update and the link update below both
+                    ' hit a row. The status set here is replaced by the status of the link update
+                    ' below.
                     If (cmd.ExecuteNonQuery() > 0) Then
                         response.ResponseStatus = New ResponseStatus(MethodResponseStatus.Done)
                         response.ResponseValue = ID
@@ -221,12 +222,14 @@ Namespace General.Confirmation
                         response.ResponseStatus = New ResponseStatus(MethodResponseStatus.Done)
                     Else
                         response.ResponseStatus = New ResponseStatus(MethodResponseStatus.SaveError)
+                        response.ResponseValue = 0
                     End If
                 End Using
             Catch ex As Exception
                 ' Exceptions are logged and returned as CriticalError with their message; they are
                 ' not rethrown.
                 response.ResponseStatus = New ResponseStatus(MethodResponseStatus.CriticalError, ex.Message.ToString())
+                response.ResponseValue = 0
                 Errors.Logger.LogEx(ex, System.Reflection.MethodInfo.GetCurrentMethod())
             End Try
 
@@ -384,11 +387,14 @@ Namespace General.Confirmation
                     Dim confirmation = GetConfirmationByID(GetConfirmationIDByConnectedID(ConnectedID, Type)).ResponseValue
                     confirmation.State = Status
                     confirmation.DateTime = DateTime.Now
-                    confirmation.Save(ConnectedID)
+                    If confirmation.Save(ConnectedID).ResponseValue <= 0 Then
+                        Return -1
+                    End If
                     Return confirmation.ID
                 Else
                     ' A confirmation created here has no Note or Solution.
-                    Return AddConfirmation(New Confirmation(Type, Status, DateTime.Now, UserID), ConnectedID).ResponseValue
+                    Dim addedID = AddConfirmation(New Confirmation(Type, Status, DateTime.Now, UserID), ConnectedID).ResponseValue
+                    Return If(addedID > 0, addedID, -1)
                 End If
             Catch ex As Exception
                 Logger.LogEx(ex, System.Reflection.MethodInfo.GetCurrentMethod())
