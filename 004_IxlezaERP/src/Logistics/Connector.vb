@@ -720,8 +720,8 @@ Public Class Connector
                                                            .DriveOrderID = dr("RoutePlanDriveOrderID").ToString.ToInt32(-1),
                                                            .Latitude = dr("RoutePlanLatitude").ToString.ToDouble(),
                                                            .Longitude = dr("RoutePlanLongitude").ToString.ToDouble(),
-                                                           .ArrivalDateTime = CDate(dr("RoutePlanArrivalDateTime")),
-                                                           .DepartureDateTime = CDate(dr("RoutePlanDepartureDateTime")),
+                                                           .ArrivalDateTime = If(IsDBNull(dr("RoutePlanArrivalDateTime")), Nothing, CDate(dr("RoutePlanArrivalDateTime"))),
+                                                           .DepartureDateTime = If(IsDBNull(dr("RoutePlanDepartureDateTime")), Nothing, CDate(dr("RoutePlanDepartureDateTime"))),
                                                            .DelayOnPoint = dr("RoutePlanDelayOnPoint").ToString.ToInt32(-1),
                                                            .SortGroupID = dr("RoutePlanSortGroupID").ToString.ToInt32(-1),
                                                            .Polylines = dr("RoutePlanPolylineFromPrevious").ToString.Trim,
@@ -794,7 +794,7 @@ Public Class Connector
                                                        .PaymentMethod = CType(dr("DocItemDocGroupPaymentID").ToString.ToInt32(-1), NSCore.Culture.PaymentMethods),
                                                        .ConfirmationStatus = dr("RoutePlanItemConfirmationStatus").ToString.ToInt32(-1),
                                                        .ConfirmationNote = dr("RoutePlanItemConfirmationNote").ToString.Trim,
-                                                       .ConfirmationDate = CDate(dr("RoutePlanItemConfirmationDate"))}
+                                                       .ConfirmationDate = If(IsDBNull(dr("RoutePlanItemConfirmationDate")), Nothing, CDate(dr("RoutePlanItemConfirmationDate")))}
               documents.Add(thisDocument)
             End If
 
@@ -963,18 +963,18 @@ Public Class Connector
             'Pokud jsme to nenašli
             If bFound Then
               'Vyvtoření objektu
-              Dim thisTarget As New RouteTarget(CInt(dr("TargetRoutePlanID")),
-                                                CInt(dr("TargetID")),
-                                                CInt(dr("TargetConfirmed")),
-                                                CBool(dr("TargetAllowed")),
-                                                CType(CInt(dr("TargetPointType")), PlanPointType),
-                                                CType(CInt(dr("TargetPartnerPriority")), NSCore.Partners.Priorita),
-                                                CStr(dr("TargetAddressName")),
-                                                CStr(dr("TargetAddressStreet")),
-                                                CStr(dr("TargetAddressCity")),
-                                                CInt(dr("TargetContactID")),
-                                                CStr(dr("TargetContactPhone")),
-                                                CStr(dr("TargetContactMobile")))
+              Dim thisTarget As New RouteTarget(dr("TargetRoutePlanID").ToString.ToInt32(0),
+                                                dr("TargetID").ToString.ToInt32(-1),
+                                                dr("TargetConfirmed").ToString.ToInt32(0),
+                                                If(IsDBNull(dr("TargetAllowed")), False, CBool(dr("TargetAllowed"))),
+                                                CType(dr("TargetPointType").ToString.ToInt32(0), PlanPointType),
+                                                CType(dr("TargetPartnerPriority").ToString.ToInt32(0), NSCore.Partners.Priorita),
+                                                dr("TargetAddressName").ToString,
+                                                dr("TargetAddressStreet").ToString,
+                                                dr("TargetAddressCity").ToString,
+                                                dr("TargetContactID").ToString.ToInt32(0),
+                                                dr("TargetContactPhone").ToString,
+                                                dr("TargetContactMobile").ToString)
               targets.Add(thisTarget)
             End If
 
@@ -1018,7 +1018,7 @@ Public Class Connector
                                                dr("RoutePlanItemConfirmationType").ToString.ToInt32(-1),
                                                dr("RoutePlanItemConfirmationStatus").ToString.ToInt32(-1),
                                                dr("RoutePlanItemConfirmationNote").ToString.Trim,
-                                               CDate(dr("RoutePlanItemConfirmationDate")),
+                                               If(IsDBNull(dr("RoutePlanItemConfirmationDate")), Nothing, CDate(dr("RoutePlanItemConfirmationDate"))),
                                                dr("RoutePlanItemConfirmationSolution").ToString.Trim,
                                                dr("DocNote").ToString.Trim)
               documents.Add(thisDocument)
@@ -1756,7 +1756,7 @@ Public Class Connector
 
         If dr.HasRows Then
           While dr.Read()
-            arrivalDate = CDate(dr("ArrivalDT"))
+            arrivalDate = If(IsDBNull(dr("ArrivalDT")), Nothing, CDate(dr("ArrivalDT")))
           End While
 
           mr.ResponseStatus = New ResponseStatus(MethodResponseStatus.OK)
