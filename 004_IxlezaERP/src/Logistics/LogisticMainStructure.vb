@@ -171,7 +171,7 @@ Namespace Logistics
         ''' from failure.
         ''' </summary>
         Public Shared Sub UpdateDriveOrder(ID As Integer, Number As String, DeviceID As Integer, VehicleID As Integer, StartDate As DateTime, DriveOrderConfirmationID As Integer, NumberOfTargets As Integer)
-            Dim SC As New SQLCommand
+            Using SC As New SQLCommand
             Try
                 SC.CommandText = " 
 	UPDATE		DOPRAVA_RoutePlan_DriveOrder 
@@ -190,6 +190,7 @@ Namespace Logistics
             Catch ex As Exception
                 Logger.LogEx(ex, System.Reflection.MethodInfo.GetCurrentMethod())
             End Try
+            End Using
         End Sub
 
     End Class
