@@ -534,6 +534,7 @@ Namespace Logistics
                     ' All assignments are rewritten, with SortID running start = 0, then the
                     ' items, then finish last. LoadModelItems relies on this order to find the
                     ' start and finish again.
+                    If Me.StartItem Is Nothing OrElse Me.FinishItem Is Nothing Then Exit Sub
                     SQL.CommandText = "
 	DELETE FROM DOPRAVA_OptimalizationModels_WaypointsAssignment WHERE IDModel = " & Me.ID & " 
 	 "
