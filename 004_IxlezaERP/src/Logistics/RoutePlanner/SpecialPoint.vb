@@ -32,7 +32,7 @@ Public Class SpecialPoint
 
   ''' <summary>
   ''' Loads the point with the given ID. If no row matches, every field keeps its default and ID
-  ''' stays -1, so a later Save adds a new row. Errors are logged, not thrown.
+  ''' stays -1, so a later Save adds a new row. Errors are logged and then thrown to the caller.
   ''' </summary>
   Public Sub New(ByVal ID As Integer)
     Try
@@ -66,6 +66,7 @@ Public Class SpecialPoint
       End Using
     Catch ex As Exception
       Logger.LogEx(ex, Reflection.MethodBase.GetCurrentMethod)
+      Throw
     End Try
   End Sub
 
@@ -74,7 +75,7 @@ Public Class SpecialPoint
 
       Using SQL As New SQLCommand
         ' A new point first gets a row and ID, and then the same UPDATE fills it as for an
-        ' existing point. Errors are logged and swallowed, so the caller cannot tell whether the
+        ' existing point. Errors are logged and then thrown, so the caller can tell whether the
         ' save succeeded.
         If ID = -1 Then
           ID = Database.Table.AddRow("DOPRAVA_RoutePlan_SpecialPoint")
@@ -92,6 +93,7 @@ Public Class SpecialPoint
       End Using
     Catch ex As Exception
       Logger.LogEx(ex, Reflection.MethodBase.GetCurrentMethod)
+      Throw
     End Try
   End Sub
 
