@@ -109,7 +109,7 @@ Namespace Logistics
             Catch ex As WebException
 
                 Dim response = CType(ex.Response, HttpWebResponse)
-                Dim statusCode = response.StatusCode
+                Dim statusCode = response?.StatusCode
 
             Finally
                 If sReader IsNot Nothing Then sReader.Close()
