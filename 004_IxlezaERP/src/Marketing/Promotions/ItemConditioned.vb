@@ -241,19 +241,18 @@ Namespace Marketing.Promotions
                     Select Case ConditionOption
                         Case ConditionOptions.RequiredAmount
                             ' A required value of 0 or less yields no grants, which also avoids
-                            ' the DivideByZeroException that \ throws on a zero divisor.
+                            ' dividing by zero.
                             If Me.RequiredAmount > 0 Then
-                                ' The \ operator converts both Doubles to Long before dividing, so
-                                ' fractional values are rounded first and the quotient is
-                                ' truncated. An amount of 2500 against a required 1000 gives 2
+                                ' The values are divided as decimals and the quotient is rounded
+                                ' down. An amount of 2500 against a required 1000 gives 2
                                 ' grants.
-                                Result = ProvidedAmount \ Me.RequiredAmount
+                                Result = CInt(Math.Floor(CDec(ProvidedAmount) / CDec(Me.RequiredAmount)))
                             Else
                                 Result = 0
                             End If
                         Case ConditionOptions.RequiredQuantity
                             If Me.RequiredQty > 0 Then
-                                Result = ProvidedQty \ Me.RequiredQty
+                                Result = CInt(Math.Floor(CDec(ProvidedQty) / CDec(Me.RequiredQty)))
                             Else
                                 Result = 0
                             End If
