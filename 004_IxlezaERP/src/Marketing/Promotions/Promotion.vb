@@ -136,9 +136,9 @@ Public Class Promotion
 
                                 OrderItemID = Documents.Orders.Customer.OrderItem.CreateItem(op).OrderItemID
                                 If OrderItemID > 0 Then
-                                    ' The exhaustion row gets the unconverted Reward.Price, not
-                                    ' UnitPrice.
-                                    ApplyExhaustion(Reward, IDOrder, OrderItemID, dQty, ItemC.QtyAvailabile, Reward.Price)
+                                    ' The exhaustion row gets the line total in the home currency, as
+                                    ' for the other reward kinds.
+                                    ApplyExhaustion(Reward, IDOrder, OrderItemID, dQty, ItemC.QtyAvailabile, Reward.Price * dQty)
                                 End If
                             End If
 
@@ -159,7 +159,7 @@ Public Class Promotion
                                     Dim op As New Documents.Orders.Customer.OrderItem.CreateServiceParams(IDOrder, Reward.IDCatalogItem, dQty, Reward.DiscountAmount * -1, Reward.DiscountAmount * -1, Culture.Currency.Info.ID, 0)
                                     op.Note = Culture.Translation.Translator.TranslateObject("Akční sleva") & " (" & Culture.Translation.Translator.TranslateObject("akce") & " " & Me.Name & ")"
                                     OrderItemID = Documents.Orders.Customer.OrderItem.CreateService(op)
-                                    If OrderItemID > 0 Then ApplyExhaustion(Reward, IDOrder, OrderItemID, dQty, ItemC.QtyAvailabile, Reward.Price)
+                                    If OrderItemID > 0 Then ApplyExhaustion(Reward, IDOrder, OrderItemID, dQty, ItemC.QtyAvailabile, Reward.DiscountAmount * -1 * dQty)
 
                                 Case ItemConditioned.Reward.ServiceItemApplications.ApplyPercent '   percento zo vsetkych relevantnych poloziek za akciovu cenu
                                     ' Discount over related purchased value, e.g. 2000 / 100 × 10
