@@ -74,7 +74,7 @@ Public Class PromotionCode
                     rdr.Close()
                     ' A code with IDBranch of 0 or less applies to every branch. A code that was
                     ' not found keeps IDBranch -1, so its status is not changed here.
-                    If .IDBranch > 0 And params.IDBranch <> .IDBranch Then .Status = PromotionCodeStatuses.ValidNotApplicable
+                    If .Status = PromotionCodeStatuses.Valid And .IDBranch > 0 And params.IDBranch <> .IDBranch Then .Status = PromotionCodeStatuses.ValidNotApplicable
                     If .Status = PromotionCodeStatuses.Valid Then
                         ' Limits must be loaded before the discount is read, because the brand and
                         ' item filters use these lists.
@@ -330,6 +330,7 @@ Public Class PromotionCode
         Public ReadOnly Property DiscountValueForeign As Double
             Get
                 Dim DiscountValue As Double = 0.0
+                Me.AffectedItems.Clear()
                 For Each Item In Me.Params
                     ' A line must pass every limit that is switched on. With no limits, every line
                     ' counts.
