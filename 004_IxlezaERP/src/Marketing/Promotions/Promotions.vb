@@ -235,7 +235,7 @@ Namespace Marketing.Promotions
         ''' Sets the banner to null, after which GetImage returns Nothing for that row.
         ''' </summary>
         Public Shared Function Clear(ByVal ID As Integer) As Boolean
-            Dim sqlCmd As New NSCore.SQLClient.SQLCommand
+            Using sqlCmd As New NSCore.SQLClient.SQLCommand
             Try
                 sqlCmd.CommandText = "
 	UPDATE		MARKETING_DocumentPrinting 
@@ -247,6 +247,7 @@ Namespace Marketing.Promotions
                 Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
                 Return False
             End Try
+            End Using
         End Function
 
         ''' <summary>
@@ -255,7 +256,7 @@ Namespace Marketing.Promotions
         ''' are.
         ''' </summary>
         Public Shared Function GetImage(ByVal ID As Integer) As System.Drawing.Image
-            Dim sqlCmd As New NSCore.SQLClient.SQLCommand
+            Using sqlCmd As New NSCore.SQLClient.SQLCommand
             Dim dataReader As Microsoft.Data.SqlClient.SqlDataReader = Nothing
 
             Try
@@ -266,9 +267,8 @@ Namespace Marketing.Promotions
                 If dataReader.Read Then
                     Try
                         Dim b() As Byte = dataReader("PromoBannerData")
-                        Using mstream As New MemoryStream(b)
-                            Returned = [Drawing].Image.FromStream(mstream)
-                        End Using
+                        Dim mstream As New MemoryStream(b)
+                        Returned = [Drawing].Image.FromStream(mstream)
                         Succes = True
                     Catch
                         Succes = False
@@ -281,6 +281,7 @@ Namespace Marketing.Promotions
                 Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
                 Return Nothing
             End Try
+            End Using
         End Function
 
         ''' <summary>
