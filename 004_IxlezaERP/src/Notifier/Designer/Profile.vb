@@ -249,6 +249,7 @@ Public Class Profile
 			End Using
 		Catch ex As Exception 
 			Logger.LogEx( ex, MethodBase.GetCurrentMethod )
+			Throw
 		End Try
 	End Sub
 
