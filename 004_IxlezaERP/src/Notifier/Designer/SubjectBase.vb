@@ -137,9 +137,11 @@ Namespace Notifier.Designer
 
         Public Sub FillVariablesBySubject(SubjectID As Integer)
             ' For SubjectID <= 0 nothing is read. Variables with no stored row for this subject
-            ' keep whatever text they held before, including text from a previously loaded
-            ' subject.
+            ' are left with empty text.
             If SubjectID > 0 Then
+                For Each Variable In Variables.Values
+                    Variable.Text = ""
+                Next
                 Try
                     Using cmd As New SQLCommand()
                         cmd.CommandText = " 
@@ -475,7 +477,8 @@ Namespace Notifier.Designer
                 ' Each pass repeats until no key is found, so nested markers resolve. If pattern
                 ' A's text contains B's key, the first round inserts B's key and the next round
                 ' replaces it. A text that contains its own key, or two texts that contain each
-                ' other, keep this loop running forever.
+                ' other, stop after one round more than there are patterns.
+                Dim PatternRounds As Integer = 0
                 Do
                     Replaced = False
                     For Each Pattern In Patterns
@@ -484,7 +487,8 @@ Namespace Notifier.Designer
                             Replaced = True
                         End If
                     Next
-                Loop While Replaced
+                    PatternRounds += 1
+                Loop While Replaced AndAlso PatternRounds <= Patterns.Count
 
                 Text = CompleteTextConstructElements(Text)
 
