@@ -249,7 +249,7 @@ Namespace Notifier.Designer
 							SetConstantText(MarkerIDs.TransportInPostStreet, CStr(oDb.Reader("Street", "").ToString().Trim()))
 							SetConstantText(MarkerIDs.TransportInPostCity, CStr(oDb.Reader("City", "").ToString().Trim()))
 							SetConstantText(MarkerIDs.TransportInPostZipCode, CStr(oDb.Reader("ZipCode", "").ToString().Trim()))
-							' InPost is the only pickup source whose opening hours marker is
+							' InPost and PPL are the pickup sources whose opening hours marker is
 							' filled from the database.
 							SetConstantText(MarkerIDs.TransportInPostOpeningHours, CStr(oDb.Reader("OpeningTime", "").ToString().Trim()))
 						End If
@@ -280,7 +280,7 @@ Namespace Notifier.Designer
 							SetConstantText(MarkerIDs.TransportPPLStreet, CStr(oDb.Reader("Street", "").ToString().Trim()))
 							SetConstantText(MarkerIDs.TransportPPLCity, CStr(oDb.Reader("City", "").ToString().Trim()))
 							SetConstantText(MarkerIDs.TransportPPLZipCode, CStr(oDb.Reader("ZipCode", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportPPLOpeningHours, "")
+							SetConstantText(MarkerIDs.TransportPPLOpeningHours, CStr(oDb.Reader("OpeningTime", "").ToString().Trim()))
 						End If
 					End Using
 				Catch ex As Exception
