@@ -164,7 +164,7 @@ Public Class Service
                 If EI.Length > 3 And EI.Contains("@") Then Emails.Add(EI)
               Next
             Else
-              Emails.Add(EmailText)
+              If EmailText.Trim.Length > 0 Then Emails.Add(EmailText)
             End If
 
             Dim PhoneText As String = SQL.Reader("PRJ_Telefon", "")
@@ -172,7 +172,7 @@ Public Class Service
               Dim ET() As String = PhoneText.Split(",")
               For Each EI In ET
                 ' A split number must have at least 6 characters. A single number is added
-                ' unchecked.
+                ' unless it is empty.
                 If EI.Length >= 6 Then Phones.Add(EI)
               Next
             ElseIf PhoneText.Contains(";") Then
@@ -181,7 +181,7 @@ Public Class Service
                 If EI.Length >= 6 Then Phones.Add(EI)
               Next
             Else
-              Phones.Add(PhoneText)
+              If PhoneText.Trim.Length > 0 Then Phones.Add(PhoneText)
             End If
           End If
         End Using
