@@ -55,7 +55,7 @@ Public Class Credentials
                         Return New AuthorizeResult(AuthorizeStatuses.OK, IDPartnerHQ, IDPartnerBranch, -1, IDWarehouse)
 
                     Else
-                        Return New AuthorizeResult(AuthorizeStatuses.PasswordNotSet)
+                        Return New AuthorizeResult(AuthorizeStatuses.InvalidLogin)
                     End If
 
                 End If
@@ -111,7 +111,7 @@ Public Class Credentials
                         Return New AuthorizeResult(AuthorizeStatuses.OK, IDPartnerHQ, IDPartnerBranch, -1, IDWarehouse)
 
                     Else
-                        Return New AuthorizeResult(AuthorizeStatuses.PasswordNotSet)
+                        Return New AuthorizeResult(AuthorizeStatuses.InvalidLogin)
                     End If
 
                 End If
