@@ -401,8 +401,11 @@ Namespace Prices.Product
         Public Shared Function CenaNew(ByVal IDCustomer As Integer, ByVal IDCustomerBranch As Integer, ByVal ID As Integer, ByVal EshopDiscount As Boolean, Optional branchID As Integer = -1) As TemporaryCatalogItemPrice
             Dim IDs As New List(Of Integer)
             IDs.Add(ID)
-            ' Wraps the single ID in a one-item list and returns the first item of that result.
-            Return CenaNew(IDCustomer, IDCustomerBranch, IDs, EshopDiscount, branchID)(0)
+            ' Wraps the single ID in a one-item list and returns the first item of that result, or
+            ' a placeholder with ID -1 when that result is empty.
+            Dim prices As TemporaryCatalogItemPriceResult = CenaNew(IDCustomer, IDCustomerBranch, IDs, EshopDiscount, branchID)
+            If prices.Count = 0 Then Return New TemporaryCatalogItemPrice(-1)
+            Return prices(0)
         End Function
 
         Public Shared Function CenaNew(ByVal IDCustomer As Integer, ByVal IDCustomerBranch As Integer, ByVal IDs As List(Of Integer), ByVal EshopDiscount As Boolean, Optional branchID As Integer = -1) As TemporaryCatalogItemPriceResult
