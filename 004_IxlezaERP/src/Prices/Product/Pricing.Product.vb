@@ -18,7 +18,7 @@ Namespace Prices.Product
             iName = Name
             iMode = Mode
             iPercent = Percent
-            ' Valid is set before parsing, so it stays True even when the XML fails to load.
+            ' Valid is set before parsing and is cleared again when the XML fails to load.
             iValid = True
             RulesFomXML(XMLRules)
         End Sub
@@ -115,7 +115,7 @@ Namespace Prices.Product
         End Property
 
         ''' <summary>
-        ''' Any error (missing node or attribute, non-numeric value) is logged and swallowed. Items
+        ''' Any error (missing node or attribute, non-numeric value) is logged and marks the rule invalid. Items
         ''' added before the failure stay in Rules, so a rule can be partly loaded.
         ''' </summary>
         Private Sub RulesFomXML(ByVal XML As String)
@@ -153,6 +153,7 @@ Namespace Prices.Product
 
             Catch ex As Exception
                 Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
+                iValid = False
             End Try
         End Sub
 
@@ -180,9 +181,9 @@ Namespace Prices.Product
             Me.RuleID = Rule.RuleID
             Me.PriceType = Rule.PriceType
             Me.RuleIndex = Rule.RuleIndex
-            ' Both items share one list instance, so adding a supplier to either item shows in
-            ' both.
-            Me.DisallowSuppliers = Rule.DisallowSuppliers
+            ' The copy gets its own list, so adding a supplier to either item does not show in
+            ' the other.
+            Me.DisallowSuppliers = New List(Of Integer)(Rule.DisallowSuppliers)
             Me.PriceCharge = Rule.PriceCharge
         End Sub
 
