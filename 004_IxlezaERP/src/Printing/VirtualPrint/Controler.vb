@@ -34,7 +34,7 @@ Public Class Controler
             ' Only MappingsDate and the optional Mapping attributes are null-checked. A missing
             ' Ixleza.VirtualPrintServer or Mappings element throws, and the catch turns that
             ' into an empty Mappings dated NullDate.
-            If xDoc.SelectSingleNode("Ixleza.VirtualPrintServer").SelectSingleNode("Mappings").Attributes("MappingsDate") IsNot Nothing Then
+            If xDoc.SelectSingleNode("Ixleza.VirtualPrintServer").SelectSingleNode("Mappings").Attributes("MappingsDate") IsNot Nothing AndAlso IsDate(xDoc.SelectSingleNode("Ixleza.VirtualPrintServer").SelectSingleNode("Mappings").Attributes("MappingsDate").Value) Then
                 MappingsDate = CDate(xDoc.SelectSingleNode("Ixleza.VirtualPrintServer").SelectSingleNode("Mappings").Attributes("MappingsDate").Value)
             End If
             Dim CLData As New Mappings(MappingsDate)
@@ -158,7 +158,7 @@ Public Class Controler
                 xDoc.LoadXml(MData)
                 ' The parsing from here mirrors LoadPrinterMappings attribute by attribute.
                 Dim MappingsDate As Date = NullDate
-                If xDoc.SelectSingleNode("Ixleza.VirtualPrintServer").SelectSingleNode("Mappings").Attributes("MappingsDate") IsNot Nothing Then
+                If xDoc.SelectSingleNode("Ixleza.VirtualPrintServer").SelectSingleNode("Mappings").Attributes("MappingsDate") IsNot Nothing AndAlso IsDate(xDoc.SelectSingleNode("Ixleza.VirtualPrintServer").SelectSingleNode("Mappings").Attributes("MappingsDate").Value) Then
                     MappingsDate = CDate(xDoc.SelectSingleNode("Ixleza.VirtualPrintServer").SelectSingleNode("Mappings").Attributes("MappingsDate").Value)
                 End If
                 Dim CLData As New Mappings(MappingsDate)
@@ -248,7 +248,7 @@ Public Class Controler
 
                 xDoc.LoadXml(MData)
                 Dim MappingsDate As Date = NullDate
-                If xDoc.SelectSingleNode("Ixleza.VirtualPrintServer").SelectSingleNode("Mappings").Attributes("MappingsDate") IsNot Nothing Then
+                If xDoc.SelectSingleNode("Ixleza.VirtualPrintServer").SelectSingleNode("Mappings").Attributes("MappingsDate") IsNot Nothing AndAlso IsDate(xDoc.SelectSingleNode("Ixleza.VirtualPrintServer").SelectSingleNode("Mappings").Attributes("MappingsDate").Value) Then
                     MappingsDate = CDate(xDoc.SelectSingleNode("Ixleza.VirtualPrintServer").SelectSingleNode("Mappings").Attributes("MappingsDate").Value)
                 End If
                 Dim CLData As New Mappings(MappingsDate)
@@ -332,8 +332,8 @@ Public Class Controler
         Dim xNodeMappings As XmlNode = xDoc.CreateElement("Mappings")
         xCurrentDateAtt = xDoc.CreateAttribute("MappingsDate")
         ' CStr formats the date with the current culture, and the loaders parse it back with CDate
-        ' under the culture of the reading process. A file written under one date format may not
-        ' parse under another, and then the whole load returns an empty Mappings.
+        ' under the culture of the reading process. A date written under one format that does not
+        ' parse under another is read as NullDate, and the mappings still load.
         xCurrentDateAtt.Value = CStr(MapDate)
         xNodeMappings.Attributes.Append(xCurrentDateAtt)
         ' Only the Mapping values are written; the string keys of Col are not stored. Loading
@@ -600,11 +600,12 @@ Public Class Controler
             mCMD.Parameters.AddWithValue("@VirtualServer", VirtualServerName)
             Dim tmpDate As Date = Date.MinValue
             Try
-                ' If no row matches, ExecuteScalar returns Nothing, which CDate turns into
-                ' Date.MinValue rather than NullDate. A NULL column, a failed cast or a lost
-                ' connection ends in the catch below and returns NullDate without logging. Only
-                ' errors raised before this inner Try reach the log.
-                tmpDate = CDate(mCMD.ExecuteScalar)
+                ' If no row matches, ExecuteScalar returns Nothing and NullDate is returned. A NULL
+                ' column, a failed cast or a lost connection ends in the catch below and returns
+                ' NullDate without logging. Only errors raised before this inner Try reach the log.
+                Dim tmpValue As Object = mCMD.ExecuteScalar
+                If tmpValue Is Nothing Then Return NullDate
+                tmpDate = CDate(tmpValue)
                 ' The stored value is cut to whole seconds because the MappingsDate attribute is
                 ' written with CStr, which drops fractions of a second. A stored 10:15:30.487
                 ' comes back as 10:15:30, the same precision the XML date carries.
