@@ -115,7 +115,7 @@ Namespace Processing
                     ' polls shows "25 seconds".
                     ReportProgress(0, Translation.Translator.TranslateObject("Čekání na konkurenční úlohu") & " (" & (ExclusivityWaitingTime - i) & " seconds)")
                     AppendLog("Competitive waiting seconds " & i & " from " & ExclusivityWaitingTime)
-                    If (i >= ExclusivityWaitingTime) AndAlso (Not CompetitorIsRunning()) Then
+                    If (i >= ExclusivityWaitingTime) AndAlso CompetitorIsRunning() Then
                         Canceled = True
                         Exit Sub
                     End If
@@ -144,9 +144,8 @@ Namespace Processing
         Public Overloads Sub ReportProgress(ByVal info As ProgressInfoExtended)
             If LastProgress IsNot Nothing Then
                 If LastProgress.Equals(info) Then Exit Sub
-            Else
-                LastProgress = info
             End If
+            LastProgress = info
             Select Case Mode
                 Case WorkerModes.Async
                     If BG IsNot Nothing Then
@@ -173,7 +172,8 @@ Namespace Processing
         ''' exception.
         ''' </summary>
         Private Sub BG_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BG.RunWorkerCompleted
-            RaiseEvent OnFinish(CancelPending)
+            If e.Error IsNot Nothing Then AppendLogErr("Process failed: " & e.Error.ToString())
+            RaiseEvent OnFinish(CancelPending OrElse e.Error IsNot Nothing)
             Unregister()
         End Sub
         Private Sub AsyncWorker_OnDispose() Handles Me.OnDispose
