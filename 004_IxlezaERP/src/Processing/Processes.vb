@@ -119,8 +119,8 @@ Public Class Processes : Inherits UIBase(Of IProcesses)
 
     ''' <summary>
     ''' When the server is offline, Remote keeps its previous contents and OnRemoteChanged is not
-    ''' raised. Any exception is swallowed without logging, which can leave Remote empty or partly
-    ''' filled with no change event.
+    ''' raised. Any exception is logged and OnRemoteChanged is still raised, though Remote may be
+    ''' left empty or partly filled.
     ''' </summary>
     Public Sub RefreshRemoteProcesses()
         Try
@@ -172,6 +172,8 @@ Public Class Processes : Inherits UIBase(Of IProcesses)
                 RaiseEvent OnRemoteChanged()
             End If
         Catch ex As Exception
+            Errors.Logger.LogEx(ex, Reflection.MethodBase.GetCurrentMethod)
+            RaiseEvent OnRemoteChanged()
         End Try
     End Sub
 
