@@ -23,7 +23,7 @@ Namespace Projects.Scheduller
                     End Using
                 Catch ex As System.Exception
                     Ixleza.ERP.Errors.Logger.LogEx(ex, Reflection.MethodBase.GetCurrentMethod)
-                    Return -1
+                    Return ""
                 End Try
 
             End Get
