@@ -30,7 +30,7 @@ Namespace Projects.Scheduller
                         "            Duration_Hours=" & 0 & ", " & _
                         "            PlanedDate_Start=NULL, " & _
                         "            PlanedDate_Finish=NULL, " & _
-                        "            PlanedHours=" & PlanedHours & ", " & _
+                        "            PlanedHours=" & PlanedHours.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " & _
                         vbTab & vbTab & vbTab & " IDSupervisor=" & IDSupervisor & ", " & _
                         "            IDPredecessor=" & IDPredecessor & ", " & _
                         "            IDTemplateItem=" & -1 & ", " & _
@@ -277,7 +277,7 @@ Namespace Projects.Scheduller
                     Using SQL As New SQLCommand
                         SQL.CommandText = "UPDATE PROJECT_Items " & _
                             "SET IDState=" & CInt(value) & ", " & _
-                            "StateChangeDate = (CASE WHEN IDState != " & CInt(value) & " THEN GetDate() ELSE StateChangeDate END) " & _
+                            "StateChangeDate = (CASE WHEN IDState IS NULL OR IDState != " & CInt(value) & " THEN GetDate() ELSE StateChangeDate END) " & _
                             "WHERE  ID=" & ID
                         SQL.ExecuteNonQuery()
                     End Using
