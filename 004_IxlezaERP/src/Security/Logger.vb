@@ -261,24 +261,24 @@ Public Class Logger
                 End Select
                 For Each li As Logger.MultiValuePair In LogInfo.Items
                     ' vlo zmnu do logu
-                    If li.OriginalValue.ToString <> li.NewValue.ToString Then   ' uloit jen po rozdlu
+                    If Convert.ToString(li.OriginalValue) <> Convert.ToString(li.NewValue) Then   ' uloit jen po rozdlu
                         ' val pro vlozen do logu
                         Dim s_OriginalValue As String = ""
                         Dim s_NewValue As String = ""
                         ' konverze hodno poule jejich typu
-                        Select Case li.OriginalValue.GetType
+                        Select Case If(li.OriginalValue Is Nothing, GetType(Object), li.OriginalValue.GetType)
                             Case GetType(Integer)
                                 s_OriginalValue = li.OriginalValue.ToString.ToDouble().ToString("#0")
-                                s_NewValue = li.NewValue.ToString.ToDouble().ToString("#0")
+                                s_NewValue = Convert.ToString(li.NewValue).ToDouble().ToString("#0")
                             Case GetType(Double)
                                 s_OriginalValue = li.OriginalValue.ToString.ToDouble().ToString("#0.000")
-                                s_NewValue = li.NewValue.ToString.ToDouble().ToString("#0.000")
+                                s_NewValue = Convert.ToString(li.NewValue).ToDouble().ToString("#0.000")
                             Case GetType(String)
                                 s_OriginalValue = CType(li.OriginalValue, String)
-                                s_NewValue = CType(li.NewValue, String)
+                                s_NewValue = If(TypeOf li.NewValue Is IConvertible AndAlso Not IsDBNull(li.NewValue), CStr(li.NewValue), Convert.ToString(li.NewValue))
                             Case Else
-                                s_OriginalValue = CStr(li.OriginalValue)
-                                s_NewValue = CStr(li.NewValue)
+                                s_OriginalValue = If(TypeOf li.OriginalValue Is IConvertible AndAlso Not IsDBNull(li.OriginalValue), CStr(li.OriginalValue), Convert.ToString(li.OriginalValue))
+                                s_NewValue = If(TypeOf li.NewValue Is IConvertible AndAlso Not IsDBNull(li.NewValue), CStr(li.NewValue), Convert.ToString(li.NewValue))
                         End Select
 
                         ' vlo samotnho zznamu
