@@ -103,8 +103,8 @@ Public Class Session
 			iIDStredisko = value
 			' The centre is stored first, and then the current warehouse is checked against it. If
 			' the centre has no access to that warehouse, the centre's main warehouse is set on
-			' Info, not on Me. That warehouse event is queued before the centre event.
-			If Not Company.Warehouse.MaPristupStredisko(value, IDSklad) Then Info.IDSklad(GenerateEvent) = Company.Warehouse.IDHlavniSkladStrediska(value)
+			' this session. That warehouse event is queued before the centre event.
+			If Not Company.Warehouse.MaPristupStredisko(value, IDSklad) Then Me.IDSklad(GenerateEvent) = Company.Warehouse.IDHlavniSkladStrediska(value)
 			' An event is queued in both cases. GenerateEvent only chooses ZmenaStrediska or its
 			' _woEvent variant.
 			If GenerateEvent Then
