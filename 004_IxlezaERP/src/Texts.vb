@@ -149,7 +149,7 @@ Public Enum Texts
     <ComponentModel.Description("Nepodařilo se načíst data.")> Data_LoadingError
     <ComponentModel.Description("Nepodařilo se načíst data. Služba je nedostupná nebo je chybná konfikurace.")> Data_LoadingError_ServiceUnavailableOrNotConfigured
     <ComponentModel.Description("Databáze neobsahuje potřebné sloupce.")> Database_DoesNotContainRequiredFields       'warning
-    <ComponentModel.Description("Odesílání dat dokončeno.")> DataSend_Failed
+    <ComponentModel.Description("Odesílání dat se nezdařilo.")> DataSend_Failed
     <ComponentModel.Description("Deaktivovat vybrané licence?")> Deactivate_SelectedLicences       'info
     <ComponentModel.Description("Přejete si uzavřít vybranou pokladnu? V případě, že již byla pokladna aktivní, jedná se o nevratný stav a dané Cashbox ID již nebude možné dále použít.")> DeactivateSelectedCashDesk_IfWasActive_CanNotBeUsedAnymore
     <ComponentModel.Description("Opravdu zvolit hlavní sklad pro kompletní refakturaci?")> Decide_RealyUseMainWarehouseForRefacturation
@@ -220,7 +220,7 @@ Public Enum Texts
     <ComponentModel.Description("Odstranit označený skript?")> Delete_SelectedScript       'info
     <ComponentModel.Description("Označená šablona je přiřazena ke kontaktům. Pokračovat v odstraňování?")> Delete_SelectedTemplateAssociated_Continue     'confirm
     <ComponentModel.Description("Převod již obsahuje položky, které prošly skladem. Takový převod nelze odstranit.")> Delete_SelectedTransferContainsProcessedItems_TransferCanNotBeDeleted     'warning
-    <ComponentModel.Description("Odstranit vybrané pravidlo?")> Delete_SelectedVehicle       'info
+    <ComponentModel.Description("Odstranit vybrané vozidlo?")> Delete_SelectedVehicle       'info
     <ComponentModel.Description("Některý typy interních dokladů nebylo možné odstranit protože jsou již použity u existujících interních dokladů.")> Delete_SomeInternalDocTypesAreInUseAndCanNotBeDeleted
     <ComponentModel.Description("Systémovou položku nelze odstranit.")> Delete_SystemItemCanNotBeDeleted
     <ComponentModel.Description("Vozidlo, které si partner přidal sám nelze odstranit.")> Delete_VehicleAddedByCustomerCanNotBeDeleted     'warning
@@ -648,7 +648,7 @@ Public Enum Texts
     <ComponentModel.Description("Zadejte heslo certifikátu.")> Provide_CertificatePassword     'warning
     <ComponentModel.Description("Není zadán kód.")> Provide_Code
     <ComponentModel.Description("Zvolte sloupec pro aplikaci vzhledu.")> Provide_ColumnForLayoutApplication
-    <ComponentModel.Description("Zvolte sloupec s čárovým kódem.")> Provide_ColumnWithBrand     'warning
+    <ComponentModel.Description("Zvolte sloupec s výrobcem.")> Provide_ColumnWithBrand     'warning
     <ComponentModel.Description("Zvolte sloupec s čárovým kódem.")> Provide_ColumnWithBarCode     '* warning -> zadejte sloupec s EAN
     <ComponentModel.Description("Zvolte sloupec s katalogovým číslem.")> Provide_ColumnWithCatalogItem     'warning zadejte sloupec s katalogovym...
     <ComponentModel.Description("Zvolte sloupec s informací o vracení.")> Provide_ColumnWithReturnInfo
