@@ -68,10 +68,10 @@ Public Class CiselneRady
 					VyuzitoCisel = CInt(w.Reader("UsedNumber").ToString)
 					HodnotaKonec = CInt(w.Reader("HodnotaKonec").ToString)
 					If HodnotaKonec > 0 Then
-						If (HodnotaKonec - VyuzitoCisel) <= CiselnaRadaWarningValue(IDRada) Then
-							Return HodnotaKonec - VyuzitoCisel
-						ElseIf (HodnotaKonec - VyuzitoCisel) <= 0 Then
+						If (HodnotaKonec - VyuzitoCisel) <= 0 Then
 							Return False
+						ElseIf (HodnotaKonec - VyuzitoCisel) <= CiselnaRadaWarningValue(IDRada) Then
+							Return HodnotaKonec - VyuzitoCisel
 						Else
 							Return True
 						End If
@@ -124,11 +124,12 @@ Public Class CiselneRady
 
 
 				w.CommandText = "
-	SELECT		ISNULL(Prefix,'')		Prefix, 
-				ISNULL(Sufix,'')		Sufix, 
-				ISNULL(PocetMist,0)		PocetMist, 
-				ISNULL(UsedNumber,0)	Vyuzito 
-	FROM		DOPRAVA_CiselneRady		WITH (NOLOCK) 
+	UPDATE		DOPRAVA_CiselneRady
+	SET			UsedNumber = ISNULL(UsedNumber,0) + 1
+	OUTPUT		ISNULL(inserted.Prefix,'')		Prefix, 
+				ISNULL(inserted.Sufix,'')		Sufix, 
+				ISNULL(inserted.PocetMist,0)	PocetMist, 
+				ISNULL(deleted.UsedNumber,0)	Vyuzito 
 	WHERE		ID = " & IDRada
 
 
@@ -150,10 +151,9 @@ Public Class CiselneRady
 					Vysledek = Vysledek & Vyuzito.ToString.Trim
 					Vysledek = Vysledek & Sufix
 
-					' The increment comes after the number is built, so the number returned uses
-					' the count as it was before. If the increment fails, it is only logged and
-					' the number is still returned.
-					UpdateEANDynamic(IDRada)
+					' The increment is done by the same statement that reads the count, so the
+					' number returned uses the count as it was before. If the increment fails,
+					' no number is returned.
 					Return Vysledek
 				Else
 					Return ""
