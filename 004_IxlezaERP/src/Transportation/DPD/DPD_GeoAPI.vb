@@ -6,8 +6,8 @@ Namespace Transportation.DPD
     <Xml.Serialization.XmlIgnore>
     Public Shared Property XMLSettings(ByVal IDDoprava As Integer) As DPDGeoAPIServices
         Get
-            ' On any failure the getter returns default services (all options False, PaymentType
-            ' Cash) and logs nothing.
+            ' On any failure the getter logs the error and returns default services (all options
+            ' False, PaymentType Cash).
             Using SQL = New NSCore.SQLClient.SQLCommand
                 Dim Services = New DPDGeoAPIServices
                 Try
@@ -17,6 +17,7 @@ Namespace Transportation.DPD
 
                     Return Services
                 Catch ex As Exception
+                    Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod())
                     Return Services
                 End Try
             End Using
