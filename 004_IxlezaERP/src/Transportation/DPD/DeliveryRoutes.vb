@@ -41,10 +41,12 @@ Namespace Transportation.DPD
             DeleteActualDeliveryRouters()
 
             'Načtení obsahu souboru
-            Dim FileStream As StreamReader = New StreamReader(FilePath, Encoding.Default)
+            Dim Line As String
+            Using FileStream As StreamReader = New StreamReader(FilePath, Encoding.Default)
+                Line = FileStream.ReadToEnd
+            End Using
 
             Dim NewRowLine As DPDDeliveryRoute
-            Dim Line As String = FileStream.ReadToEnd
 
             ' Splitting on LF alone leaves a trailing CR on CRLF lines. It ends up in the last of
             ' the 12 fields, which is never read, and Trim strips it from the fields that are.
@@ -52,7 +54,7 @@ Namespace Transportation.DPD
             Dim i As Integer = 0
 
             RaiseEvent Completed(i, Lines.Length - 2)
-            For i = 0 To Lines.Length - 2
+            For i = 0 To Lines.Length - 1
                 ' Empty lines and lines starting with "#" are skipped.
                 If Lines(i).Length > 0 AndAlso Lines(i).Substring(0, 1) <> "#" Then
 
@@ -66,7 +68,7 @@ Namespace Transportation.DPD
                         ' progress event raised before each flush.
                         If BatchSize >= 100 Then
                             RaiseEvent Completed(i, Lines.Length - 2)
-                            SaveBatch(True)
+                            If Not SaveBatch(True) Then Return
                         End If
                     End If
                 End If
@@ -91,8 +93,8 @@ Namespace Transportation.DPD
                 SQL.CommandText = Batch
                 SQL.ExecuteNonQuery()
 
-                ' A failed save returns False and keeps Batch, so those rows are sent again with
-                ' the next flush.
+                ' A failed save returns False and keeps Batch; the caller decides whether to
+                ' send it again or drop it.
                 If Clear Then
                     ClearBatch()
                 End If
