@@ -50,9 +50,11 @@ Public Class DeliveryRoutes_Export
             ' partly filled. Errors are logged, not rethrown, and Finished always fires.
             DeleteActualDeliveryRouter()
 
-            Dim readedFile As New System.IO.StreamReader(FilePath, System.Text.Encoding.Default)
             Dim ActualData As GEISDeliveryRoute
-            Dim FileText As String = readedFile.ReadToEnd
+            Dim FileText As String
+            Using readedFile As New System.IO.StreamReader(FilePath, System.Text.Encoding.Default)
+                FileText = readedFile.ReadToEnd
+            End Using
             ' Splits on LF only. The Trim in GetDataFromString removes any trailing CR.
             Dim Lines() As String = FileText.NxSplit(vbLf)
             Dim Index As Integer = 0
@@ -69,7 +71,7 @@ Public Class DeliveryRoutes_Export
                     AddRow_ImportRoute(ActualData)
                     If BatchSize >= 100 Then
                         RaiseEvent Completed(Index, Lines.Length - 2)
-                        SaveBatch(True)
+                        If Not SaveBatch(True) Then Exit Try
                     End If
                 End If
 
