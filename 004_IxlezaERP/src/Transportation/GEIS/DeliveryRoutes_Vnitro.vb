@@ -51,9 +51,11 @@ Public Class DeliveryRoutes_Vnitro
             ' partly filled. Errors are logged, not rethrown, and Finished always fires.
             DeleteActualDeliveryRouter()
 
-            Dim readedFile As New System.IO.StreamReader(FilePath, System.Text.Encoding.Default)
             Dim ActualData As GEISDeliveryRoute
-            Dim FileText As String = readedFile.ReadToEnd
+            Dim FileText As String
+            Using readedFile As New System.IO.StreamReader(FilePath, System.Text.Encoding.Default)
+                FileText = readedFile.ReadToEnd
+            End Using
             ' Splits on CRLF, so a file with LF-only line breaks arrives as one line.
             Dim Lines() As String = FileText.NxSplit(vbCrLf)
             Dim Index As Integer = 0
@@ -70,7 +72,7 @@ Public Class DeliveryRoutes_Vnitro
                     AddRow_ImportRoute(ActualData)
                     If BatchSize >= 100 Then
                         RaiseEvent Completed(Index, Lines.Length - 2)
-                        SaveBatch(True)
+                        If Not SaveBatch(True) Then Exit Try
                     End If
                 End If
 
