@@ -111,7 +111,7 @@ Public Class GEIS
     Public Shared Function GetNormalizedString(ByVal Input As String) As String
         If Input.Trim.Length = 0 Then Return " "
         Input = Input.Replace(vbTab, "").Replace(vbCr, "").Replace(vbLf, "")
-        Return RegularExpressions.Regex.Replace(Input, "[^A-Ža-ž 0-9]*-/!@#$%&()", String.Empty).Trim
+        Return RegularExpressions.Regex.Replace(Input, "[^A-Ža-ž 0-9.,\-/!@#$%&()]", String.Empty).Trim
     End Function
 
     ''' <summary>
@@ -134,7 +134,7 @@ Public Class GEIS
     ''' "34567".
     ''' </summary>
     Public Shared Function GetStringFormated_Parcel_CC(ByVal input As String, ByVal MaxLenght As Integer) As String
-        input = GetNormalizedString(input)
+        input = GetNormalizedString(input).Trim
         input = input.PadLeft(MaxLenght, "0")
         If MaxLenght < input.Trim.Length Then
             Return input.Substring(input.Length - MaxLenght, MaxLenght)
