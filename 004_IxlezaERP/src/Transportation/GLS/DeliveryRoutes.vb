@@ -62,9 +62,9 @@ Public Class DeliveryRoutes
                 ' zero-based index, so the first report is 99.
                 If BatchSize >= SQLBatchSize Then
                     RaiseEvent Completed(i, PocetDat)
-                    ' The batch is cleared only if saving succeeds, so after a failure those rows
-                    ' are sent again with the next flush.
-                    SaveBatch(True)
+                    ' The batch is cleared only if saving succeeds, so after a failure the import
+                    ' stops and those rows stay in Batch.
+                    If Not SaveBatch(True) Then Return
                 End If
             Next
 
