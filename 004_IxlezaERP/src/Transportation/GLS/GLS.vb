@@ -58,14 +58,14 @@ Public Class GLS
 
         Try
 
-            ' Only the trimmed length is checked; the untrimmed string is what gets stored and
+            ' Only the trimmed length is checked; the trimmed string is what gets stored and
             ' used for the check digit.
             If ParcelNumber.Trim.Length = 11 Then
 
 
                 Dim Barcode As New GLS.GLSBarcode
-                Barcode.ParcelNumber = ParcelNumber
-                Barcode.ControlDigit = Ixleza.ERP.Transportation.GLS.GLS.GetGLSBarcodeControlChar(ParcelNumber)
+                Barcode.ParcelNumber = ParcelNumber.Trim
+                Barcode.ControlDigit = Ixleza.ERP.Transportation.GLS.GLS.GetGLSBarcodeControlChar(Barcode.ParcelNumber)
                 Barcode.Barcode = Barcode.ParcelNumber & Barcode.ControlDigit.ToString
                 Barcode.Status = GLS.GLSBarcodeParseStatus.OK
                 Return Barcode
