@@ -187,8 +187,8 @@ Namespace Transportation.PPL
 
                     Catch ex As Exception
 
-                        ' On failure the getter returns the constructor defaults. Only the setter
-                        ' logs its errors.
+                        ' On failure the getter logs the error and returns the constructor defaults.
+                        Logger.LogEx(ex, MethodBase.GetCurrentMethod)
                         Return services
 
 
