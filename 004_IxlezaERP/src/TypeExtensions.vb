@@ -54,11 +54,11 @@ Public Module TypeExtensions
     For Each iI In value.GetType().GetEnumValues()
       ' CInt throws an OverflowException for enum values outside the Int32 range. NULL is compared
       ' as -1, so it matches a member whose value is -1.
-      Q &= "WHEN isnull(" & Field & ",-1)=" & CInt(iI) & " THEN '" & Culture.Translation.Translator.EnumItem(DirectCast(iI, [Enum]), Lang) & "' " & vbCrLf
+      Q &= "WHEN isnull(" & Field & ",-1)=" & CInt(iI) & " THEN '" & Culture.Translation.Translator.EnumItem(DirectCast(iI, [Enum]), Lang).Replace("'", "''") & "' " & vbCrLf
     Next
 
     ' NULL and codes not defined in the enum both show the translated "(není)" text.
-    Q &= "ELSE '" & Culture.Translation.Translator.TranslateObject("(není)", Lang) & "' " & vbCrLf
+    Q &= "ELSE '" & Culture.Translation.Translator.TranslateObject("(není)", Lang).Replace("'", "''") & "' " & vbCrLf
 
     ' FieldAlias must not be Nothing, because Length is read directly.
     If FieldAlias.Length > 0 Then
