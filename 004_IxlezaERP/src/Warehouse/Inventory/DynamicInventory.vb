@@ -210,8 +210,9 @@ Namespace Warehouse.Inventory
 			''' stored rows yet. An empty PositionsToMatch still stores one row with PositionID -1
 			''' and empty text, and that row alone makes IsMatched true. Each row is first created
 			''' by Table.AddRow and then filled by an UPDATE. A RowID of 0 or less is skipped
-			''' silently. Errors are logged and not rethrown, so rows stored before a failure stay
-			''' in the table and in Rows, and PositionsToMatch is left uncleared.
+			''' silently. Errors are logged and not rethrown; rows stored before a failure are
+			''' removed again from the table and from Rows, so IsMatched stays false and a later
+			''' call can store them all, and PositionsToMatch is left uncleared.
 			''' </summary>
 			Public Sub StoreMatches()
 				Using SQLCommand As New SQLCommand
@@ -270,6 +271,9 @@ Namespace Warehouse.Inventory
 
                     Catch ex As Exception
                         Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
+                        If DynamicInventory.Convertor_DeleteMatches(InventoryIDForStoringMatches, Rows.Keys.ToList) Then
+                            Rows.Clear()
+                        End If
 					End Try
 				End Using
 			End Sub
@@ -541,7 +545,7 @@ Namespace Warehouse.Inventory
 
 				Catch ex As Exception
 					Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
-					Return True
+					Return False
 				End Try
 			End Using
 		End Function
