@@ -71,6 +71,7 @@ Public Class LocationOrder
 
             Try
                 Dim Data As New SortedList(Of Integer, LocationOrderCreateInfo)
+                Dim CreatedOrders As New Dictionary(Of Integer, Integer)
 
                 Command.CommandText = " 
 	SELECT 		isnull(INVENTURA_Dynamic_Order.ID, -1)														InventoryOrderID, 
@@ -113,19 +114,24 @@ Public Class LocationOrder
                     If Command.Reader("InventoryOrderID").ToString.ToInt32(-1) > 0 Then
                         Info.InventoryOrderID = Command.Reader("InventoryOrderID").ToString.ToInt32(-1)
                     Else
-                        ' With no order yet for this position, one is created and set to Checked
-                        ' at once. IsChecked for this row still comes from the query, where the
-                        ' order did not exist.
-                        Info.InventoryOrderID = PositionOrder.CreateOrder(Inventory.ID, Info.PositionID, Session.Info.User.ID)
-                        PositionOrder.SetOrderStatus(New List(Of Integer)({Info.InventoryOrderID}) _
-                                                     , OrderStatus.Checked _
-                                                     , False _
-                                                     )
+                        ' With no order yet for this position, one is created once per position and
+                        ' set to Checked at once. IsChecked for this row still comes from the query,
+                        ' where the order did not exist.
+                        If CreatedOrders.ContainsKey(Info.PositionID) Then
+                            Info.InventoryOrderID = CreatedOrders(Info.PositionID)
+                        Else
+                            Info.InventoryOrderID = PositionOrder.CreateOrder(Inventory.ID, Info.PositionID, Session.Info.User.ID)
+                            PositionOrder.SetOrderStatus(New List(Of Integer)({Info.InventoryOrderID}) _
+                                                         , OrderStatus.Checked _
+                                                         , False _
+                                                         )
+                            CreatedOrders(Info.PositionID) = Info.InventoryOrderID
+                        End If
                     End If
 
-                    ' Keyed by order ID, so each order can appear once. A second location on the
-                    ' same position raises on Add, and the catch then returns an empty list.
-                    Data.Add(Info.InventoryOrderID, Info)
+                    ' Keyed by location ID, so each location can appear once. Several locations on
+                    ' the same position share one order.
+                    Data.Add(Info.LocationID, Info)
 
                 End While
 
