@@ -238,7 +238,7 @@ Public Class PhysicalProtocol
                 "								Avg(SKLAD_Produkty.Cena_Nakupni)	avgNC, " & vbCrLf &
                 "								Max(SKLAD_Produkty.Cena_Nakupni)	maxNC " & vbCrLf &
                 "					FROM		SKLAD_Produkty		with (nolock) " & vbCrLf &
-                "					WHERE		SKLAD_Produkty.Cena_Nakupni > 0 and ID_level = 1 " & vbCrLf &
+                "					WHERE		SKLAD_Produkty.Cena_Nakupni > 0 and ID_level = 2 " & vbCrLf &
                 "					GROUP BY	ID_Parent " & vbCrLf &
                 "				) NC ON NC.ProductGroupID = SKLAD_Produkty.ID " & vbCrLf &
                 "	LEFT JOIN	SKLAD_CIS_Nazvy						WITH (NOLOCK) ON SKLAD_CIS_Nazvy.ID = SKLAD_Produkty.ID_Nazev " & vbCrLf &
