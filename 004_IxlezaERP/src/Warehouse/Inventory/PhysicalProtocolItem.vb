@@ -145,10 +145,12 @@ Namespace Warehouse.Inventory
 		Public Shared Sub InsertItem(ProtocolID As Integer, ProductGroupID As Integer, Quantity As Integer, SupplierID As Integer, UnitPrice As Decimal)
 
 			' The row ID in the WHERE clause is whatever Table.AddRow returns. That call runs
-			' while the text is built, before any parameter is added or the UPDATE runs. An item
+			' before the text is built, before any parameter is added or the UPDATE runs. An item
 			' is therefore added in two steps: first a row, then its values.
+			Dim RowID As Integer = -1
 			Using Cmd As New SQLCommand
 				Try
+					RowID = CInt(Table.AddRow("INVENTURA_Dynamic_Protocol_Item"))
 					' A new item has no previous stock, so QuantityBefore is 0 and the difference
 					' equals the counted quantity. For example, Quantity 5 stores before 0, after
 					' 5 and difference 5.
@@ -161,7 +163,7 @@ Namespace Warehouse.Inventory
 				QuantityDifference = @Quantity, 
 				SupplierID = @SupplierID, 
 				UnitPrice = @UnitPrice 
-	WHERE		ID = " & Table.AddRow("INVENTURA_Dynamic_Protocol_Item")
+	WHERE		ID = " & RowID
 
 					Cmd.AddParameter("@ProtocolID", SqlDbType.Int, ProtocolID)
 					Cmd.AddParameter("@ProductGroupID", SqlDbType.Int, ProductGroupID)
@@ -175,6 +177,10 @@ Namespace Warehouse.Inventory
 
 				Catch ex As Exception
 					Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
+					If RowID > 0 Then
+						DeleteItems(New List(Of Integer) From {RowID})
+					End If
+					Throw
 				End Try
 			End Using
 		End Sub
