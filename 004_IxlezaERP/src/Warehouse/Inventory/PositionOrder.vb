@@ -471,20 +471,26 @@ Namespace Warehouse.Inventory
         ''' <returns>ID of the created order.</returns>
         Public Shared Function CreateOrder(InventoryID As Integer, PositionID As Integer, CreatedUserID As Integer) As Integer
             ' Builds the SQL and runs it in two steps. The row already exists once
-            ' GetCreateSQLCommand returns a positive ID, so a later failure returns -1 even though
-            ' a row was added.
-            Dim c As New SQLCommand
-            Try
-                Dim SQL As KeyValuePair(Of Integer, String) = GetCreateSQLCommand(InventoryID, PositionID, CreatedUserID)
-                ' A Key of 0 or less means no row was reserved, and the SQL is empty.
-                If SQL.Key > 0 Then
-                    c.CommandText = SQL.Value
-                    c.ExecuteNonQuery(5)
-                    Return SQL.Key
-                End If
-            Catch ex As Exception
-                Errors.Logger.LogEx(ex, System.Reflection.MethodInfo.GetCurrentMethod)
-            End Try
+            ' GetCreateSQLCommand returns a positive ID, so if the second step fails that row is
+            ' deleted again and -1 is returned.
+            Using c As New SQLCommand
+                Try
+                    Dim SQL As KeyValuePair(Of Integer, String) = GetCreateSQLCommand(InventoryID, PositionID, CreatedUserID)
+                    ' A Key of 0 or less means no row was reserved, and the SQL is empty.
+                    If SQL.Key > 0 Then
+                        c.CommandText = SQL.Value
+                        Try
+                            c.ExecuteNonQuery(5)
+                        Catch
+                            DeleteOrders(New List(Of Integer) From {SQL.Key})
+                            Throw
+                        End Try
+                        Return SQL.Key
+                    End If
+                Catch ex As Exception
+                    Errors.Logger.LogEx(ex, System.Reflection.MethodInfo.GetCurrentMethod)
+                End Try
+            End Using
             Return -1
         End Function
 
