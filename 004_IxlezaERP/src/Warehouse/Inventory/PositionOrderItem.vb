@@ -34,11 +34,12 @@ Namespace Warehouse.Inventory
         ''' </summary>
         Public Shared Function InsertPositionOrderItem(ByVal PositionOrderID As Int32, ByVal WarehouseID As Int32, ByVal PositionID As Int32, ByVal ProductGroupID As Int32, ByVal Quantity As Double) As Int32
             Using sc_InsertPositionOrderItem As New Ixleza.ElvaLia.SQLClient.SQLCommand
+                Dim ID As Int32 = -1
                 Try
                     'Find or create Location ID
                     Dim LocationID As Int32 = Ixleza.ERP.Warehouse.Locations.DynamicLocation.GetLocationID(ProductGroupID, PositionID, WarehouseID)
                     'Create ID
-                    Dim ID As Int32 = CInt(ERP.Database.Table.AddRow("INVENTURA_Dynamic_Order_Item"))
+                    ID = CInt(ERP.Database.Table.AddRow("INVENTURA_Dynamic_Order_Item"))
                     ' A non-positive ID is thrown into the catch below, so the caller gets -1 and
                     ' the failure is logged.
                     If ID > 0 Then
@@ -69,6 +70,7 @@ Namespace Warehouse.Inventory
                     End If
                 Catch ex As Exception
                     Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
+                    If ID > 0 Then DeletePositionOrderItem(ID)
                     Return -1
                 End Try
             End Using
