@@ -49,7 +49,7 @@ Namespace Warehouse.Inventory.Processes
 
 						'' načtení produktů, které nemají v inventuře zapsánu pozici
 						cmd.CommandText = "
-	SELECT		Count(SKLAD_Produkty.ID_Parent)		NumberOfRecords 
+	SELECT		Count(DISTINCT SKLAD_Produkty.ID_Parent)		NumberOfRecords 
 	FROM		SKLAD_Karty						with (nolock) 
 	LEFT JOIN	SKLAD_Produkty					with (nolock) on	SKLAD_Produkty.ID = SKLAD_Karty.ID_Produkt 
 	WHERE		SKLAD_Karty.ID_Sklad = " & Me.WarehouseID & " 
@@ -61,8 +61,8 @@ Namespace Warehouse.Inventory.Processes
 												) 
 	 
 	 "
-						' This counts card rows, while the next query returns one row per product
-						' group, so the value serves only as the progress total.
+						' This counts product groups, matching the next query's one row per product
+						' group, and serves only as the progress total.
 						Dim cnt As Integer = cmd.ScalarInt32
 						cmd.CommandText = "
 	SELECT		SKLAD_Produkty.ID_Parent				ProductGroupID, 
