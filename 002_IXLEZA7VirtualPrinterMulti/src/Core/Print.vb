@@ -601,7 +601,7 @@ Public Class Print
                     PrintText = PrintText.Replace(GetNewLinesClearData(i) & Chr(12), vbNewLine)
                 Next
 
-                While Mid(PrintText, PrintText.Length, 1) = Chr(10) Or Mid(PrintText, PrintText.Length, 1) = Chr(13)
+                While PrintText.Length > 0 AndAlso (Mid(PrintText, PrintText.Length, 1) = Chr(10) Or Mid(PrintText, PrintText.Length, 1) = Chr(13))
                     PrintText = Mid(PrintText, 1, PrintText.Length - 1)
                 End While
                 PrintText = PrintText & vbNewLine
