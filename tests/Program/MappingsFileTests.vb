@@ -30,4 +30,19 @@ Public Class MappingsFileTests
         IO.File.Delete(file)
     End Sub
 
+    <Fact>
+    Public Sub MappingsDatedInAnotherCultureStillLoad()
+        Dim file As String = Path.GetTempFileName()
+        IO.File.WriteAllText(file, "<?xml version=""1.0""?><Ixleza.VirtualPrintServer><Mappings MappingsDate=""31.12.2024 13:45:00"">" &
+                                   "<Mapping IDReport=""12"" ReportName=""Faktura"" LocalPrinter=""PDF"" GenerateTextOutput=""False"" /></Mappings></Ixleza.VirtualPrintServer>")
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        Try
+            Assert.Equal("PDF", Controler.LoadPrinterMappings(file)(12).LocalPrinter)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
 End Class
