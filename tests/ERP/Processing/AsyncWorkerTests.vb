@@ -22,6 +22,19 @@ Public Class AsyncWorkerTests
         End Sub
     End Class
 
+    Private Class FailingProcess
+        Inherits AsyncWorker
+
+        Public Sub New()
+            MyBase.New(False, "Failing", True, PerformanceImpact.low)
+            Exclusivity = False
+        End Sub
+
+        Protected Overrides Sub Process()
+            Throw New InvalidOperationException("broken")
+        End Sub
+    End Class
+
     <Fact>
     Public Sub RunSyncReportsProgressUntilCanceled()
         Dim Percents As New List(Of Integer)
@@ -34,6 +47,22 @@ Public Class AsyncWorkerTests
             Assert.True(Worker.Registered)
             Assert.False(Processes.ActiveProcessManager.Local.ContainsKey(Worker.ProcessGUID))
             Assert.Equal(40, Percents.Max)
+            Assert.True(FinishedCanceled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RunAsyncDoesNotReportAFailedRunAsANormalFinish()
+        Dim Finished As New Threading.ManualResetEventSlim
+        Dim FinishedCanceled As Boolean = False
+        Using Worker As New FailingProcess
+            AddHandler Worker.OnFinish, Sub(Canceled)
+                                            FinishedCanceled = Canceled
+                                            Finished.Set()
+                                        End Sub
+            Worker.RunAsync()
+
+            Assert.True(Finished.Wait(10000))
             Assert.True(FinishedCanceled)
         End Using
     End Sub
