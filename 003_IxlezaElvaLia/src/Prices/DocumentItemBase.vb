@@ -181,16 +181,12 @@ Public MustInherit Class DocumentItemBase
         Set(value As Double)
 
 
-            ' This event is raised before the SuspendReceiveData check and before the field
-            ' changes. Handlers therefore see the old rate, and the event fires even when the
-            ' write is then ignored.
-            RaiseEvent PropertyChanged(Me)
-
             If Not SuspendReceiveData Then
                 ' The field is stored before Calculate because VATFromNetto and VATFromBrutto read
                 ' iVATRate.
                 iVATRate = value
                 Calculate(value, ValueType.VatRate)
+                RaiseEvent PropertyChanged(Me)
             End If
         End Set
     End Property
@@ -966,14 +962,14 @@ Public MustInherit Class DocumentItemBase
         iTotalPriceCustomer = Math.Round(iTotalPriceCustomerIncVAT / VATFactor, RoundDigits)
 
         If IncludeRetailPrice Then
-            iTotalPriceRetailForeign = Math.Round(iTotalPriceRetailIncVATForeign / VATFactor, RoundDigits)
-            iUnitPriceRetailForeign = Math.Round(iUnitPriceRetailIncVATForeign / VATFactor, RoundDigits)
+            iTotalPriceRetailForeign = Math.Round(iTotalPriceRetailIncVATForeign / VATFactor, RoundDigitsForeign)
+            iUnitPriceRetailForeign = Math.Round(iUnitPriceRetailIncVATForeign / VATFactor, RoundDigitsForeign)
         End If
-        iUnitDiscountValueForeign = Math.Round(iUnitDiscountValueIncVATForeign / VATFactor, RoundDigits)
-        iTotalDiscountValueForeign = Math.Round(iTotalDiscountValueIncVATForeign / VATFactor, RoundDigits)
+        iUnitDiscountValueForeign = Math.Round(iUnitDiscountValueIncVATForeign / VATFactor, RoundDigitsForeign)
+        iTotalDiscountValueForeign = Math.Round(iTotalDiscountValueIncVATForeign / VATFactor, RoundDigitsForeign)
 
-        iUnitPriceCustomerForeign = Math.Round(iUnitPriceCustomerIncVATForeign / VATFactor, RoundDigits)
-        iTotalPriceCustomerForeign = Math.Round(iTotalPriceCustomerIncVATForeign / VATFactor, RoundDigits)
+        iUnitPriceCustomerForeign = Math.Round(iUnitPriceCustomerIncVATForeign / VATFactor, RoundDigitsForeign)
+        iTotalPriceCustomerForeign = Math.Round(iTotalPriceCustomerIncVATForeign / VATFactor, RoundDigitsForeign)
     End Sub
     ''' <summary>
     ''' Each VAT amount is the incl-VAT value minus the excl-VAT value, in both currencies.
