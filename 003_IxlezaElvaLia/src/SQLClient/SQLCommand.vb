@@ -721,6 +721,7 @@ Namespace SQLClient
                     ExecuteReaderResult = Me._cm.ExecuteReader
                 End If
             Catch ex As Exception
+                Me.ExecuteReaderResult = Nothing
                 If Me.THRCanceled = False Then Me.THRException = ex
             Finally
                 Me.THRCanceled = False
