@@ -44,4 +44,11 @@ Public Class CultureTests
         Assert.Empty(New CountryInfo(Countries.Turky).Neighbours)
     End Sub
 
+    <Fact>
+    Public Sub ASecondListFlagsItsOwnPrimaryAndNeighbours()
+        Dim Earlier As New NamedCountryList(Countries.CzechRepublic, Nothing, CountryListOptions.Primary)
+        Dim Second As New NamedCountryList(Countries.Slovakia, New List(Of Integer), CountryListOptions.Primary_Accessible_Neighbours)
+        Assert.Equal(CountryInfoFlags.neighbour, Second.First(Function(C) C.Country = Countries.CzechRepublic).Flag)
+    End Sub
+
 End Class
