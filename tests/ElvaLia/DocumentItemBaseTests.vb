@@ -66,6 +66,17 @@ Public Class DocumentItemBaseTests
     End Sub
 
     <Fact>
+    Public Sub ForeignValuesKeepForeignDigits()
+        Dim Item As New Line With {.VATRate = 21, .Quantity = 1}
+        Item.UnitPriceRetailForeign = 1.234
+        Assert.Equal(1.493, Item.UnitPriceRetailIncVATForeign)
+        Item.DiscountPercent = 10
+        Assert.Equal(1.111, Item.UnitPriceCustomerForeign)
+        Item.UnitPriceRetailIncVATForeign = 2
+        Assert.Equal(1.653, Item.UnitPriceRetailForeign)
+    End Sub
+
+    <Fact>
     Public Sub NegativeQuantityAndSuspendedCalculation()
         Dim Item As New Line With {.Quantity = -2, .UnitPriceRetail = 10.456}
         Assert.True(Item.QuantityNegative)
