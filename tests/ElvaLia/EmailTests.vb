@@ -109,4 +109,17 @@ Public Class EmailTests
         Assert.Contains("SocketException", Info.ErrorText)
     End Sub
 
+    <Fact>
+    Public Sub StartTlsIsRequiredWhenTheSenderAsksForIt()
+        Dim Log As New StringBuilder
+        Dim Msg = NewMail(StartSmtp(Log))
+        Msg.Sender.SMTPStartTLS = True
+        Msg.Content = "plain"
+        Dim Info As New Record(Msg)
+
+        Assert.False(New Mailer().Post(Msg, Info))
+        Assert.Contains("STARTTLS", Info.ErrorText)
+        Assert.DoesNotContain("MAIL FROM", Log.ToString())
+    End Sub
+
 End Class
