@@ -36,8 +36,7 @@ Namespace Accounting.PL_SpecialCodes
         ''' </summary>
         Public Shared ReadOnly Property GetMPPCodeInfo() As OPPInfo
             Get
-                ' This getter has no error handling, so database errors reach the caller, unlike
-                ' the other members here.
+                ' This getter has no error handling, so database errors reach the caller unlogged.
                 Dim tmpResult As New PL_SpecialCodes.OPPCodes.OPPInfo
 
                 Using cmd As New SQLCommand
@@ -67,7 +66,7 @@ Namespace Accounting.PL_SpecialCodes
                     End Using
                 Catch ex As Exception
                     Logger.LogEx(ex, MethodBase.GetCurrentMethod)
-                    Return ""
+                    Throw
                 End Try
             End Get
         End Property
@@ -179,8 +178,7 @@ Namespace Accounting.PL_SpecialCodes
                     Return tmpResult
                 Catch ex As Exception
                     Logger.LogEx(ex, MethodBase.GetCurrentMethod)
-                    ' A failure looks the same to callers as a partner or document with no codes.
-                    Return New Dictionary(Of String, PL_SpecialCodes.OPPCodes.OPPInfo)
+                    Throw
                 End Try
             End Get
         End Property
@@ -233,6 +231,7 @@ Namespace Accounting.PL_SpecialCodes
                     End Using
                 Catch ex As Exception
                     Logger.LogEx(ex, MethodBase.GetCurrentMethod)
+                    Throw
                 End Try
             End Set
         End Property
