@@ -163,7 +163,7 @@ Public Class SettingForProvozovnyStrediskaSklady
                     Try
                         sqlCmd.CommandText = "SELECT * FROM PROVOZOVNY_CIS_Strediska with (nolock) WHERE ID=" & IDStredisko
                         ' An unknown IDStredisko gives empty fields, -1 and PlatceDPH False.
-                        ' Errors are only logged.
+                        ' Errors are logged and rethrown.
                         If sqlCmd.Read Then
                             .Nazev = sqlCmd.Reader("ADR_Nazev").ToString.Trim
                             .AdrUlice = sqlCmd.Reader("ADR_Ulice").ToString.Trim
@@ -213,6 +213,7 @@ Public Class SettingForProvozovnyStrediskaSklady
                         End If
                     Catch ex As Exception
                         Errors.Logger.LogEx(ex, System.Reflection.MethodInfo.GetCurrentMethod)
+                        Throw
                     End Try
                 End Using
             End With
@@ -278,6 +279,7 @@ Public Class SettingForProvozovnyStrediskaSklady
                     End Using
                 Catch ex As Exception
                     Errors.Logger.LogEx(ex, System.Reflection.MethodInfo.GetCurrentMethod)
+                    Throw
                 End Try
             End With
         End Get
