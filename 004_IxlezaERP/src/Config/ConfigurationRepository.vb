@@ -19,8 +19,9 @@ Public MustInherit Class ConfigurationRepository
     ''' </summary>
     Private Shared AllPropertiesListByBranch As New System.Collections.Generic.SortedList(Of Integer, System.Collections.Generic.SortedList(Of Long, StoredValue)) 'Organized by Branch
     ''' <summary>
-    ''' Becomes True only after LoadAllConfiguration reads both queries without error. While it is
-    ''' False, getters query the table on every call and SaveAllConfiguration throws.
+    ''' Becomes True only after LoadAllConfiguration or ReloadConfigurationAsync reads both queries
+    ''' without error. While it is False, getters query the table on every call and
+    ''' SaveAllConfiguration throws.
     ''' </summary>
     Public Shared Loaded As Boolean = False
 #End Region
@@ -228,6 +229,7 @@ Public MustInherit Class ConfigurationRepository
                 dr.Close()
             End Using
             End SyncLock
+            Loaded = True
         Catch ex As Exception
             Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
         End Try

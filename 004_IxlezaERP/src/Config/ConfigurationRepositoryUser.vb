@@ -176,9 +176,8 @@ Namespace Config
 
                     End While
 
-                    ' Loaded is not changed here, so a reload alone neither switches GetValue to
-                    ' the cache nor allows SaveAllConfiguration.
                     SDR.Close()
+                    Loaded = True
                 End Using
                 End SyncLock
 
