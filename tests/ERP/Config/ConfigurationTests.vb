@@ -35,4 +35,26 @@ Public Class ConfigurationTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AssignedShopSettingsReadBack()
+        Dim WasLoaded As Boolean = ConfigurationRepository.Loaded
+        ConfigurationRepository.Loaded = True
+        Try
+            Dim Shop As EshopV8 = Configuration(Of EshopV8).O
+            Shop.KatalogItemSupplierAlternateTextLong = "Dodavatel"
+            Shop(20000003L, "") = "Skupina"
+            Shop.BooleanSetting(20000031L, False) = True
+            Assert.Equal("Dodavatel", Shop.KatalogItemSupplierAlternateTextLong)
+            Assert.Equal("Skupina", Shop(20000003L, ""))
+            Assert.True(Shop.ZobrazovatCislaSkupinvElektroKatalogu)
+
+            Configuration(Of EshopV9).O.MaxLastOrderProductsCount = 4
+            Assert.Equal(4, Configuration(Of EshopV9).O.MaxLastOrderProductsCount)
+            Assert.True(Configuration(Of EshopV9).O.ShowLastBoughtProductsInBasket)
+        Finally
+            ConfigurationRepository.ResetToDefault(False)
+            ConfigurationRepository.Loaded = WasLoaded
+        End Try
+    End Sub
+
 End Class
