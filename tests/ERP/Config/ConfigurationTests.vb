@@ -57,4 +57,18 @@ Public Class ConfigurationTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub CurrencyDigitsAndMarginProtectionReadTheirSettings()
+        Dim WasLoaded As Boolean = ConfigurationRepository.Loaded
+        ConfigurationRepository.Loaded = True
+        Try
+            Assert.Equal([Global].Products.General.OchranaMinMarzeSkupiny.ProtiNCDodavatele, Configuration(Of [Global].Products.General).O.OchranaMinimalniMarzeSkupiny)
+            Configuration(Of [Global].Localization.Rounding).O.CurrencyDigits = 3
+            Assert.Equal(3, Configuration(Of [Global].Localization.Rounding).O.CurrencyDigits(Currencies.EUR))
+        Finally
+            ConfigurationRepository.ResetToDefault(False)
+            ConfigurationRepository.Loaded = WasLoaded
+        End Try
+    End Sub
+
 End Class
