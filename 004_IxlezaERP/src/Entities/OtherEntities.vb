@@ -17,9 +17,7 @@ Namespace Entities
 
         Public Function HasStock(stockID As Integer) As Boolean
 
-            ' Unlike OnStockAmount, this reads MainStock without a Nothing check, so a main stock
-            ' must be set before calling.
-            Return Me.MainStock.StockID = stockID OrElse
+            Return (Me.MainStock IsNot Nothing AndAlso Me.MainStock.StockID = stockID) OrElse
                    Me.OtherStocks.Exists(Function(x) x.StockID = stockID)
 
         End Function
