@@ -20,6 +20,12 @@ Public Class StockAndDeliveryTests
         Assert.Equal(0, state.GetDistributiveStocksTotalAmount(10, 9))
         Assert.Equal(2, state.OnStockAmount(2, 10))
         Assert.False(state.HasOnStock(2, 11))
+        state.AddDistributiveStockAmount(3, 11, 7, 4)
+        Assert.Equal(3, state.GetDistributiveStocksTotalAmount(11, 4))
+        Assert.Equal(5, state.GetDistributiveStocksTotalAmount(10, 4))
+        Dim otherOnly As New StockStateByProductIDs()
+        otherOnly.AddOtherStocks(New List(Of StockDispositionByProductIDs) From {other})
+        Assert.True(otherOnly.HasOnStock(2, 10))
 
         Assert.Equal("> 10", New StockDisposition(1, 12).GetLimitedAmount(10))
         Assert.Equal("12", New StockDisposition(1, 12).GetLimitedAmount(20))
@@ -68,6 +74,10 @@ Public Class StockAndDeliveryTests
         Assert.Equal("4", times.GetLimitedAmount(5))
         pickups.Items(0).Amount = 7
         Assert.Equal("> 5", times.GetLimitedAmount(5))
+        Dim merged As New PersonalPickups()
+        merged.AddWithoutDuplicates(pickups)
+        merged.AddWithoutDuplicates(pickups)
+        Assert.Equal(7, pickups.Items(0).Amount)
     End Sub
 
 End Class
