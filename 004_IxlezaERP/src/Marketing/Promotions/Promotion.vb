@@ -151,7 +151,7 @@ Public Class Promotion
                                     ' conversion.
                                     Dim op As New Documents.Orders.Customer.OrderItem.CreateServiceParams(IDOrder, Reward.IDCatalogItem, dQty, Reward.Price, Reward.Price, Culture.Currency.Info.ID, 0)
                                     OrderItemID = Documents.Orders.Customer.OrderItem.CreateService(op)
-                                    If OrderItemID > 0 Then ApplyExhaustion(Reward, IDOrder, OrderItemID, dQty, ItemC.QtyAvailabile, Reward.Price)
+                                    If OrderItemID > 0 Then ApplyExhaustion(Reward, IDOrder, OrderItemID, dQty, ItemC.QtyAvailabile, Reward.Price * dQty)
 
                                 Case ItemConditioned.Reward.ServiceItemApplications.ApplyAmount '   suma prevedena v MPC
                                     ' Negated so the line lowers the order total; quantity is
