@@ -18,4 +18,18 @@ Public Class SubjectTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PatternHoldingItsOwnKeyStopsExpanding()
+        Ixleza.ElvaLia.Logs.Logger.ThrowExeptions = False
+        Using Subject As New SubjectSystemBranch()
+            Dim Greeting As New MarkerPattern(SubjectTypes.SystemBranch, MarkerInputTypes.Text, CType(901, MarkerIDs), "Pozdrav", "")
+            Greeting.Text = "Ahoj " & Greeting.Key
+            Subject.Patterns.Add(Greeting.Key, Greeting)
+
+            Dim Completing = Threading.Tasks.Task.Run(Function() Subject.CompleteText(Greeting.Key))
+            Assert.True(Completing.Wait(10000))
+            Assert.Equal("Ahoj Ahoj " & Greeting.Key, Completing.Result)
+        End Using
+    End Sub
+
 End Class
