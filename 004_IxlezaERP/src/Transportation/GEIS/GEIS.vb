@@ -190,6 +190,7 @@ Public Class GEIS
     Public Shared Function GetTrackingNumberControlChar(ByVal TrackingNumber As String) As Integer
         Try
             If TrackingNumber.Trim.Length <> 11 Then Return -1
+            TrackingNumber = TrackingNumber.Trim
 
             Dim Number1 As Integer = TrackingNumber.Substring(0, 1).ToInt32()
             Dim Number2 As Integer = TrackingNumber.Substring(1, 1).ToInt32()
