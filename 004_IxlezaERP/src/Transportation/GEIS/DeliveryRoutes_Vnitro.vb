@@ -62,9 +62,9 @@ Public Class DeliveryRoutes_Vnitro
 
             RaiseEvent Completed(Index, Lines.Length - 2)
 
-            ' The last element, the piece after the final line break, is skipped. The total
-            ' reported is therefore Lines.Length - 2.
-            For Index = 0 To Lines.Length - 2 'NEPOSLEDNI RADEK
+            ' The last element is read too, so a last line without a line break is imported; the
+            ' empty piece after a final line break is invalid. The total reported is Lines.Length - 2.
+            For Index = 0 To Lines.Length - 1
 
                 ActualData = GetDataFromString(Lines(Index))
 
