@@ -19,8 +19,8 @@ Public Class SQLTranslator
     ' NULL is treated as 0. Only the value 1 counts as yes, and every other value, including NULL,
     ' gives the "no" text.
     Dim Q As String = "CASE "
-    Q &= "WHEN isnull(" & Field & ",0)  = " & 1 & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "YesNoField_YES", "Ano") & "' "
-    Q &= "WHEN isnull(" & Field & ",0) <> " & 1 & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "YesNoField_NO", "Ne") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)  = " & 1 & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "YesNoField_YES", "Ano"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0) <> " & 1 & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "YesNoField_NO", "Ne"), "'", "''") & "' "
     Q &= "ELSE '<?>' "
     ' The comparison with "" is also true when FieldAlias is Nothing, so a missing alias leaves
     ' the column unnamed instead of throwing.
@@ -105,7 +105,7 @@ Public Class SQLTranslator
     ' uses the first matching WHEN.
     For Each iI As Payments.PaymentMethods In OutList.Values
       ' NULL becomes -1, so it falls to ELSE unless some listed value is -1.
-      Q &= "WHEN isnull(" & Field & ",-1)=" & iI & " THEN '" & Translator.EnumItem(iI) & "' "
+      Q &= "WHEN isnull(" & Field & ",-1)=" & iI & " THEN '" & Replace(Translator.EnumItem(iI), "'", "''") & "' "
     Next
 
     ' Doubling single quotes keeps NullText a valid SQL literal. For example, O'Neil becomes
@@ -124,10 +124,10 @@ Public Class SQLTranslator
   Public Shared Function TSQLPaymentType(ByVal Field As String, ByVal FieldAlias As String) As String
     ' FieldAlias is appended without a check, so it must be non-empty.
     Dim Q As String = "CASE "
-    Q &= "WHEN isnull(" & Field & ",-1)=" & Payments.PaymentTypes.CashOnly & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "ixleza.erp.payments.PaymentTypes.CashOnly", "Hotově") & "' "
+    Q &= "WHEN isnull(" & Field & ",-1)=" & Payments.PaymentTypes.CashOnly & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "ixleza.erp.payments.PaymentTypes.CashOnly", "Hotově"), "'", "''") & "' "
     ' Cash is shown with the same text key and fallback as CashOnly.
-    Q &= "WHEN isnull(" & Field & ",-1)=" & Payments.PaymentTypes.Cash & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "ixleza.erp.payments.PaymentTypes.CashOnly", "Hotově") & "' "
-    Q &= "WHEN isnull(" & Field & ",-1)=" & Payments.PaymentTypes.Wiretransfer & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "ixleza.erp.payments.PaymentTypes.Wiretransfer", "Převodem") & "' "
+    Q &= "WHEN isnull(" & Field & ",-1)=" & Payments.PaymentTypes.Cash & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "ixleza.erp.payments.PaymentTypes.CashOnly", "Hotově"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",-1)=" & Payments.PaymentTypes.Wiretransfer & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "ixleza.erp.payments.PaymentTypes.Wiretransfer", "Převodem"), "'", "''") & "' "
     Q &= "ELSE '<?>' "
     Q &= "END as " & FieldAlias
     Return Q
@@ -149,7 +149,7 @@ Public Class SQLTranslator
     For Each iI As NSCore.General.Confirmation.ConfirmationState In OutList.Values
       ' NULL is compared as -1. Unlisted codes and NULL show '<?>' unless -1 is itself a listed
       ' value.
-      Q &= "WHEN isnull(" & Field & "," & -1 & ")=" & iI & " THEN '" & Translator.EnumItem(iI) & "' "
+      Q &= "WHEN isnull(" & Field & "," & -1 & ")=" & iI & " THEN '" & Replace(Translator.EnumItem(iI), "'", "''") & "' "
     Next
 
     Q &= "ELSE '<?>' "
@@ -171,7 +171,7 @@ Public Class SQLTranslator
     Translator.FillEnumDictionary(OutList, GetType(NSCore.Logistics.LogisticMovementType))
     For Each iI As NSCore.Logistics.LogisticMovementType In OutList.Values
       ' NULL is compared as -1. NULL and unlisted codes fall through to '<?>' unless -1 is listed.
-      Q &= "WHEN isnull(" & Field & "," & -1 & ")=" & iI & " THEN '" & Translator.EnumItem(iI) & "' "
+      Q &= "WHEN isnull(" & Field & "," & -1 & ")=" & iI & " THEN '" & Replace(Translator.EnumItem(iI), "'", "''") & "' "
     Next
 
     Q &= "ELSE '<?>' "
@@ -193,7 +193,7 @@ Public Class SQLTranslator
     Translator.FillEnumDictionary(OutList, GetType(NSCore.Logistics.DocumentOfDelivery))
     For Each iI As NSCore.Logistics.DocumentOfDelivery In OutList.Values
       ' NULL is compared as -1, so it reaches ELSE unless -1 is a listed value.
-      Q &= "WHEN isnull(" & Field & "," & -1 & ")=" & iI & " THEN '" & Translator.EnumItem(iI) & "' "
+      Q &= "WHEN isnull(" & Field & "," & -1 & ")=" & iI & " THEN '" & Replace(Translator.EnumItem(iI), "'", "''") & "' "
     Next
 
     Q &= "ELSE '<?>' "
@@ -215,7 +215,7 @@ Public Class SQLTranslator
     Translator.FillEnumDictionary(OutList, GetType(NSCore.Documents.Druhy))
     For Each iI As NSCore.Documents.Druhy In OutList.Values
       ' NULL is compared as -1. NULL and unlisted codes give '<?>' unless -1 is listed.
-      Q &= "WHEN isnull(" & Field & "," & -1 & ")=" & iI & " THEN '" & Translator.EnumItem(iI) & "' "
+      Q &= "WHEN isnull(" & Field & "," & -1 & ")=" & iI & " THEN '" & Replace(Translator.EnumItem(iI), "'", "''") & "' "
     Next
 
     Q &= "ELSE '<?>' "
@@ -234,11 +234,11 @@ Public Class SQLTranslator
     Dim Q As String = "CASE "
     ' NULL is treated as 0. If a location type has value 0, NULL rows show that type's text
     ' instead of the "(bez informace)" fallback.
-    Q &= "WHEN isnull(" & Field & ",0)=" & Config.Global.Products.General.WhsLocationSystem.Simple & " THEN '" & Translator.TranslateObject("Zjednodušený") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Config.Global.Products.General.WhsLocationSystem.Extended & " THEN '" & Translator.TranslateObject("Rozšířený") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Config.Global.Products.General.WhsLocationSystem.Dynamic & " THEN '" & Translator.TranslateObject("Dynamický") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Config.Global.Products.General.WhsLocationSystem.Simple & " THEN '" & Replace(Translator.TranslateObject("Zjednodušený"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Config.Global.Products.General.WhsLocationSystem.Extended & " THEN '" & Replace(Translator.TranslateObject("Rozšířený"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Config.Global.Products.General.WhsLocationSystem.Dynamic & " THEN '" & Replace(Translator.TranslateObject("Dynamický"), "'", "''") & "' "
     ' Unlike the other builders here, the fallback is translated text rather than '<?>'.
-    Q &= "ELSE '" & Translator.TranslateObject("(bez informace)") & "' "
+    Q &= "ELSE '" & Replace(Translator.TranslateObject("(bez informace)"), "'", "''") & "' "
     Q &= "END " & If(FieldAlias = "", "", " as " & FieldAlias)
     Return Q
   End Function
@@ -252,11 +252,11 @@ Public Class SQLTranslator
   Public Shared Function TSQLDynamicInventoryFinnishedResult(ByVal Field As String, ByVal FieldAlias As String) As String
     Dim Q As String = "CASE "
     ' NULL is treated as 0, so NULL rows show whichever result has value 0, if any.
-    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.FinnishedResult.NotFinnished & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.NotFinnished", "Zatím nedokončeno") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.FinnishedResult.NoDifferences & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.NoDifferences", "Bez rozdílů") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.FinnishedResult.CheckingDifferences & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.CheckingDifferences", "Rozdíly zkontrolovány") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.FinnishedResult.CheckingDifferencesSkipped & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.CheckingDifferencesSkipped", "Rozdíly přeskočeny") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.FinnishedResult.ManuallyFinnished & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.ManuallyFinnished", "Ukončeno ručně") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.FinnishedResult.NotFinnished & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.NotFinnished", "Zatím nedokončeno"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.FinnishedResult.NoDifferences & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.NoDifferences", "Bez rozdílů"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.FinnishedResult.CheckingDifferences & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.CheckingDifferences", "Rozdíly zkontrolovány"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.FinnishedResult.CheckingDifferencesSkipped & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.CheckingDifferencesSkipped", "Rozdíly přeskočeny"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.FinnishedResult.ManuallyFinnished & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.FinnishedResult.ManuallyFinnished", "Ukončeno ručně"), "'", "''") & "' "
     Q &= "ELSE '<?>' "
     Q &= "END" & If(FieldAlias = "", "", " as " & FieldAlias)
     Return Q
@@ -272,11 +272,11 @@ Public Class SQLTranslator
     Dim Q As String = "CASE "
     ' NULL is treated as 0, so NULL rows take the label of the status whose value is 0, if any.
     ' Otherwise they show '<?>'.
-    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.OrderStatus.ToCheck & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.ToCheck", "Ke kontrole") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.OrderStatus.Running & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.Running", "Probíhá") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.OrderStatus.Checked & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.Checked", "Zkontrolováno") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.OrderStatus.ToSolve & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.ToSolve", "K dořešení") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.OrderStatus.Verified & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.Verified", "Ověřeno") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.OrderStatus.ToCheck & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.ToCheck", "Ke kontrole"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.OrderStatus.Running & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.Running", "Probíhá"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.OrderStatus.Checked & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.Checked", "Zkontrolováno"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.OrderStatus.ToSolve & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.ToSolve", "K dořešení"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.OrderStatus.Verified & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.OrderStatus.Verified", "Ověřeno"), "'", "''") & "' "
     Q &= "ELSE '<?>' "
     Q &= "END" & If(FieldAlias = "", "", " as " & FieldAlias)
     Return Q
@@ -291,9 +291,9 @@ Public Class SQLTranslator
   Public Shared Function TSQLDynamicInventoryType(ByVal Field As String, ByVal FieldAlias As String) As String
     Dim Q As String = "CASE "
     ' NULL is treated as 0. NULL rows show '<?>' unless one of the three types has value 0.
-    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.InventoryType.FastInventory & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.Enums.InventoryType.FastInventory", "Rychlá inventura") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.InventoryType.FullInventory & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.Enums.InventoryType.FullInventory", "Kompletní inventura") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.InventoryType.CycleCount & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.Enums.InventoryType.CycleCount", "Průběžná inventura") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.InventoryType.FastInventory & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.Enums.InventoryType.FastInventory", "Rychlá inventura"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.InventoryType.FullInventory & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.Enums.InventoryType.FullInventory", "Kompletní inventura"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Warehouse.Inventory.InventoryType.CycleCount & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Core.NETCore.Warehouse.DynamicInventory.Enums.InventoryType.CycleCount", "Průběžná inventura"), "'", "''") & "' "
     Q &= "ELSE '<?>' "
     Q &= "END" & If(FieldAlias = "", "", " as " & FieldAlias)
     Return Q
@@ -308,14 +308,14 @@ Public Class SQLTranslator
   Public Shared Function TSQLVerificationLevel(ByVal Field As String, ByVal FieldAlias As String) As String
     Dim Q As String = "CASE "
     ' NULL is treated as 0, so unset levels read as the level with value 0, if there is one.
-    Q &= "WHEN isnull(" & Field & ",0)=" & Partners.VerificationLevel.NoVerification & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Ixleza.ERP.Partners.VerificationLevel.NoVerification", "Bez prověření") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Partners.VerificationLevel.Basic & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Ixleza.ERP.Partners.VerificationLevel.Basic", "Základní prověření") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Partners.VerificationLevel.PublicSensitive & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Ixleza.ERP.Partners.VerificationLevel.PublicSensitive", "Veřejné citlivé informace") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Partners.VerificationLevel.CompanySensitive & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Ixleza.ERP.Partners.VerificationLevel.CompanySensitive", "Firemní citlivé informace") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Partners.VerificationLevel.Confidential & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Ixleza.ERP.Partners.VerificationLevel.Confidential", "Tajné informace") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Partners.VerificationLevel.TopSecret & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Ixleza.ERP.Partners.VerificationLevel.TopSecret", "Přísně tajné informace") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Partners.VerificationLevel.Strategic & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Ixleza.ERP.Partners.VerificationLevel.Strategic", "Strategické informace") & "' "
-    Q &= "WHEN isnull(" & Field & ",0)=" & Partners.VerificationLevel.Highest & " THEN '" & Translator.TranslateObject("UNITRANSLATE", "Ixleza.ERP.Partners.VerificationLevel.Highest", "Nejvyšší prověření") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Partners.VerificationLevel.NoVerification & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Ixleza.ERP.Partners.VerificationLevel.NoVerification", "Bez prověření"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Partners.VerificationLevel.Basic & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Ixleza.ERP.Partners.VerificationLevel.Basic", "Základní prověření"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Partners.VerificationLevel.PublicSensitive & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Ixleza.ERP.Partners.VerificationLevel.PublicSensitive", "Veřejné citlivé informace"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Partners.VerificationLevel.CompanySensitive & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Ixleza.ERP.Partners.VerificationLevel.CompanySensitive", "Firemní citlivé informace"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Partners.VerificationLevel.Confidential & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Ixleza.ERP.Partners.VerificationLevel.Confidential", "Tajné informace"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Partners.VerificationLevel.TopSecret & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Ixleza.ERP.Partners.VerificationLevel.TopSecret", "Přísně tajné informace"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Partners.VerificationLevel.Strategic & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Ixleza.ERP.Partners.VerificationLevel.Strategic", "Strategické informace"), "'", "''") & "' "
+    Q &= "WHEN isnull(" & Field & ",0)=" & Partners.VerificationLevel.Highest & " THEN '" & Replace(Translator.TranslateObject("UNITRANSLATE", "Ixleza.ERP.Partners.VerificationLevel.Highest", "Nejvyšší prověření"), "'", "''") & "' "
     Q &= "ELSE '<?>' "
     Q &= "END" & If(FieldAlias = "", "", " as " & FieldAlias)
     Return Q
