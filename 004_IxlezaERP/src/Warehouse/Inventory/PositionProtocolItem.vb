@@ -244,9 +244,11 @@ Namespace Warehouse.Inventory
         ''' both equal Quantity: 5 gives 0, 5 and 5. The whole-number Quantity is stored as Decimal.
         ''' </summary>
         Public Shared Sub InsertItem(ByVal ProtocolID As Int32, ByVal ProductGroupID As Int32, ByVal Quantity As Int32, ByVal LocationID As Int32)
+            Dim RowID As Integer = -1
             Using sc_InsertPositionProtocolID As New Ixleza.ElvaLia.SQLClient.SQLCommand
                 Try
-                    ' AddRow runs while the text is built, so the new row exists before the update
+                    RowID = CInt(ERP.Database.Table.AddRow("INVENTURA_Dynamic_Protocol_Item"))
+                    ' AddRow runs before the text is built, so the new row exists before the update
                     ' executes, and the statement targets its ID.
                     sc_InsertPositionProtocolID.CommandText = "
 	UPDATE		INVENTURA_Dynamic_Protocol_Item 
@@ -256,7 +258,7 @@ Namespace Warehouse.Inventory
 				QuantityAfter = @Quantity, 
 				QuantityDifference = @Quantity, 
 				LocationID = @LocationID 
-	WHERE		ID = " & ERP.Database.Table.AddRow("INVENTURA_Dynamic_Protocol_Item")
+	WHERE		ID = " & RowID
                     sc_InsertPositionProtocolID.AddParameter("@ProtocolID", SqlDbType.Int, ProtocolID)
                     sc_InsertPositionProtocolID.AddParameter("@ProductGroupID", SqlDbType.Int, ProductGroupID)
                     sc_InsertPositionProtocolID.AddParameter("@Quantity", SqlDbType.Decimal, Quantity)
@@ -264,6 +266,10 @@ Namespace Warehouse.Inventory
                     sc_InsertPositionProtocolID.ExecuteNonQuery()
                 Catch ex As Exception
                     Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
+                    If RowID > 0 Then
+                        DeleteItems(New List(Of Int32) From {RowID})
+                    End If
+                    Throw
                 End Try
             End Using
         End Sub
