@@ -125,6 +125,7 @@ Namespace Documents.DeliveryNotes.Received
 "            Mnozstvi_Prijem=" & Utils.Numeric.ToSQLFormat(Mnozstvi) & "," & _
 "            Cizi_Nazev=''," & _
 "            Cizi_Kod='', " & _
+"            Poznamka=" & CMD.AddParameter("@Poznamka", SqlDbType.NVarChar, Poznamka) & ", " & _
 "Cena_MJ_Pult=" & Utils.Numeric.ToSQLFormat(CenaMJ_Pult) & ", " & _
 "Cena_MJ=" & Utils.Numeric.ToSQLFormat(CenaMJ_Pult) & ", " & _
 "Cena_MJ_Cizi=" & Utils.Numeric.ToSQLFormat(CenaMJ_Pult) & ", " & _
