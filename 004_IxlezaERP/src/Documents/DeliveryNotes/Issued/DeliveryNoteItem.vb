@@ -527,7 +527,7 @@ Namespace Documents.DeliveryNotes.Issued
             End Try
         End Function
 
-        Private Shared Sub RemoveEmptyRow(ID As Integer)
+        Friend Shared Sub RemoveEmptyRow(ID As Integer)
             Try
                 Using SQL As New SQLClient.SQLCommand
                     SQL.CommandText = "DELETE FROM DOKLADY_Polozky WHERE ID=" & ID
@@ -545,6 +545,7 @@ Namespace Documents.DeliveryNotes.Issued
         ''' </summary>
         Public Shared Function CreateItemService(IDVydejka As Integer, IDSluzba As Integer, IDParentItem As Integer, Mnozstvi As Double, Negate As Boolean, HasDifferentPrice As Boolean, MOC As Double, PC As Double, IDMenaCeny As Integer, SlevaProcenta As Double, IDOrder As Integer, IDOrderItem As Integer) As Integer
             Using sql As New SQLClient.SQLCommand
+                Dim addedID As Integer = -1
                 Try
 
                     Dim newIDItem As Integer = -1
@@ -593,7 +594,10 @@ Namespace Documents.DeliveryNotes.Issued
 
                     Dim IDJednotka_Doklad As Integer = Products.CatalogItemService.MernaJednotka_Zakladni(IDSluzba)
 
-                    If newIDItem < 1 Then newIDItem = Database.Table.AddRow("DOKLADY_Polozky")
+                    If newIDItem < 1 Then
+                        newIDItem = Database.Table.AddRow("DOKLADY_Polozky")
+                        addedID = newIDItem
+                    End If
 
                     Dim SQLString As String = ""
                     SQLString += "UPDATE  DOKLADY_Polozky "
@@ -699,6 +703,7 @@ Namespace Documents.DeliveryNotes.Issued
 
                 Catch ex As Exception
                     Logger.LogEx(ex, MethodBase.GetCurrentMethod)
+                    If addedID > 0 Then RemoveEmptyRow(addedID)
                     Return -1
                 End Try
             End Using
@@ -706,13 +711,14 @@ Namespace Documents.DeliveryNotes.Issued
 
         ''' <summary>
         ''' Adds or updates a free-text line with no product, no unit and no discount, and returns
-        ''' its ID, or -1 on failure. A row added before a failing UPDATE stays in the table.
+        ''' its ID, or -1 on failure. A row added before a failing UPDATE is removed again.
         ''' </summary>
         Public Shared Function CreateItemOutText(IDVydejka As Integer, Text As String, ByVal Mnozstvi As Double, ByVal CenaMJ As Double, BezDPH As Boolean, IDParentItem As Integer, IDParentItemIDProdukt As Integer, IDOrder As Integer, IDOrderItem As Integer, IDDPH As Integer) As Integer
 
             Using SQL As New SQLClient.SQLCommand
 
                 Dim iDVydavka As Integer = -1
+                Dim addedID As Integer = -1
                 Dim Kurz As Double = DeliveryNote.Kurz(IDVydejka)
 
                 'Kurz
@@ -735,6 +741,7 @@ Namespace Documents.DeliveryNotes.Issued
 
                     If iDVydavka < 1 Then
                         iDVydavka = Database.Table.AddRow("DOKLADY_Polozky")
+                        addedID = iDVydavka
                     End If
 
                     ' Merna Jednotka
@@ -855,6 +862,7 @@ Namespace Documents.DeliveryNotes.Issued
 
                 Catch ex As Exception
                     Logger.LogEx(ex, MethodBase.GetCurrentMethod)
+                    If addedID > 0 Then RemoveEmptyRow(addedID)
                     Return -1
                 End Try
             End Using

@@ -105,11 +105,12 @@ Namespace Documents.DeliveryNotes.Received
                                ByVal IDMJednotka As Integer, ByVal Mnozstvi As Double, ByVal Poznamka As String,
                                ByVal CenaMJ As Double, ByVal CenaMJ_Pult As Double, ByVal Sleva As Double) As Integer
             Using CMD As New SQLCommand
+                Dim PID As Integer = -1
 
                 Try
 
                     ' Same add-then-update pattern as the receipt header.
-                    Dim PID As Integer = Database.Table.AddRow("DOKLADY_Polozky")
+                    PID = Database.Table.AddRow("DOKLADY_Polozky")
                     ' Totals are unit price times quantity, e.g. CenaMJ_Pult 12.5 and Mnozstvi 4
                     ' give Cena_Celkem 50. Discounts, VAT and costs are written as 0, and the item
                     ' is marked as received into stock.
@@ -156,7 +157,8 @@ Namespace Documents.DeliveryNotes.Received
 
                 Catch ex As Exception
                     Errors.Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
-                    ' -1 marks failure, as in Create.
+                    ' -1 marks failure, as in Create. The row added for it is removed again.
+                    If PID > 0 Then Issued.DeliveryNoteItem.RemoveEmptyRow(PID)
                     Return -1
                 End Try
 
