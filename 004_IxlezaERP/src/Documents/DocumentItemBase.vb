@@ -639,7 +639,7 @@ SELECT  isnull(ID_Mena_Cizi,-1) as ID_Mena_Cizi , isnull(Kurz,1.0000) as Kurz FR
                         CMD.CommandText += vbCrLf & "SET         ID_DPH=" & Accounting.VATRate.GetDPHIDByValue(MyBase.VATRate, MyBase.CountryModelV2) & ", "
                         CMD.CommandText += vbCrLf & "            DPHSazba=" & MyBase.VATRate.ToSQLFormat() & ", "
                         CMD.CommandText += vbCrLf & "            Mnozstvi_Vydej=" & Me.Quantity.ToSQLFormat & ", "
-                        CMD.CommandText += vbCrLf & "            Sleva_Procenta=" & MyBase.DiscountPercent.ToSQLFormat & ", "
+                        CMD.CommandText += vbCrLf & "            Sleva_Procenta=" & (MyBase.DiscountPercent * If(iQuantityNegative, -1, 1)).ToSQLFormat & ", "
                         CMD.CommandText += vbCrLf & "            Cena_MJ_Pult=" & (iUnitPriceRetail * If(iQuantityNegative, -1, 1)).ToSQLFormat & ", "
                         ' On delivery notes and invoices, both Cena_MJ_Pult and Cena_MJ receive
                         ' the retail unit price.
@@ -669,7 +669,7 @@ SELECT  isnull(ID_Mena_Cizi,-1) as ID_Mena_Cizi , isnull(Kurz,1.0000) as Kurz FR
                         CMD.CommandText += vbCrLf & "SET         ID_DPH=" & Accounting.VATRate.GetDPHIDByValue(MyBase.VATRate, MyBase.CountryModelV2) & ", "
                         CMD.CommandText += vbCrLf & "            DPHSazba=" & MyBase.VATRate.ToSQLFormat() & ", "
                         CMD.CommandText += vbCrLf & "            Mnozstvi_Vydej=" & Me.Quantity.ToSQLFormat & ", "
-                        CMD.CommandText += vbCrLf & "            Sleva_Procenta=" & MyBase.DiscountPercent.ToSQLFormat & ", "
+                        CMD.CommandText += vbCrLf & "            Sleva_Procenta=" & (MyBase.DiscountPercent * If(iQuantityNegative, -1, 1)).ToSQLFormat & ", "
                         CMD.CommandText += vbCrLf & "            Cena_MJ_Pult=" & (iUnitPriceRetail * If(iQuantityNegative, -1, 1)).ToSQLFormat & ", "
                         CMD.CommandText += vbCrLf & "            Cena_MJ=" & (iUnitPriceRetail * If(iQuantityNegative, -1, 1)).ToSQLFormat & ", "
                         CMD.CommandText += vbCrLf & "            Cena_MJ_Cizi=" & (iUnitPriceRetailForeign * If(iQuantityNegative, -1, 1)).ToSQLFormat & ", "
