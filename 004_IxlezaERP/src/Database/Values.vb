@@ -302,14 +302,17 @@ Public Class Values
                             oSQL.CommandText = " UPDATE DOKLADY_Polozky SET " & Column & " = " & value & " WHERE ID = " & ID & " "
                         Case TablesForValues.DOKLADY_Polozky_CustomInfo
                             oSQL.CommandText = "
- IF EXISTS(select ID from DOKLADY_Polozky_CustomInfo with(nolock) where ID_Polozka = " & ID & ") 
+ SET XACT_ABORT ON
+ BEGIN TRAN
+ IF EXISTS(select ID from DOKLADY_Polozky_CustomInfo with(tablockx, holdlock) where ID_Polozka = " & ID & ") 
      BEGIN 
          UPDATE DOKLADY_Polozky_CustomInfo SET " & Column & " = " & value & " WHERE ID_Polozka = " & ID & " 
      END 
  ELSE 
      BEGIN 
          INSERT INTO DOKLADY_Polozky_CustomInfo(ID, ID_Polozka, " & Column & ") VALUES ((SELECT ISNULL(MAX(ID), 0) FROM DOKLADY_Polozky_CustomInfo)+1, " & ID & ", " & value & ") 
-     END "
+     END 
+ COMMIT TRAN "
                         Case TablesForValues.DOKLADY_Settings
                             oSQL.CommandText = "
  IF EXISTS(select ID_Doklad from DOKLADY_Settings with(nolock) where ID_Doklad = " & ID & ") 
@@ -332,14 +335,17 @@ Public Class Values
                             oSQL.CommandText = " UPDATE DOKLADY_Prijemky SET " & Column & " = " & value & " WHERE ID = " & ID & " "
                         Case TablesForValues.DOKLADY_Prijemky_CustomInfo
                             oSQL.CommandText = "
- IF EXISTS(select ID from DOKLADY_Prijemky_CustomInfo with(nolock) where ID_Vydejka = " & ID & ") 
+ SET XACT_ABORT ON
+ BEGIN TRAN
+ IF EXISTS(select ID from DOKLADY_Prijemky_CustomInfo with(tablockx, holdlock) where ID_Vydejka = " & ID & ") 
      BEGIN 
          UPDATE DOKLADY_Prijemky_CustomInfo SET " & Column & " = " & value & " WHERE ID_Vydejka = " & ID & " 
      END 
  ELSE 
      BEGIN 
          INSERT INTO DOKLADY_Prijemky_CustomInfo(ID, ID_Vydejka, " & Column & ") VALUES ((SELECT ISNULL(MAX(ID), 0) FROM DOKLADY_Prijemky_CustomInfo)+1, " & ID & ", " & value & ") 
-     END "
+     END 
+ COMMIT TRAN "
 
                         Case TablesForValues.PROVOZOVNY_CIS_Sklady
                             oSQL.CommandText = " UPDATE PROVOZOVNY_CIS_Sklady SET " & Column & " = " & value & " WHERE ID = " & ID & " "
@@ -363,14 +369,17 @@ Public Class Values
                             oSQL.CommandText = " UPDATE SKLAD_Produkty SET " & Column & " = " & value & " WHERE ID = " & ID & " "
                         Case TablesForValues.SKLAD_Produkty_CustomInfo
                             oSQL.CommandText = "
- IF EXISTS(select ID from SKLAD_Produkty_CustomInfo with(nolock) where ID_SkladProdukty = " & ID & ") 
+ SET XACT_ABORT ON
+ BEGIN TRAN
+ IF EXISTS(select ID from SKLAD_Produkty_CustomInfo with(tablockx, holdlock) where ID_SkladProdukty = " & ID & ") 
      BEGIN 
          UPDATE SKLAD_Produkty_CustomInfo SET " & Column & " = " & value & " WHERE ID_SkladProdukty = " & ID & " 
      END 
  ELSE 
      BEGIN 
          INSERT INTO SKLAD_Produkty_CustomInfo(ID, ID_SkladProdukty, " & Column & ") VALUES ((SELECT ISNULL(MAX(ID), 0) FROM SKLAD_Produkty_CustomInfo)+1, " & ID & ", " & value & ") 
-     END "
+     END 
+ COMMIT TRAN "
 
                         Case Else
                             Exit Property
