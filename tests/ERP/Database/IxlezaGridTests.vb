@@ -20,4 +20,13 @@ Public Class IxlezaGridTests
         Assert.Equal("SELECT COUNT    ([ID]) as TotalRows FROM            (                SELECT ID FROM Orders WHERE Open = 1                 ) DTBL ", Band.GetQueryCount())
     End Sub
 
+    <Fact>
+    Public Sub BandWithUnsetPreselectionCountsRowsOnOnePage()
+        Dim Pre As New IxlezaGrid.IxlezaGridBandPreselection("SELECT ID FROM Orders", IxlezaGrid.IxlezaGridBandPreselection.TempTableMode._notset)
+        Dim Band As New IxlezaGrid.IxlezaGridBand(Pre, "SELECT ID FROM Orders", "", "")
+        Assert.Equal("SELECT COUNT ([ID]) as TotalRows FROM (SELECT ID FROM Orders) DTBL ", Band.GetQueryCount())
+        Band.TotalRows = 5000
+        Assert.Equal(1, Band.TotalPageCount)
+    End Sub
+
 End Class
