@@ -26,4 +26,20 @@ Public Class TranslatorTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ASecondOnDemandSaveReplacesTheTranslation()
+        Dim ThreadCulture As Globalization.CultureInfo = Thread.CurrentThread.CurrentCulture
+        Translator.TranslationLocation = Path.Combine(Path.GetTempPath, "ixleza-lt-" & Guid.NewGuid.ToString("N"))
+        Try
+            Translator.ActiveLanguage = Translator.BasicLanguage
+            Translator.SaveObjectOnDemand(New ObjectLocator("TESTS", "TESTS", "TESTS"), "btnOk", "Zapisz", Languages.pl)
+            Translator.SaveObjectOnDemand(New ObjectLocator("TESTS", "TESTS", "TESTS"), "btnOk", "Zachowaj", Languages.pl)
+            Assert.Equal("Zachowaj", Translator.LoadObject(New ObjectLocator("TESTS", "TESTS", "TESTS"), "btnOk", "Uložit", Languages.pl))
+        Finally
+            Thread.CurrentThread.CurrentCulture = ThreadCulture
+            Directory.Delete(Translator.TranslationLocation, True)
+            Translator.TranslationLocation = ""
+        End Try
+    End Sub
+
 End Class
