@@ -181,16 +181,12 @@ Public MustInherit Class DocumentItemBase
         Set(value As Double)
 
 
-            ' This event is raised before the SuspendReceiveData check and before the field
-            ' changes. Handlers therefore see the old rate, and the event fires even when the
-            ' write is then ignored.
-            RaiseEvent PropertyChanged(Me)
-
             If Not SuspendReceiveData Then
                 ' The field is stored before Calculate because VATFromNetto and VATFromBrutto read
                 ' iVATRate.
                 iVATRate = value
                 Calculate(value, ValueType.VatRate)
+                RaiseEvent PropertyChanged(Me)
             End If
         End Set
     End Property
@@ -747,15 +743,15 @@ Public MustInherit Class DocumentItemBase
                         FromBaseToForeign(False, True)
                         VATFromBrutto(False)
                     Case ValueColumns.ForeignCurrency
-                        iUnitPriceCustomerForeign = Math.Round(iUnitPriceRetailForeign - (iUnitPriceRetailForeign / 100 * iDiscountPercent), RoundDigits)
-                        iTotalPriceCustomerForeign = Math.Round(iUnitPriceCustomerForeign * iQuantitytmp, RoundDigits)
+                        iUnitPriceCustomerForeign = Math.Round(iUnitPriceRetailForeign - (iUnitPriceRetailForeign / 100 * iDiscountPercent), RoundDigitsForeign)
+                        iTotalPriceCustomerForeign = Math.Round(iUnitPriceCustomerForeign * iQuantitytmp, RoundDigitsForeign)
                         iUnitDiscountValueForeign = iUnitPriceRetailForeign - iUnitPriceCustomerForeign
                         iTotalDiscountValueForeign = iTotalPriceRetailForeign - iTotalPriceCustomerForeign
                         FromForeignToBase(False, False)
                         VATFromNetto(False)
                     Case ValueColumns.ForeignCurrencyIncVAT
-                        iUnitPriceCustomerIncVATForeign = Math.Round(iUnitPriceRetailIncVATForeign - (iUnitPriceRetailIncVATForeign / 100 * iDiscountPercent), RoundDigits)
-                        iTotalPriceCustomerIncVATForeign = Math.Round(iUnitPriceCustomerIncVATForeign * iQuantitytmp, RoundDigits)
+                        iUnitPriceCustomerIncVATForeign = Math.Round(iUnitPriceRetailIncVATForeign - (iUnitPriceRetailIncVATForeign / 100 * iDiscountPercent), RoundDigitsForeign)
+                        iTotalPriceCustomerIncVATForeign = Math.Round(iUnitPriceCustomerIncVATForeign * iQuantitytmp, RoundDigitsForeign)
                         iUnitDiscountValueIncVATForeign = iUnitPriceRetailIncVATForeign - iUnitPriceCustomerIncVATForeign
                         iTotalDiscountValueIncVATForeign = iTotalPriceRetailIncVATForeign - iTotalPriceCustomerIncVATForeign
                         FromForeignToBase(False, True)
@@ -940,13 +936,13 @@ Public MustInherit Class DocumentItemBase
         iUnitPriceCustomerIncVAT = Math.Round(iUnitPriceCustomer * VATFactor, RoundDigits)
         iTotalPriceCustomerIncVAT = Math.Round(iTotalPriceCustomer * VATFactor, RoundDigits)
         If IncludeRetailPrice Then
-            iTotalPriceRetailIncVATForeign = Math.Round(iTotalPriceRetailForeign * VATFactor, RoundDigits)
-            iUnitPriceRetailIncVATForeign = Math.Round(iUnitPriceRetailForeign * VATFactor, RoundDigits)
+            iTotalPriceRetailIncVATForeign = Math.Round(iTotalPriceRetailForeign * VATFactor, RoundDigitsForeign)
+            iUnitPriceRetailIncVATForeign = Math.Round(iUnitPriceRetailForeign * VATFactor, RoundDigitsForeign)
         End If
-        iUnitDiscountValueIncVATForeign = Math.Round(iUnitDiscountValueForeign * VATFactor, RoundDigits)
-        iTotalDiscountValueIncVATForeign = Math.Round(iTotalDiscountValueForeign * VATFactor, RoundDigits)
-        iUnitPriceCustomerIncVATForeign = Math.Round(iUnitPriceCustomerForeign * VATFactor, RoundDigits)
-        iTotalPriceCustomerIncVATForeign = Math.Round(iTotalPriceCustomerForeign * VATFactor, RoundDigits)
+        iUnitDiscountValueIncVATForeign = Math.Round(iUnitDiscountValueForeign * VATFactor, RoundDigitsForeign)
+        iTotalDiscountValueIncVATForeign = Math.Round(iTotalDiscountValueForeign * VATFactor, RoundDigitsForeign)
+        iUnitPriceCustomerIncVATForeign = Math.Round(iUnitPriceCustomerForeign * VATFactor, RoundDigitsForeign)
+        iTotalPriceCustomerIncVATForeign = Math.Round(iTotalPriceCustomerForeign * VATFactor, RoundDigitsForeign)
     End Sub
     ''' <summary>
     ''' Inverse of VATFromNetto: excl-VAT values come from incl-VAT values in both currencies. The
@@ -966,14 +962,14 @@ Public MustInherit Class DocumentItemBase
         iTotalPriceCustomer = Math.Round(iTotalPriceCustomerIncVAT / VATFactor, RoundDigits)
 
         If IncludeRetailPrice Then
-            iTotalPriceRetailForeign = Math.Round(iTotalPriceRetailIncVATForeign / VATFactor, RoundDigits)
-            iUnitPriceRetailForeign = Math.Round(iUnitPriceRetailIncVATForeign / VATFactor, RoundDigits)
+            iTotalPriceRetailForeign = Math.Round(iTotalPriceRetailIncVATForeign / VATFactor, RoundDigitsForeign)
+            iUnitPriceRetailForeign = Math.Round(iUnitPriceRetailIncVATForeign / VATFactor, RoundDigitsForeign)
         End If
-        iUnitDiscountValueForeign = Math.Round(iUnitDiscountValueIncVATForeign / VATFactor, RoundDigits)
-        iTotalDiscountValueForeign = Math.Round(iTotalDiscountValueIncVATForeign / VATFactor, RoundDigits)
+        iUnitDiscountValueForeign = Math.Round(iUnitDiscountValueIncVATForeign / VATFactor, RoundDigitsForeign)
+        iTotalDiscountValueForeign = Math.Round(iTotalDiscountValueIncVATForeign / VATFactor, RoundDigitsForeign)
 
-        iUnitPriceCustomerForeign = Math.Round(iUnitPriceCustomerIncVATForeign / VATFactor, RoundDigits)
-        iTotalPriceCustomerForeign = Math.Round(iTotalPriceCustomerIncVATForeign / VATFactor, RoundDigits)
+        iUnitPriceCustomerForeign = Math.Round(iUnitPriceCustomerIncVATForeign / VATFactor, RoundDigitsForeign)
+        iTotalPriceCustomerForeign = Math.Round(iTotalPriceCustomerIncVATForeign / VATFactor, RoundDigitsForeign)
     End Sub
     ''' <summary>
     ''' Each VAT amount is the incl-VAT value minus the excl-VAT value, in both currencies.

@@ -14,7 +14,7 @@ Public Class SettingForProvozovnyStrediskaSklady
     ''' <summary>
     ''' Returns the registered address for the session's branch. This is the company headquarters,
     ''' unless the branch is a separate company, in which case it is the branch's own row.
-    ''' Exceptions are logged and not rethrown, so the caller gets no signal beyond the log.
+    ''' Exceptions are logged and then rethrown to the caller.
     ''' </summary>
     Public Shared ReadOnly Property AdresaSidla(CSI As Session) As Adresa
         Get
@@ -145,6 +145,7 @@ Public Class SettingForProvozovnyStrediskaSklady
                         End If
                     Catch ex As Exception
                         Errors.Logger.LogEx(ex, System.Reflection.MethodInfo.GetCurrentMethod)
+                        Throw
                     End Try
                 End Using
             End With
@@ -162,7 +163,7 @@ Public Class SettingForProvozovnyStrediskaSklady
                     Try
                         sqlCmd.CommandText = "SELECT * FROM PROVOZOVNY_CIS_Strediska with (nolock) WHERE ID=" & IDStredisko
                         ' An unknown IDStredisko gives empty fields, -1 and PlatceDPH False.
-                        ' Errors are only logged.
+                        ' Errors are logged and rethrown.
                         If sqlCmd.Read Then
                             .Nazev = sqlCmd.Reader("ADR_Nazev").ToString.Trim
                             .AdrUlice = sqlCmd.Reader("ADR_Ulice").ToString.Trim
@@ -212,6 +213,7 @@ Public Class SettingForProvozovnyStrediskaSklady
                         End If
                     Catch ex As Exception
                         Errors.Logger.LogEx(ex, System.Reflection.MethodInfo.GetCurrentMethod)
+                        Throw
                     End Try
                 End Using
             End With
@@ -277,6 +279,7 @@ Public Class SettingForProvozovnyStrediskaSklady
                     End Using
                 Catch ex As Exception
                     Errors.Logger.LogEx(ex, System.Reflection.MethodInfo.GetCurrentMethod)
+                    Throw
                 End Try
             End With
         End Get

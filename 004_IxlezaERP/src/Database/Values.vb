@@ -117,7 +117,7 @@ Public Class Values
     ) As Double
         Get
             Try
-                Return NSCore.SQLClient.Utils.Numeric.ToDouble((DBValue(ID, Table, "ISNULL(" & Column & "," & DefaultValue & ")", DefaultValue)))
+                Return NSCore.SQLClient.Utils.Numeric.ToDouble((DBValue(ID, Table, "ISNULL(" & Column & "," & NSCore.SQLClient.Utils.Numeric.ToSQLFormat(DefaultValue) & ")", DefaultValue)))
             Catch ex As Exception
                 Return DefaultValue
             End Try
@@ -287,26 +287,32 @@ Public Class Values
                             oSQL.CommandText = " UPDATE DOKLADY SET " & Column & " = " & value & " WHERE ID = " & ID & " "
                         Case TablesForValues.DOKLADY_CustomInfo
                             oSQL.CommandText = "
- IF EXISTS(select ID from DOKLADY_CustomInfo with(nolock) where ID_Doklad = " & ID & ") 
+ SET XACT_ABORT ON
+ BEGIN TRAN
+ IF EXISTS(select ID from DOKLADY_CustomInfo with(tablockx, holdlock) where ID_Doklad = " & ID & ") 
      BEGIN 
          UPDATE DOKLADY_CustomInfo SET " & Column & " = " & value & " WHERE ID_Doklad = " & ID & " 
      END 
  ELSE 
      BEGIN 
          INSERT INTO DOKLADY_CustomInfo(ID, ID_Doklad, " & Column & ") VALUES ((SELECT ISNULL(MAX(ID), 0) FROM DOKLADY_CustomInfo)+1, " & ID & ", " & value & ") 
-     END "
+     END 
+ COMMIT TRAN "
                         Case TablesForValues.DOKLADY_Polozky
                             oSQL.CommandText = " UPDATE DOKLADY_Polozky SET " & Column & " = " & value & " WHERE ID = " & ID & " "
                         Case TablesForValues.DOKLADY_Polozky_CustomInfo
                             oSQL.CommandText = "
- IF EXISTS(select ID from DOKLADY_Polozky_CustomInfo with(nolock) where ID_Polozka = " & ID & ") 
+ SET XACT_ABORT ON
+ BEGIN TRAN
+ IF EXISTS(select ID from DOKLADY_Polozky_CustomInfo with(tablockx, holdlock) where ID_Polozka = " & ID & ") 
      BEGIN 
          UPDATE DOKLADY_Polozky_CustomInfo SET " & Column & " = " & value & " WHERE ID_Polozka = " & ID & " 
      END 
  ELSE 
      BEGIN 
          INSERT INTO DOKLADY_Polozky_CustomInfo(ID, ID_Polozka, " & Column & ") VALUES ((SELECT ISNULL(MAX(ID), 0) FROM DOKLADY_Polozky_CustomInfo)+1, " & ID & ", " & value & ") 
-     END "
+     END 
+ COMMIT TRAN "
                         Case TablesForValues.DOKLADY_Settings
                             oSQL.CommandText = "
  IF EXISTS(select ID_Doklad from DOKLADY_Settings with(nolock) where ID_Doklad = " & ID & ") 
@@ -329,14 +335,17 @@ Public Class Values
                             oSQL.CommandText = " UPDATE DOKLADY_Prijemky SET " & Column & " = " & value & " WHERE ID = " & ID & " "
                         Case TablesForValues.DOKLADY_Prijemky_CustomInfo
                             oSQL.CommandText = "
- IF EXISTS(select ID from DOKLADY_Prijemky_CustomInfo with(nolock) where ID_Vydejka = " & ID & ") 
+ SET XACT_ABORT ON
+ BEGIN TRAN
+ IF EXISTS(select ID from DOKLADY_Prijemky_CustomInfo with(tablockx, holdlock) where ID_Vydejka = " & ID & ") 
      BEGIN 
          UPDATE DOKLADY_Prijemky_CustomInfo SET " & Column & " = " & value & " WHERE ID_Vydejka = " & ID & " 
      END 
  ELSE 
      BEGIN 
          INSERT INTO DOKLADY_Prijemky_CustomInfo(ID, ID_Vydejka, " & Column & ") VALUES ((SELECT ISNULL(MAX(ID), 0) FROM DOKLADY_Prijemky_CustomInfo)+1, " & ID & ", " & value & ") 
-     END "
+     END 
+ COMMIT TRAN "
 
                         Case TablesForValues.PROVOZOVNY_CIS_Sklady
                             oSQL.CommandText = " UPDATE PROVOZOVNY_CIS_Sklady SET " & Column & " = " & value & " WHERE ID = " & ID & " "
@@ -360,14 +369,17 @@ Public Class Values
                             oSQL.CommandText = " UPDATE SKLAD_Produkty SET " & Column & " = " & value & " WHERE ID = " & ID & " "
                         Case TablesForValues.SKLAD_Produkty_CustomInfo
                             oSQL.CommandText = "
- IF EXISTS(select ID from SKLAD_Produkty_CustomInfo with(nolock) where ID_SkladProdukty = " & ID & ") 
+ SET XACT_ABORT ON
+ BEGIN TRAN
+ IF EXISTS(select ID from SKLAD_Produkty_CustomInfo with(tablockx, holdlock) where ID_SkladProdukty = " & ID & ") 
      BEGIN 
          UPDATE SKLAD_Produkty_CustomInfo SET " & Column & " = " & value & " WHERE ID_SkladProdukty = " & ID & " 
      END 
  ELSE 
      BEGIN 
          INSERT INTO SKLAD_Produkty_CustomInfo(ID, ID_SkladProdukty, " & Column & ") VALUES ((SELECT ISNULL(MAX(ID), 0) FROM SKLAD_Produkty_CustomInfo)+1, " & ID & ", " & value & ") 
-     END "
+     END 
+ COMMIT TRAN "
 
                         Case Else
                             Exit Property
@@ -376,6 +388,7 @@ Public Class Values
                     oSQL.ExecuteNonQuery(5)
                 Catch ex As Exception
                     Errors.Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
+                    Throw
                 End Try
             End Using
         End Set

@@ -51,18 +51,20 @@ Public Class DeliveryRoutes_Vnitro
             ' partly filled. Errors are logged, not rethrown, and Finished always fires.
             DeleteActualDeliveryRouter()
 
-            Dim readedFile As New System.IO.StreamReader(FilePath, System.Text.Encoding.Default)
             Dim ActualData As GEISDeliveryRoute
-            Dim FileText As String = readedFile.ReadToEnd
+            Dim FileText As String
+            Using readedFile As New System.IO.StreamReader(FilePath, System.Text.Encoding.Default)
+                FileText = readedFile.ReadToEnd
+            End Using
             ' Splits on CRLF, so a file with LF-only line breaks arrives as one line.
             Dim Lines() As String = FileText.NxSplit(vbCrLf)
             Dim Index As Integer = 0
 
             RaiseEvent Completed(Index, Lines.Length - 2)
 
-            ' The last element, the piece after the final line break, is skipped. The total
-            ' reported is therefore Lines.Length - 2.
-            For Index = 0 To Lines.Length - 2 'NEPOSLEDNI RADEK
+            ' The last element is read too, so a last line without a line break is imported; the
+            ' empty piece after a final line break is invalid. The total reported is Lines.Length - 2.
+            For Index = 0 To Lines.Length - 1
 
                 ActualData = GetDataFromString(Lines(Index))
 
@@ -70,7 +72,7 @@ Public Class DeliveryRoutes_Vnitro
                     AddRow_ImportRoute(ActualData)
                     If BatchSize >= 100 Then
                         RaiseEvent Completed(Index, Lines.Length - 2)
-                        SaveBatch(True)
+                        If Not SaveBatch(True) Then Exit Try
                     End If
                 End If
 

@@ -66,7 +66,7 @@ Namespace Documents.DeliveryNotes.Received
                         ' ID is known before any values are written.
                         Dim PID As Integer = Database.Table.AddRow("DOKLADY_Prijemky")
                         ' ID_Typ is 1 and ID_DruhVydeje -1; warehouse and cost centre are taken
-                        ' from the session and the user from Session.Info.
+                        ' from the arguments, or from the session when -1, and the user from Session.Info.
                         CMD.CommandText = "
 	UPDATE		DOKLADY_Prijemky 
 	SET			ID_Typ=" & 1 & ", 
@@ -74,8 +74,8 @@ Namespace Documents.DeliveryNotes.Received
 				ID_Doklad=" & IDDoklad & ", 
 				ID_DruhPrijmu=" & CInt(IDDruhPrijmu) & ", 
 				ID_DruhVydeje=" & -1 & ", 
-				ID_Sklad=" & CSI.IDSklad & ", 
-				ID_Stredisko=" & CSI.IDStredisko & ", 
+				ID_Sklad=" & If(IDSklad = -1, CSI.IDSklad, IDSklad) & ", 
+				ID_Stredisko=" & If(IDStredisko = -1, CSI.IDStredisko, IDStredisko) & ", 
 				ID_Dodavatel=" & IDDodavatel & ",
 				Datum=" & Utils.DateTime.ToSQLDate(Datum) & " , 
 				ID_Uzivatel=" & Session.Info.User.ID & " 
@@ -105,11 +105,12 @@ Namespace Documents.DeliveryNotes.Received
                                ByVal IDMJednotka As Integer, ByVal Mnozstvi As Double, ByVal Poznamka As String,
                                ByVal CenaMJ As Double, ByVal CenaMJ_Pult As Double, ByVal Sleva As Double) As Integer
             Using CMD As New SQLCommand
+                Dim PID As Integer = -1
 
                 Try
 
                     ' Same add-then-update pattern as the receipt header.
-                    Dim PID As Integer = Database.Table.AddRow("DOKLADY_Polozky")
+                    PID = Database.Table.AddRow("DOKLADY_Polozky")
                     ' Totals are unit price times quantity, e.g. CenaMJ_Pult 12.5 and Mnozstvi 4
                     ' give Cena_Celkem 50. Discounts, VAT and costs are written as 0, and the item
                     ' is marked as received into stock.
@@ -125,6 +126,7 @@ Namespace Documents.DeliveryNotes.Received
 "            Mnozstvi_Prijem=" & Utils.Numeric.ToSQLFormat(Mnozstvi) & "," & _
 "            Cizi_Nazev=''," & _
 "            Cizi_Kod='', " & _
+"            Poznamka=" & CMD.AddParameter("@Poznamka", SqlDbType.NVarChar, Poznamka) & ", " & _
 "Cena_MJ_Pult=" & Utils.Numeric.ToSQLFormat(CenaMJ_Pult) & ", " & _
 "Cena_MJ=" & Utils.Numeric.ToSQLFormat(CenaMJ_Pult) & ", " & _
 "Cena_MJ_Cizi=" & Utils.Numeric.ToSQLFormat(CenaMJ_Pult) & ", " & _
@@ -155,7 +157,8 @@ Namespace Documents.DeliveryNotes.Received
 
                 Catch ex As Exception
                     Errors.Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
-                    ' -1 marks failure, as in Create.
+                    ' -1 marks failure, as in Create. The row added for it is removed again.
+                    If PID > 0 Then Issued.DeliveryNoteItem.RemoveEmptyRow(PID)
                     Return -1
                 End Try
 
