@@ -54,9 +54,9 @@ Namespace Communication.Email.Report
                 For Each t As ReportTable In Me.Tables
                     ' A table stretches to full width by default. Fixed layout leaves the width
                     ' unset, so the preferred column widths decide the size.
-                    Dim erwg As String = "width=""100%"""
-                    If t.FixedLayout Then erwg = "width=""unset"" style=""table-layout: fixed;"""
-                    HTML = HTML & "<table cellspacing=""0"" cellpadding=""6"" border=""0"" " & erwg & " bgcolor=""white"" " & If(t.BorderVisible, " class=""border""", "") & "> "
+                    Dim widthAttributes As String = "width=""100%"""
+                    If t.FixedLayout Then widthAttributes = "width=""unset"" style=""table-layout: fixed;"""
+                    HTML = HTML & "<table cellspacing=""0"" cellpadding=""6"" border=""0"" " & widthAttributes & " bgcolor=""white"" " & If(t.BorderVisible, " class=""border""", "") & "> "
                     For Each r As ReportTableRow In t.Rows
                         ' ci restarts in each row, so widths go by cell position. For example, the
                         ' third cell of a row uses PrefferedWidth(2) even when an earlier cell
