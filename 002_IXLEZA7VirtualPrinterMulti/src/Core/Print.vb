@@ -21,8 +21,8 @@ Public Class Print
     ''' </summary>
     Public Shared Sub GetReportFromDB(ByVal ID_Report As Integer, ByVal Ixleza As IxlezaConnection)
 
-        Dim con As SqlClient.SqlCommand = New SqlClient.SqlCommand
-        con.Connection = Database.Connection(Ixleza)
+        Dim com As SqlClient.SqlCommand = New SqlClient.SqlCommand
+        com.Connection = Database.Connection(Ixleza)
         Dim rd As SqlClient.SqlDataReader = Nothing
 
         Try
@@ -30,9 +30,9 @@ Public Class Print
 
             ' NULL dates become 1900-01-01 01:01:01, so Datum is never DBNull. Day and month are
             ' both 01, so the literal reads the same under any DATEFORMAT.
-            con.CommandText = "Select Report,isnull(Datum,'01.01.1900 01:01:01') as Datum  from PRINT_Report with (nolock) where ID=" & ID_Report
-            con.CommandTimeout = 60
-            rd = con.ExecuteReader
+            com.CommandText = "Select Report,isnull(Datum,'01.01.1900 01:01:01') as Datum  from PRINT_Report with (nolock) where ID=" & ID_Report
+            com.CommandTimeout = 60
+            rd = com.ExecuteReader
 
             ' With no matching row nothing is written, and the later Load fails unless a cached
             ' file already exists.
@@ -64,7 +64,7 @@ Public Class Print
         Catch ex As Exception
             Throw ex
         Finally
-            Database.Close(rd, con)
+            Database.Close(rd, com)
         End Try
     End Sub
 
@@ -104,19 +104,19 @@ Public Class Print
     End Function
 
     Public Shared Function GetReportChangeDate(ByVal IDReport As Integer, ByVal Ixleza As IxlezaConnection) As Date
-        Dim con As SqlClient.SqlCommand = New SqlClient.SqlCommand
-        con.Connection = Database.Connection(Ixleza)
+        Dim com As SqlClient.SqlCommand = New SqlClient.SqlCommand
+        com.Connection = Database.Connection(Ixleza)
 
         Try
-            con.CommandText = "SELECT isnull(Datum,'01.01.1900 01:01:01') as Datum FROM Print_Report WITH (NOLOCK) WHERE ID=" & IDReport
-            Return CDate(con.ExecuteScalar)
+            com.CommandText = "SELECT isnull(Datum,'01.01.1900 01:01:01') as Datum FROM Print_Report WITH (NOLOCK) WHERE ID=" & IDReport
+            Return CDate(com.ExecuteScalar)
         Catch ex As Exception
             ' Any failure yields the 1900 default, which is not newer than a cached timestamp, so
             ' GetReport keeps the cached file. With no row, ExecuteScalar returns Nothing and
             ' CDate gives Date.MinValue, with the same effect.
             Return New Date(1900, 1, 1, 1, 1, 1)
         Finally
-            Database.Close(con)
+            Database.Close(com)
         End Try
     End Function
 
@@ -127,13 +127,13 @@ Public Class Print
     Public Shared Sub internal_ReportInitSubreport(ByVal ID_Report As Integer, ByVal rpt As ReportDocument,
                                                    ByVal cQry As String, ByVal cQry2 As String, ByVal cQry3 As String, ByVal cQry4 As String, ByVal cQry5 As String,
                                                    ByVal cQryType As QryType, ByVal Ixleza As IxlezaConnection)
-        Dim con As SqlClient.SqlCommand = New SqlClient.SqlCommand
-        con.Connection = Database.Connection(Ixleza)
+        Dim com As SqlClient.SqlCommand = New SqlClient.SqlCommand
+        com.Connection = Database.Connection(Ixleza)
         Dim rd As SqlClient.SqlDataReader = Nothing
 
         Try
-            con.CommandText = "SELECT Report_Name,ID from PRINT_Report_Subreports with (nolock) WHERE  ID_Report=" & ID_Report
-            rd = con.ExecuteReader
+            com.CommandText = "SELECT Report_Name,ID from PRINT_Report_Subreports with (nolock) WHERE  ID_Report=" & ID_Report
+            rd = com.ExecuteReader
             While rd.Read
                 ' Appending "" turns a NULL name into an empty string before Trim.
                 Using rptSub As ReportDocument = rpt.OpenSubreport(Trim(rd("Report_Name") & ""))
@@ -163,7 +163,7 @@ Public Class Print
         Catch ex As Exception
             Throw ex
         Finally
-            Database.Close(rd, con)
+            Database.Close(rd, com)
         End Try
     End Sub
 
@@ -178,15 +178,15 @@ Public Class Print
 
         Dim cQry2Out As String
 
-        Dim con As SqlClient.SqlCommand = New SqlClient.SqlCommand
-        con.Connection = Database.Connection(Ixleza)
+        Dim com As SqlClient.SqlCommand = New SqlClient.SqlCommand
+        com.Connection = Database.Connection(Ixleza)
         Dim rd As SqlClient.SqlDataReader = Nothing
 
         Try
             cQry2Out = ""
 
-            con.CommandText = "SELECT Report_Qry,Report_Qry_Test from PRINT_Report with (nolock) WHERE  ID=" & ID_Report
-            rd = con.ExecuteReader
+            com.CommandText = "SELECT Report_Qry,Report_Qry_Test from PRINT_Report with (nolock) WHERE  ID=" & ID_Report
+            rd = com.ExecuteReader
 
             If rd.Read = True Then
                 ' Cislo and Vychozi insert the stored formula as it is; Datum and Text wrap it in
@@ -222,7 +222,7 @@ Public Class Print
         Catch ex As Exception
             Throw ex
         Finally
-            Database.Close(rd, con)
+            Database.Close(rd, com)
         End Try
     End Function
 
@@ -230,16 +230,16 @@ Public Class Print
                                                               ByVal cQry As String, ByVal cQry2 As String, ByVal cQry3 As String, ByVal cQry4 As String, ByVal cQry5 As String,
                                                               ByVal cQryType As QryType, ByVal Ixleza As IxlezaConnection) As String
 
-        Dim con As SqlClient.SqlCommand = New SqlClient.SqlCommand
-        con.Connection = Database.Connection(Ixleza)
+        Dim com As SqlClient.SqlCommand = New SqlClient.SqlCommand
+        com.Connection = Database.Connection(Ixleza)
         Dim rd As SqlClient.SqlDataReader = Nothing
 
         Try
             Dim cQry2Out As String = ""
 
-            con.CommandText = "SELECT Report_Qry from PRINT_Report_Subreports with (nolock) WHERE ID=" & ID_SubReport
+            com.CommandText = "SELECT Report_Qry from PRINT_Report_Subreports with (nolock) WHERE ID=" & ID_SubReport
 
-            rd = con.ExecuteReader
+            rd = com.ExecuteReader
 
             If rd.Read = True Then
                 ' There is no Testovaci case here, so for that type subreports get an empty
@@ -269,7 +269,7 @@ Public Class Print
         Catch ex As Exception
             Throw ex
         Finally
-            Database.Close(rd, con)
+            Database.Close(rd, com)
         End Try
     End Function
 
