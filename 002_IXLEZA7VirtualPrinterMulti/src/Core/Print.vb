@@ -752,8 +752,8 @@ Public Class Print
         Dim XDec As XmlDeclaration = XDoc.CreateXmlDeclaration("1.0", Nothing, Nothing)
         XDoc.AppendChild(XDec)
         ' Create RootElement
-        Dim bIDRoot As XmlElement = XDoc.CreateElement("Ixleza.VirtualPrintServer")
-        XDoc.AppendChild(bIDRoot)
+        Dim RootElement As XmlElement = XDoc.CreateElement("Ixleza.VirtualPrintServer")
+        XDoc.AppendChild(RootElement)
         Dim MappingXNode As XmlNode = XDoc.CreateElement("Mappings")
         XAttr = XDoc.CreateAttribute("MappingsDate")
         ' The Date is turned into text in the current culture's format. The same _Now goes to the
@@ -762,85 +762,85 @@ Public Class Print
         MappingXNode.Attributes.Append(XAttr)
 
         For Each tmpmap In MappingsData.Col
-            Dim aTabNode As XmlNode = XDoc.CreateElement("Mapping")
+            Dim MappingNode As XmlNode = XDoc.CreateElement("Mapping")
 
             XAttr = XDoc.CreateAttribute("IDReport")
             XAttr.Value = tmpmap.Value.IDReport
-            aTabNode.Attributes.Append(XAttr)
+            MappingNode.Attributes.Append(XAttr)
 
             XAttr = XDoc.CreateAttribute("ReportName")
             XAttr.Value = tmpmap.Value.ReportName
-            aTabNode.Attributes.Append(XAttr)
+            MappingNode.Attributes.Append(XAttr)
 
             XAttr = XDoc.CreateAttribute("LocalPrinter")
             XAttr.Value = tmpmap.Value.LocalPrinter
-            aTabNode.Attributes.Append(XAttr)
+            MappingNode.Attributes.Append(XAttr)
             ' AppendChild on a node already in the tree only moves it to the end, so the repeated
             ' calls below still leave one Mapping element per entry.
-            MappingXNode.AppendChild(aTabNode)
+            MappingXNode.AppendChild(MappingNode)
 
             XAttr = XDoc.CreateAttribute("GenerateTextOutput")
             XAttr.Value = tmpmap.Value.GenerateTextOutput
-            aTabNode.Attributes.Append(XAttr)
-            MappingXNode.AppendChild(aTabNode)
+            MappingNode.Attributes.Append(XAttr)
+            MappingXNode.AppendChild(MappingNode)
 
             XAttr = XDoc.CreateAttribute("UseExternalApp")
             XAttr.Value = tmpmap.Value.UseExternalAppForPrint
-            aTabNode.Attributes.Append(XAttr)
-            MappingXNode.AppendChild(aTabNode)
+            MappingNode.Attributes.Append(XAttr)
+            MappingXNode.AppendChild(MappingNode)
 
             XAttr = XDoc.CreateAttribute("ExternalAppCommand")
             XAttr.Value = tmpmap.Value.ExternalAppCommand
-            aTabNode.Attributes.Append(XAttr)
-            MappingXNode.AppendChild(aTabNode)
+            MappingNode.Attributes.Append(XAttr)
+            MappingXNode.AppendChild(MappingNode)
 
             XAttr = XDoc.CreateAttribute("TextFileLF")
             XAttr.Value = tmpmap.Value.TextFileLF
-            aTabNode.Attributes.Append(XAttr)
-            MappingXNode.AppendChild(aTabNode)
+            MappingNode.Attributes.Append(XAttr)
+            MappingXNode.AppendChild(MappingNode)
 
             XAttr = XDoc.CreateAttribute("TextFileLFHeader")
             XAttr.Value = tmpmap.Value.TextFileLFHeader
-            aTabNode.Attributes.Append(XAttr)
-            MappingXNode.AppendChild(aTabNode)
+            MappingNode.Attributes.Append(XAttr)
+            MappingXNode.AppendChild(MappingNode)
 
             ' Some attribute names differ from the property names (CutPaperESC, UseExternalApp).
             ' Anything reading these files must use the names written here.
             XAttr = XDoc.CreateAttribute("CutPaperESC")
             XAttr.Value = tmpmap.Value.CutPaperSequence
-            aTabNode.Attributes.Append(XAttr)
-            MappingXNode.AppendChild(aTabNode)
+            MappingNode.Attributes.Append(XAttr)
+            MappingXNode.AppendChild(MappingNode)
 
             XAttr = XDoc.CreateAttribute("MappingLocked")
             XAttr.Value = tmpmap.Value.MappingLocked
-            aTabNode.Attributes.Append(XAttr)
-            MappingXNode.AppendChild(aTabNode)
+            MappingNode.Attributes.Append(XAttr)
+            MappingXNode.AppendChild(MappingNode)
 
             XAttr = XDoc.CreateAttribute("UseDirectPortTransfer")
             XAttr.Value = tmpmap.Value.UseDirectPortTransfer
-            aTabNode.Attributes.Append(XAttr)
-            MappingXNode.AppendChild(aTabNode)
+            MappingNode.Attributes.Append(XAttr)
+            MappingXNode.AppendChild(MappingNode)
 
             XAttr = XDoc.CreateAttribute("DirectPortName")
             XAttr.Value = tmpmap.Value.DirectPortName
-            aTabNode.Attributes.Append(XAttr)
-            MappingXNode.AppendChild(aTabNode)
+            MappingNode.Attributes.Append(XAttr)
+            MappingXNode.AppendChild(MappingNode)
 
             XAttr = XDoc.CreateAttribute("PrintCopyType")
             ' Enums are stored as integers, so renumbering PrintCopyType or DuplexType changes the
             ' meaning of saved mappings.
             XAttr.Value = CInt(tmpmap.Value.PrintCopyType)
-            aTabNode.Attributes.Append(XAttr)
-            MappingXNode.AppendChild(aTabNode)
+            MappingNode.Attributes.Append(XAttr)
+            MappingXNode.AppendChild(MappingNode)
 
             XAttr = XDoc.CreateAttribute("DuplexType")
             XAttr.Value = CInt(tmpmap.Value.DuplexType)
-            aTabNode.Attributes.Append(XAttr)
-            MappingXNode.AppendChild(aTabNode)
+            MappingNode.Attributes.Append(XAttr)
+            MappingXNode.AppendChild(MappingNode)
 
         Next
 
-        bIDRoot.AppendChild(MappingXNode)
+        RootElement.AppendChild(MappingXNode)
 
         ' The file is written before the database update, so it stays saved even when that update
         ' fails.
