@@ -15,15 +15,15 @@ Public Class SQLArray
         SQL.Append("CREATE CLUSTERED INDEX idxIdTable ON #IdTable (ID)" & vbCrLf)
 
         ' At most 1000 rows go into one INSERT, the SQL Server limit for a single VALUES list.
-        Dim BlockCount As Integer = 1000
-        ' BlockSize counts statements and is rounded up, so 2500 ids give rows of 1000, 1000 and
+        Dim BlockSize As Integer = 1000
+        ' BlockCount counts statements and is rounded up, so 2500 ids give rows of 1000, 1000 and
         ' 500. An empty list yields only the CREATE lines.
-        Dim BlockSize As Integer = List.Count \ BlockCount
-        If (List.Count Mod BlockCount) > 0 Then BlockSize += 1
-        For i As Integer = 0 To BlockSize - 1
+        Dim BlockCount As Integer = List.Count \ BlockSize
+        If (List.Count Mod BlockSize) > 0 Then BlockCount += 1
+        For i As Integer = 0 To BlockCount - 1
             SQL.Append("INSERT INTO #IdTable (ID) VALUES ")
-            For j As Integer = 0 To BlockCount - 1
-                Dim Index As Integer = i * BlockCount + j
+            For j As Integer = 0 To BlockSize - 1
+                Dim Index As Integer = i * BlockSize + j
                 If Index >= List.Count Then Exit For
                 SQL.Append("(" & List(Index) & "),")
             Next
