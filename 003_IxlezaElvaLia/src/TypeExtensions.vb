@@ -169,9 +169,9 @@ Public Module TypeExtensions
         ' Accepts only integer text, so "2.5" or "1e3" returns 0.
         If value Is Nothing Then Return 0
         If value Is DBNull.Value Then Return 0
-        Dim dbl = 0
-        If Integer.TryParse(value, dbl) Then
-            Return dbl
+        Dim inte = 0
+        If Integer.TryParse(value, inte) Then
+            Return inte
         Else
             Return 0
         End If
@@ -217,9 +217,9 @@ Public Module TypeExtensions
     Public Function ToInt64WithoutRounding(ByVal value As String) As Long
         If value Is Nothing Then Return 0
         If value Is DBNull.Value Then Return 0
-        Dim dbl = 0L
-        If Long.TryParse(value, dbl) Then
-            Return dbl
+        Dim lng = 0L
+        If Long.TryParse(value, lng) Then
+            Return lng
         Else
             Return 0L
         End If
