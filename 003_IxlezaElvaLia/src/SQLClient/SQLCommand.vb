@@ -128,10 +128,10 @@ Namespace SQLClient
                 ' Comment removal and N prefixing happen only when UnicodeQueries is on. Otherwise
                 ' the text is stored exactly as given.
                 If SQLConfiguration.UnicodeQueries = True Then
-                    Dim Comillas As String = value
-                    If SQLConfiguration.RemoveComments Then Comillas = Utils.Strings.RemoveComments(value)
-                    Comillas = UnicodeQuery(Comillas)
-                    Me._cm.CommandText = Comillas
+                    Dim Query As String = value
+                    If SQLConfiguration.RemoveComments Then Query = Utils.Strings.RemoveComments(value)
+                    Query = UnicodeQuery(Query)
+                    Me._cm.CommandText = Query
                 Else
                     Me._cm.CommandText = value
                 End If
