@@ -82,14 +82,14 @@ Public Class CustomTreeNode
 
     Public ReadOnly Property Hidden As Boolean
         Get
-            Dim iRetHide As Boolean = False
+            Dim Visible As Boolean = False
             For Each item In iTecDocIDs
                 If Owner.TecDocIDs.Contains(item) Then
-                    iRetHide = True
+                    Visible = True
                     Exit For
                 End If
             Next
-            If iRetHide = True Then
+            If Visible = True Then
                 Return False
             Else
                 Return True
@@ -165,14 +165,14 @@ Public Class CustomTreeShortcut
 
     Public ReadOnly Property Hidden As Boolean
         Get
-            Dim iRetHide As Boolean = False
+            Dim Visible As Boolean = False
             For Each item In iTecDocIDs
                 If Owner.TecDocIDs.Contains(item) Then
-                    iRetHide = True
+                    Visible = True
                     Exit For
                 End If
             Next
-            If iRetHide = True Then
+            If Visible = True Then
                 Return False
             Else
                 Return True
