@@ -16,24 +16,24 @@ Public Class SQLCommandDebugInfo
         ' When disabled, the value is cleared and no stack trace is taken.
         If Enabled = False Then iCallerMethod = "" : Exit Sub
         Dim s As New System.Diagnostics.StackTrace()
-        Dim m As String = ""
-        Dim m2 As String = ""
+        Dim CallStack As String = ""
+        Dim Caller As String = ""
         ' Frames run innermost first. Only types whose name contains "Ixleza" or "Core." are
         ' listed.
         For Each f As System.Diagnostics.StackFrame In s.GetFrames
             Dim mb As System.Reflection.MethodBase = f.GetMethod
             If mb.ReflectedType.FullName.Contains("Ixleza") Or mb.ReflectedType.FullName.Contains("Core.") Then
-                m &= mb.ReflectedType.FullName & "." & mb.Name & vbCrLf
+                CallStack &= mb.ReflectedType.FullName & "." & mb.Name & vbCrLf
                 If mb.ReflectedType.FullName.Contains("SQLCommand") = False And (mb.ReflectedType.FullName & "." & mb.Name).Contains(".get_DBValue") = False Then
-                    If m2.Length = 0 Then m2 = mb.ReflectedType.FullName
+                    If Caller.Length = 0 Then Caller = mb.ReflectedType.FullName
                 End If
             End If
         Next
         ' The first listed type outside the SQLCommand types is put above the list as the caller.
-        If m2.Length > 0 Then
-            m = m2 & vbCrLf & m
+        If Caller.Length > 0 Then
+            CallStack = Caller & vbCrLf & CallStack
         End If
-        iCallerMethod = m
+        iCallerMethod = CallStack
     End Sub
 
 End Class
