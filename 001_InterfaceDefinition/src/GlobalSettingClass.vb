@@ -638,8 +638,7 @@ Public Class GlobalSettingClass
                 Dim x As Xml.XmlNodeList = _XmlFeedProperties.SelectNodes("/properties/property[@type='" & XmlFeedType.ToString & "']")
                 ' XmlNodeList returns Nothing for an index past its end, so no match yields
                 ' Nothing rather than an error.
-                Dim p As Xml.XmlNode = x(0)
-                Return p
+                Return x(0)
             Else
                 Return _XmlFeedProperties
             End If
@@ -702,8 +701,7 @@ Public Class GlobalSettingClass
                 ' apostrophe makes the expression invalid, and the catch then returns the
                 ' whole element instead of one message.
                 Dim x As Xml.XmlNodeList = CustomAfterRegistrationEmail.SelectNodes("/messages/message[@lang='" & LanguageCode & "']")
-                Dim p As Xml.XmlNode = x(0)
-                Return p
+                Return x(0)
             Else
                 Return CustomAfterRegistrationEmail
             End If

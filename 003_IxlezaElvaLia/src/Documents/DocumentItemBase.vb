@@ -1375,8 +1375,7 @@ Namespace Documents
 
         Public Property Quantity() As Double
             Get
-                Dim Result As Double = iQuantity
-                Return Result
+                Return iQuantity
             End Get
             Set(ByVal nV As Double)
                 If SuspendReceiveData Then Exit Property

@@ -71,8 +71,7 @@ Namespace Communication.SMS
 
         Private Function RemoveDiacritics(ByVal InputText As String) As String
             Try
-                Dim ReturnVal As String = New String(InputText.Normalize(NormalizationForm.FormD).Where(Function(C) Globalization.CharUnicodeInfo.GetUnicodeCategory(C) <> Globalization.UnicodeCategory.NonSpacingMark).ToArray()).Normalize(NormalizationForm.FormC)
-                Return ReturnVal
+                Return New String(InputText.Normalize(NormalizationForm.FormD).Where(Function(C) Globalization.CharUnicodeInfo.GetUnicodeCategory(C) <> Globalization.UnicodeCategory.NonSpacingMark).ToArray()).Normalize(NormalizationForm.FormC)
             Catch ex As Exception
                 Throw ex
             End Try
