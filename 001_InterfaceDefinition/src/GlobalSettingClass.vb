@@ -37,8 +37,8 @@ Public Class GlobalSettingClass
     Private iAdresaSidla As New Adresa
     Private iStockView As New StockViewSetting(False)
 
-    Public Property StockControlType As Ecommerce.StockControlTypes = 1
-    Public Property StockViewType As Ecommerce.StockViewTypes = 0
+    Public Property StockControlType As Ecommerce.StockControlTypes = Ecommerce.StockControlTypes.StocksControl
+    Public Property StockViewType As Ecommerce.StockViewTypes = Ecommerce.StockViewTypes.DontShowStockBalance
 
     ''' <summary>
     ''' Sorted by the Integer key, so enumeration runs in key order. Each new object gets its
@@ -100,7 +100,7 @@ Public Class GlobalSettingClass
     Private iDefaultTransportID As Integer = -1
 
     Private iDefaultViewAllManu As Boolean = False
-    Private iDefaultSearchType As Ecommerce.SearchModeNumbers = 0
+    Private iDefaultSearchType As Ecommerce.SearchModeNumbers = Ecommerce.SearchModeNumbers.ALL
     Private iDefaultSearchTextPosition As Enums.SearchModeTextPosition = Enums.SearchModeTextPosition.StartsWith
     Private iCustomTextOnOrder As String = ""
 
@@ -108,7 +108,7 @@ Public Class GlobalSettingClass
     ''' This initial 0 is assigned directly and does not pass through the setter's check. 0 is
     ''' one of the values that check keeps.
     ''' </summary>
-    Private iShowStockToNotLoggedUsers As Ecommerce.StockViewTypes = 0
+    Private iShowStockToNotLoggedUsers As Ecommerce.StockViewTypes = Ecommerce.StockViewTypes.DontShowStockBalance
     Private iAllowBuyToNotLoggedUsers As Boolean = True
     Private iTecDocDefaultLanguages As String = "CZ"
     Private iExpandMarks As Boolean = False
@@ -1772,7 +1772,7 @@ Public Class GlobalSettingClass
         Set(ByVal Value As Ecommerce.StockViewTypes)
             ' Only 0, 5, 10 and 1000 are kept. Any other number is stored as 0, whether or not
             ' the enum defines it. Example: 7 becomes 0 and 10 stays 10.
-            If Value <> 0 And Not Value = 5 And Not Value = 10 And Not Value = 1000 Then Value = 0
+            If Value <> Ecommerce.StockViewTypes.DontShowStockBalance And Not Value = Ecommerce.StockViewTypes.Top5 And Not Value = Ecommerce.StockViewTypes.Top10 And Not Value = Ecommerce.StockViewTypes.ShowStockBalance Then Value = Ecommerce.StockViewTypes.DontShowStockBalance
             iShowStockToNotLoggedUsers = Value
         End Set
     End Property
@@ -1928,8 +1928,8 @@ Public Class GlobalSettingClass
     ''' </summary>
     <Serializable>
     Public Class LanguagesSetting
-        Private iLocalizationDefaultLanguage As Ixleza.ElvaLia.Culture.Languages = 0
-        Private iLocalizationDefaultTecDocLanguage As Ixleza.ElvaLia.Culture.Languages = 0
+        Private iLocalizationDefaultLanguage As Ixleza.ElvaLia.Culture.Languages = Ixleza.ElvaLia.Culture.Languages.cs
+        Private iLocalizationDefaultTecDocLanguage As Ixleza.ElvaLia.Culture.Languages = Ixleza.ElvaLia.Culture.Languages.cs
         Private iCZ As Boolean = False
         Private iCZ_TD As Enums.TecDocLanguages = Enums.TecDocLanguages.cs
         Private iPL As Boolean = False

@@ -641,7 +641,7 @@ Public Interface IxlezaWEB2Interface
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Function SearchInSystemReplacingToWebCatalogResult(IDPartner As Integer, IDSkupina As Int32, gs As GlobalSettingClass, US As UserSettingClass, ignoreOnShopCond As Boolean, Optional IDlang As Ixleza.ElvaLia.Culture.Languages = 0) As WebCatalogResult
+    Function SearchInSystemReplacingToWebCatalogResult(IDPartner As Integer, IDSkupina As Int32, gs As GlobalSettingClass, US As UserSettingClass, ignoreOnShopCond As Boolean, Optional IDlang As Ixleza.ElvaLia.Culture.Languages = Ixleza.ElvaLia.Culture.Languages.cs) As WebCatalogResult
 
     Function GetSystemPartsToWebCatalogResult(IDSkupina As Int32, StockSetting As StockViewSetting, US As UserSettingClass) As WebCatalogResult
 

@@ -703,11 +703,7 @@ Public Class UserSettingClass
         End Get
     End Property
 
-    ''' <summary>
-    ''' The default is the number 90, not a named ItemViewTypes member. Renumbering that enum
-    ''' changes what this default selects.
-    ''' </summary>
-    Property USER_ViewItemTypeElectro As Ixleza.ERP.Ecommerce.ItemViewTypes = 90
+    Property USER_ViewItemTypeElectro As Ixleza.ERP.Ecommerce.ItemViewTypes = Ixleza.ERP.Ecommerce.ItemViewTypes.ElectroProfi
 
     Property USER_ViewSubstitutionsType As Ixleza.ERP.Ecommerce.ItemViewTypes
         Set(value As Ixleza.ERP.Ecommerce.ItemViewTypes)
