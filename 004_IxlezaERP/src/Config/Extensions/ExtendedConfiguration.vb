@@ -134,7 +134,7 @@ Public MustInherit Class ExtendedConfiguration
         Try
             Using SQLC As New NSCore.SQLClient.SQLCommand
 
-                Dim q As Integer = 0
+                Dim Index As Integer = 0
                 ' The progress event fires for every entry, including skipped ones, with a
                 ' zero-based Index. With 3 entries it fires (3,0), (3,1) and (3,2).
                 SyncLock AllPropertiesList
@@ -163,8 +163,8 @@ Public MustInherit Class ExtendedConfiguration
 
                         SQLC.ExecuteNonQuery(3)
                     End If
-                    RaiseEvent ConfigurationSaving(AllPropertiesList.Count, q)
-                    q += 1
+                    RaiseEvent ConfigurationSaving(AllPropertiesList.Count, Index)
+                    Index += 1
                 Next
                 End SyncLock
             End Using
@@ -287,11 +287,11 @@ Public MustInherit Class ExtendedConfiguration
     ''' </summary>
     Public Sub SetValueIntegerList(Value As List(Of Integer), <CallerMemberName> Optional PropertyName As String = "")
         Dim VAL As String = ""
-        For Each strVal As Integer In Value
+        For Each intVal As Integer In Value
             If VAL.Length = 0 Then
-                VAL &= strVal
+                VAL &= intVal
             Else
-                VAL &= "|" & strVal
+                VAL &= "|" & intVal
             End If
         Next
 
