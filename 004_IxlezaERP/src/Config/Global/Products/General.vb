@@ -664,10 +664,10 @@ Public Class General
   Public Property IDDodavatelPrimarni As Integer
     Get
       ' A stored 0 reads as -1, so -1 is the only value meaning no primary supplier is set.
-      Dim DPH As Integer = -1
-      DPH = GetValueInteger(220051, -1)
-      If DPH = 0 Then Return -1
-      Return DPH
+      Dim IDDodavatel As Integer = -1
+      IDDodavatel = GetValueInteger(220051, -1)
+      If IDDodavatel = 0 Then Return -1
+      Return IDDodavatel
     End Get
     Set(Value As Integer)
       SetValueInteger(220051, Value)
