@@ -732,8 +732,8 @@ Namespace Config.Global.Documents
                             ' whose default is 3.
                             If result < 1 Then
 
-                                Dim style As Short = GetValueInteger(13, 3)
-                                Return style
+                                Dim type As Short = GetValueInteger(13, 3)
+                                Return type
                             Else
                                 Return result
                             End If
