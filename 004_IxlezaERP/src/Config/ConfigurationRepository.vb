@@ -988,7 +988,7 @@ skip:
             For Each i As String In val.NxSplit("{#|#}")
                 If i.Contains("{#&#}") Then
                     Dim l As NSCore.Culture.Languages = CType(CInt(i.NxSplit("{#&#}")(0)), NSCore.Culture.Languages)
-                    Dim s As String = CType(i.NxSplit("{#&#}")(1), String)
+                    Dim s As String = i.NxSplit("{#&#}")(1)
                     sl.Add(l, s)
                 End If
             Next

@@ -880,11 +880,11 @@ Namespace Config.Global.Documents
                 ' CStr of Nothing is an empty string, so a null value matches none of the options
                 ' and falls through to the last line.
                 Dim selection = CStr(value)
-                If selection = CStr(Translator.TranslateObject("Pokračovat beze změny")) Then
+                If selection = Translator.TranslateObject("Pokračovat beze změny") Then
                     Return CreditOverloadBehavior.ContinueWithoutChange
-                ElseIf selection = CStr(Translator.TranslateObject("Vytvořit fakturu za hotové")) Then
+                ElseIf selection = Translator.TranslateObject("Vytvořit fakturu za hotové") Then
                     Return CreditOverloadBehavior.CreateCashInvoice
-                ElseIf selection = CStr(Translator.TranslateObject("Vynechat z fakturace")) Then
+                ElseIf selection = Translator.TranslateObject("Vynechat z fakturace") Then
                     Return CreditOverloadBehavior.ExcludeFromFinisher
                 End If
                 ' Any text that matches none of the three translations, including "(default

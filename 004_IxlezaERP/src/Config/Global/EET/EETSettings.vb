@@ -33,7 +33,7 @@ Public Class EETSettings
         Get
             ' The value is in milliseconds, so the default 3000 means 3 seconds before the server
             ' counts as unavailable. The setter does no range check.
-            Return CType(Me.GetValueInteger(71190900002, 3000), Integer)
+            Return Me.GetValueInteger(71190900002, 3000)
         End Get
         Set(value As Integer)
             Me.SetValueInteger(71190900002, value)
@@ -49,7 +49,7 @@ Public Class EETSettings
         Get
             ' The count includes the first send, so the default of 2 means the original attempt
             ' plus one repeat. The description says a repeat happens only when no FIK came back.
-            Return CType(Me.GetValueInteger(71190900003, 2), Integer)
+            Return Me.GetValueInteger(71190900003, 2)
         End Get
         Set(value As Integer)
             Me.SetValueInteger(71190900003, value)
@@ -63,7 +63,7 @@ Public Class EETSettings
     <Description("Evidovat doklady s formou úhrady dobírka v systému EET")>
     Public Property EETCashOnDelivery As Boolean
         Get
-            Return CType(Me.GetValueBoolean(71190900004, False), Boolean)
+            Return Me.GetValueBoolean(71190900004, False)
         End Get
         Set(value As Boolean)
             Me.SetValueBoolean(71190900004, value)
@@ -79,7 +79,7 @@ Public Class EETSettings
     Public Property EETAppActive As Boolean
         Get
             ' Off by default, so EET stays inactive until a supervisor switches it on.
-            Return CType(Me.GetValueBoolean(71190900005, False), Boolean)
+            Return Me.GetValueBoolean(71190900005, False)
         End Get
         Set(value As Boolean)
             ' When the user is not a supervisor, the assignment is dropped without an exception.
@@ -96,7 +96,7 @@ Public Class EETSettings
     <Description("EET Debug mód. Nastavení neměnit bez konzultace s Globální zapnutí nebo vypnutí EET")>
     Public Property DebugMode As Boolean
         Get
-            Return CType(Me.GetValueBoolean(71190900006, False), Boolean)
+            Return Me.GetValueBoolean(71190900006, False)
         End Get
         Set(value As Boolean)
             If Session.Info.User.IsSupervisor Then Me.SetValueBoolean(71190900006, value)
@@ -110,7 +110,7 @@ Public Class EETSettings
     <Description("EET Logování do souboru")>
     Public Property EETLogging As Boolean
         Get
-            Return CType(Me.GetValueBoolean(71190900007, False), Boolean)
+            Return Me.GetValueBoolean(71190900007, False)
         End Get
         Set(value As Boolean)
             If Session.Info.User.IsSupervisor Then Me.SetValueBoolean(71190900007, value)

@@ -119,7 +119,7 @@ Namespace Config.Global.Internet
                 ' Stored as an integer and converted to the enum without a range check, so any
                 ' stored number comes back unchanged. Changing ViewModes numbers changes the
                 ' meaning of stored values.
-                Return CInt(GetValueInteger(8110766, 3))
+                Return GetValueInteger(8110766, 3)
             End Get
             Set(value As Entities.BlogCategory.ViewModes)
                 ' Stores the enum's underlying integer.
@@ -175,7 +175,7 @@ Namespace Config.Global.Internet
             Get
                 ' Stored as an integer like the main-page style, with the same default of 3 and no
                 ' range check.
-                Return CInt(GetValueInteger(8110895, 3))
+                Return GetValueInteger(8110895, 3)
             End Get
             Set(value As Entities.BlogCategory.ViewModes)
                 SetValueInteger(8110895, value)
@@ -230,7 +230,7 @@ Namespace Config.Global.Internet
             Get
                 ' Stored as an integer with no range check. The default of 3 matches the other two
                 ' page types.
-                Return CInt(GetValueInteger(8110767, 3))
+                Return GetValueInteger(8110767, 3)
             End Get
             Set(value As Entities.BlogCategory.ViewModes)
                 SetValueInteger(8110767, value)
