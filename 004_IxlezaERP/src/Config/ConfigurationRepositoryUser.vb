@@ -713,8 +713,7 @@ Namespace Config
             Dim l As New List(Of Integer)
             Dim v = GetValueN(ID).ToString.NxSplit("|")
             For Each x In v
-                Dim Tmp As String = x
-                l.Add(Tmp.ToString.ToInt32)
+                l.Add(x.ToString.ToInt32)
             Next
             Return l
         End Function

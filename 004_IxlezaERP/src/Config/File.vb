@@ -168,8 +168,7 @@ Namespace Config
         ''' </summary>
         Public Function SaveToDisk(ByVal FileName As String) As String
             Try
-                Dim fFileName As String = FileName
-                Using fStream As New IO.FileStream(fFileName, IO.FileMode.Create)
+                Using fStream As New IO.FileStream(FileName, IO.FileMode.Create)
                     fStream.Write(Me.File, 0, Me.File.Length)
                     fStream.Close()
                 End Using

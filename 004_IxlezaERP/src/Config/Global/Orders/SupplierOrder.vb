@@ -20,8 +20,7 @@ Namespace Config.Global.Orders
 		Public Property OrderClosing As OrderClosingTypes
 			Get
 				' The stored integer is converted to OrderClosingTypes. The default is 0.
-				Dim closing As OrderClosingTypes = GetValueInteger(11559901, 0)
-				Return closing
+				Return GetValueInteger(11559901, 0)
 			End Get
 			Set(value As OrderClosingTypes)
 				SetValueInteger(11559901, value)
