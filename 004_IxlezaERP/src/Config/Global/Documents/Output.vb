@@ -515,7 +515,7 @@ Namespace Config.Global.Documents
                 ' ones CreditOverloadBehavior does not name, is returned unchanged through the
                 ' implicit Integer-to-enum conversion.
                 Dim value As CreditOverloadBehavior = GetValueInteger(2200351, 1)
-                If value = 0 Then
+                If value = CreditOverloadBehavior._DefaultSystemOption Then
                     Return CreditOverloadBehavior.ExcludeFromFinisher
                 End If
                 Return value
@@ -535,7 +535,7 @@ Namespace Config.Global.Documents
                 ' This uses the same mapping as the credit rule: 0 reads as ExcludeFromFinisher,
                 ' and other numbers pass through unchanged.
                 Dim value As CashPaymentLimitOverloadBehavior = GetValueInteger(2200352, 1)
-                If value = 0 Then Return CashPaymentLimitOverloadBehavior.ExcludeFromFinisher
+                If value = CashPaymentLimitOverloadBehavior._DefaultSystemOption Then Return CashPaymentLimitOverloadBehavior.ExcludeFromFinisher
                 Return value
             End Get
             Set(value As CashPaymentLimitOverloadBehavior)
@@ -549,7 +549,7 @@ Namespace Config.Global.Documents
             Get
                 ' Same mapping as the simple-invoice rule above, stored under its own key 2200353.
                 Dim value As CashPaymentLimitOverloadBehavior = GetValueInteger(2200353, 1)
-                If value = 0 Then Return CashPaymentLimitOverloadBehavior.ExcludeFromFinisher
+                If value = CashPaymentLimitOverloadBehavior._DefaultSystemOption Then Return CashPaymentLimitOverloadBehavior.ExcludeFromFinisher
                 Return value
             End Get
             Set(value As CashPaymentLimitOverloadBehavior)
@@ -564,7 +564,7 @@ Namespace Config.Global.Documents
                 ' Here 0 reads as ImportToDocument rather than as an exclusion, and other numbers
                 ' pass through unchanged.
                 Dim value As CorrectionItemsBehavior = GetValueInteger(2200355, 1)
-                If value = 0 Then
+                If value = CorrectionItemsBehavior._DefaultSystemOption Then
                     Return CorrectionItemsBehavior.ImportToDocument
                 Else
                     Return value
