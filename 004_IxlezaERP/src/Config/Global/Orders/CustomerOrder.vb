@@ -225,21 +225,21 @@ Namespace Config.Global.Orders
 		''' </summary>
 		Public Shared Function GetOrderTypeName(orderType As DruhObjednavky, lang As Languages, defaultName As String)
 			' This starting value is the same key used for Bezna and for any unlisted order type.
-			Dim setID As Integer = 920000100
+			Dim setID As Integer = SettingsCodesLang.Order_OrderType_Normal
 			Try
 				Select Case orderType
 					Case DruhObjednavky.Bezna
-						setID = 920000100
+						setID = SettingsCodesLang.Order_OrderType_Normal
 					Case DruhObjednavky.Intradenni
-						setID = 920000104
+						setID = SettingsCodesLang.Order_OrderType_Intra
 					Case DruhObjednavky.Osobni
-						setID = 920000103
+						setID = SettingsCodesLang.Order_OrderType_Personal
 					Case DruhObjednavky.Skladova
-						setID = 920000101
+						setID = SettingsCodesLang.Order_OrderType_Stock
 					Case DruhObjednavky.SkladovaVyrobce
-						setID = 920000102
+						setID = SettingsCodesLang.Order_OrderType_StockProducer
 					Case Else
-						setID = 920000100
+						setID = SettingsCodesLang.Order_OrderType_Normal
 				End Select
 				Using cmd As New NSCore.SQLClient.SQLCommand("SELECT SET_VALUE_N from Z_SYSTEM_GLOBAL_SETTING_LANG with (nolock) where SET_ID=" & setID & " AND LANG_ID=" & CInt(lang))
 					Dim value As String = cmd.ScalarString.Trim() & String.Empty
