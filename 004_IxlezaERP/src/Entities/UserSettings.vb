@@ -65,7 +65,7 @@ Namespace Entities
 
     Public Property VatPayer As Boolean
 
-    Public Property PreferredLanguage As Languages = -1
+    Public Property PreferredLanguage As Languages = Languages._NA
 
     Public Property Administrator As Boolean
     Public ReadOnly Property IsLogged As Boolean

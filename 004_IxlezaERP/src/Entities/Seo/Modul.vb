@@ -61,8 +61,8 @@ Public Class Modul
             If text.ContainsKey(language) Then
                 returnValue = text.First(Function(x) x.Key = language).Value
             End If
-            If String.IsNullOrWhiteSpace(returnValue) AndAlso text.ContainsKey(CType(-1, NSCore.Culture.Languages)) Then
-                returnValue = text.First(Function(x) CType(x.Key, Integer) = -1).Value
+            If String.IsNullOrWhiteSpace(returnValue) AndAlso text.ContainsKey(NSCore.Culture.Languages.NeutralAndAgnostic) Then
+                returnValue = text.First(Function(x) x.Key = NSCore.Culture.Languages.NeutralAndAgnostic).Value
             End If
         End If
         Return returnValue
@@ -1509,7 +1509,7 @@ Public Class Modul
             For Each item In seoTagTemplate
                 returnValue.Add(item.Key, item.Value)
             Next
-            If Not returnValue.ContainsKey(CType(-1, NSCore.Culture.Languages)) Then
+            If Not returnValue.ContainsKey(NSCore.Culture.Languages.NeutralAndAgnostic) Then
                 For Each item In defaultSeoTagTemplate
                     returnValue.Add(item.Key, item.Value)
                 Next

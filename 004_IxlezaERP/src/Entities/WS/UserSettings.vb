@@ -30,7 +30,7 @@ Namespace Entities.WS
     ''' -1 is the default before a source is copied. The same deserialization rule as ID applies.
     ''' </summary>
     <DataMember()>
-    Public Property PreferredLanguage As NSCore.Culture.Languages = -1
+    Public Property PreferredLanguage As NSCore.Culture.Languages = NSCore.Culture.Languages._NA
 
     <DataMember()>
     Public Property CurrencyID As Integer
