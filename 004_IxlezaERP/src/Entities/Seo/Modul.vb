@@ -469,8 +469,7 @@ Public Class Modul
         Return GetSchemaScript(returnValue.ToString)
     End Function
     Public Function GetGTMProductObject() As GTMProductObj
-        Dim returnValue As GTMProductObj
-        Return returnValue
+        Return Nothing
     End Function
     Public Class GTMProductObj
         Public Name As String
@@ -769,8 +768,7 @@ Public Class Modul
             productsObject = New List(Of GTMProductObj)
             For Each item As CatalogItem In products
                 Dim name = item.Name + If(showLongProductNamesInList, " " + item.AdditionalName, "") + " " + item.Manufacturer + " " + item.GroupCode
-                Dim productObject As New GTMProductObj(item, name, productCategory, productList, isProductVolumeFromIdentifierAEnabled)
-                productsObject.Add(productObject)
+                productsObject.Add(New GTMProductObj(item, name, productCategory, productList, isProductVolumeFromIdentifierAEnabled))
             Next
             returnValue.Append("'event' : 'ee-productImpression',")
             returnValue.Append("'eventCategory' : 'ecommerce',")
@@ -864,8 +862,7 @@ Public Class Modul
 
         For Each item As BasketContentItem In products
             Dim name = item.Name + " " + item.Manufacturer + " " + item.GroupCode
-            Dim productObj As New GTMProductObj(item, item.Name, item.PageCategory, item.CategorySearchedFor, isProductVolumeFromIdentifierAEnabled)
-            productsObj.Add(productObj)
+            productsObj.Add(New GTMProductObj(item, item.Name, item.PageCategory, item.CategorySearchedFor, isProductVolumeFromIdentifierAEnabled))
         Next
 
         returnValue.Append("'event' : 'ee-checkout',")
@@ -894,8 +891,7 @@ Public Class Modul
 
         For Each item As BasketContentItem In basketContent.Items
             Dim name = item.Name + " " + item.Manufacturer + " " + item.GroupCode
-            Dim productObj As New GTMProductObj(item, item.Name, item.PageCategory, item.CategorySearchedFor, isProductVolumeFromIdentifierAEnabled)
-            productsObj.Add(productObj)
+            productsObj.Add(New GTMProductObj(item, item.Name, item.PageCategory, item.CategorySearchedFor, isProductVolumeFromIdentifierAEnabled))
         Next
 
         returnValue.Append("'event' : 'ee-purchase',")
