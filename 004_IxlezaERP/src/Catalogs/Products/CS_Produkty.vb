@@ -135,17 +135,17 @@ Namespace Catalogs.Products.PL_SpecialCodes
 
 
                     While SQLCommand.Read
-                        Dim sIDSkupina As String = SQLCommand.Reader("ID").ToString()
+                        Dim sIDGTU As String = SQLCommand.Reader("ID").ToString()
 
-                        sIDSkupina = sIDSkupina.Trim()
-                        Dim IDSkupina As Integer
+                        sIDGTU = sIDGTU.Trim()
+                        Dim IDGTU As Integer
 
                         ' An empty ID becomes -1 and is then excluded below.
-                        If sIDSkupina.Length = 0 Then
-                            IDSkupina = -1
+                        If sIDGTU.Length = 0 Then
+                            IDGTU = -1
                         Else
                             ' A non-numeric ID throws here and ends the load at the catch.
-                            IDSkupina = CType(sIDSkupina, Integer)
+                            IDGTU = CType(sIDGTU, Integer)
                         End If
 
                         Dim sKod As String = SQLCommand.Reader("GTUCode").ToString()
@@ -153,7 +153,7 @@ Namespace Catalogs.Products.PL_SpecialCodes
 
                         ' Keys are upper-cased and trimmed, so codes differing only in case or
                         ' spaces keep the first ID; IDs of 0 or below are never added.
-                        If Not GTUList.ContainsKey(sKod) And IDSkupina > 0 Then GTUList.Add(sKod, IDSkupina)
+                        If Not GTUList.ContainsKey(sKod) And IDGTU > 0 Then GTUList.Add(sKod, IDGTU)
 
                     End While
                 Catch ex As Exception
