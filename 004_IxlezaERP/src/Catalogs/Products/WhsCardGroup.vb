@@ -19,7 +19,7 @@ Public Class WhsCardGroup
     ''' </summary>
     Public Shared ReadOnly Property PrehledKaret(ByVal IDSkupina As Integer, ByVal IDSklad As Integer, Optional ByVal CountWithReservations As Boolean = True) As SortedList(Of Integer, Double)
         Get
-            Dim sl_IDProdukty As New SortedList(Of Integer, Double)
+            Dim sl_IDKarty As New SortedList(Of Integer, Double)
             Using _SQLC As New SQLClient.SQLCommand
                 Try
                     _SQLC.CommandText =
@@ -38,15 +38,15 @@ Public Class WhsCardGroup
                         If _SQLC.Reader("MJ_FIFO").ToString.ToDouble >= 0.0 Then
                             ' A repeated card ID makes Add throw, which ends the read and returns
                             ' a partial list.
-                            sl_IDProdukty.Add(_SQLC.Reader("ID").ToString.ToInt32(-1), _SQLC.Reader("MJ_FIFO").ToString.ToDouble)
+                            sl_IDKarty.Add(_SQLC.Reader("ID").ToString.ToInt32(-1), _SQLC.Reader("MJ_FIFO").ToString.ToDouble)
                         Else
-                            sl_IDProdukty.Add(_SQLC.Reader("ID").ToString.ToInt32, 0)
+                            sl_IDKarty.Add(_SQLC.Reader("ID").ToString.ToInt32, 0)
                         End If
                     End While
-                    Return sl_IDProdukty
+                    Return sl_IDKarty
                 Catch ex As Exception
                     Call Errors.Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
-                    Return sl_IDProdukty
+                    Return sl_IDKarty
                 End Try
             End Using
         End Get
