@@ -1003,17 +1003,17 @@ Namespace Catalogs.Fulltext
             Dim Reversed As String = ""
             Dim NormalPart As String = ""
             Dim ReversedRight As String = ""
-            Dim Ap As Array
+            Dim KeyWords As Array
 
             Try
 
                 If (Text.ToString.Length = 0) Then Exit Sub
 
-                Ap = Me.Engine.PrepareKeyWords(Text)
+                KeyWords = Me.Engine.PrepareKeyWords(Text)
 
-                If Ap.Length = 0 Then Exit Sub
+                If KeyWords.Length = 0 Then Exit Sub
 
-                For Each Item As String In Ap
+                For Each Item As String In KeyWords
 
                     If Item.Length = 0 Then Continue For
 
