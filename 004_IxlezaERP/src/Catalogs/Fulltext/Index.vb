@@ -1038,7 +1038,7 @@ Namespace Catalogs.Fulltext
                         ' Quotes are doubled so the word stays inside the SQL literal.
                         Cmd.CommandText = vbNewLine & " SELECT		ID FROM		GLOBAL_FullTextCatalog with (nolock) WHERE		TextNormal = dbo.fn_Hash('" & NormalRight.ToUpper.Replace("'", "''") & "')  AND 			IsFull = 1 "
 
-                        IDCatalog = CInt(Cmd.ScalarInt32(-1, 15))
+                        IDCatalog = Cmd.ScalarInt32(-1, 15)
 
                         ' A positive ID means an existing full row was found, so only the index
                         ' link is added.
@@ -1053,7 +1053,7 @@ Namespace Catalogs.Fulltext
                             ' New rows take IDLanguage and DateCreated from the column defaults.
                             Cmd.CommandText = vbNewLine & " INSERT INTO	GLOBAL_FullTextCatalog 				(				IsFull, 				IDFullItem, 				TextNormal, 				TextInverted 				) VALUES			( 				1, 				-1 , 				dbo.fn_Hash('" & NormalRight.ToUpper.Replace("'", "''") & "'), 				dbo.fn_Hash('" & Reversed.ToUpper.Replace("'", "''") & "') 				) UPDATE GLOBAL_FullTextCatalog SET IDFullItem = SCOPE_IDENTITY() WHERE ID = SCOPE_IDENTITY() SELECT			SCOPE_IDENTITY() "
 
-                            IDCatalog = CInt(Cmd.ScalarInt32(-1))
+                            IDCatalog = Cmd.ScalarInt32(-1)
 
                             Cmd.CommandText = "IF NOT EXISTS (SELECT * FROM GLOBAL_FullTextIndex with (nolock) WHERE IDRecord=" & IDRecord & " AND IDFullText=" & IDCatalog & ") BEGIN		INSERT INTO GLOBAL_FullTextIndex (IDRecord, IDFullText) VALUES (" & IDRecord & ", " & IDCatalog & ") END	"
 

@@ -199,7 +199,7 @@ Public Class CatalogItemProduct
 				End Using
 			Catch EX As Exception
 				Errors.Logger.LogEx(EX, Reflection.MethodBase.GetCurrentMethod)
-				Return CInt(-1)
+				Return -1
 			End Try
 		End Get
 	End Property
