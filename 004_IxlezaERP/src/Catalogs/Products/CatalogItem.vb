@@ -41,7 +41,7 @@ Public Class CatalogItem
         Get
             Try
                 Using _sql As New SQLCommand("SELECT ID_MJ_Zakladni FROM SKLAD_Produkty with (nolock) where ID=" & ID)
-                    Dim _res As Integer = _sql.ScalarInt32(0).ToString.ToInt32
+                    Dim _res As Integer = _sql.ScalarInt32(0)
                     ' A missing or unset unit (below 1) falls back to the configured default
                     ' product unit. An exception does the same, so callers get that unit instead
                     ' of an error.
@@ -71,7 +71,7 @@ Public Class CatalogItem
         Get
             Try
                 Using _sql As New SQLCommand("SELECT ID_MJ_Prodejni FROM SKLAD_Produkty with (nolock) where ID=" & ID)
-                    Dim _res As Integer = _sql.ScalarInt32(0).ToString.ToInt32
+                    Dim _res As Integer = _sql.ScalarInt32(0)
                     If _res < 1 Then Return Configuration(Of Config.Global.Products.General).O.KartaProduktuMerneJednotky
                     Return _res
                 End Using
@@ -90,7 +90,7 @@ Public Class CatalogItem
                 ' The ID is first resolved with CatalogItemProduct.IDCatalogItem, so a variant
                 ' reads the rate stored on the record it resolves to.
                 Using _sql As New SQLCommand("SELECT ID_SazbaDPH FROM SKLAD_Produkty with (nolock) where ID=" & CatalogItemProduct.IDCatalogItem(IDCatalogItem))
-                    Dim _ID As Integer = _sql.ScalarInt32().ToString.ToInt32
+                    Dim _ID As Integer = _sql.ScalarInt32()
                     ' Without a positive rate ID, the VATRate is returned as constructed, with
                     ' IDSazba and Sazba left at their defaults.
                     If _ID > 0 Then

@@ -15,7 +15,7 @@ Public Class History
             Using Cmd As New SQLClient.SQLCommand
                 Cmd.CommandTimeout = 300
                 Cmd.CommandText = "delete GLOBAL_Email_History where SendingDate < dateadd(day," & DaysPast * -1 & ",GetDate())"
-                Return Cmd.ExecuteNonQuery(2).ToString.ToInt32
+                Return Cmd.ExecuteNonQuery(2)
             End Using
 
         Catch ex As Exception
@@ -32,7 +32,7 @@ Public Class History
             Using Cmd As New SQLClient.SQLCommand
                 Cmd.CommandTimeout = 600
                 Cmd.CommandText = "update GLOBAL_Email_History set EmailContent = '' where SendingDate < dateadd(day," & DaysPast * -1 & ",GetDate())"
-                Return Cmd.ExecuteNonQuery(2).ToString.ToInt32
+                Return Cmd.ExecuteNonQuery(2)
             End Using
 
         Catch ex As Exception

@@ -22,7 +22,7 @@ Public Class History
             Using Cmd As New SQLClient.SQLCommand
                 Cmd.CommandTimeout = 300
                 Cmd.CommandText = "delete netcom_messages where datum <dateadd(day," & DaysPast * -1 & ",GetDate())"
-                Return Cmd.ExecuteNonQuery(2).ToString.ToInt32
+                Return Cmd.ExecuteNonQuery(2)
             End Using
 
         Catch ex As Exception
