@@ -129,7 +129,6 @@ Public Class CatalogItem
 
     Public Shared ReadOnly Property Nazev(ByVal IDSkupina As Integer, ByVal ZobrazitSortiment As Boolean, ByVal ZobrazitNazev2 As Boolean) As String
         Get
-            Dim _Nazev As String
             IDSkupina = CatalogItemProduct.IDCatalogItem(IDSkupina)
             Dim IDNazev As Integer
 
@@ -138,9 +137,7 @@ Public Class CatalogItem
             End Using
             ' Nazev2 receives the already resolved ID. Trim drops the joining space when the
             ' second name is empty or not requested.
-            _Nazev = String.Concat(Names.Nazev(IDNazev, ZobrazitSortiment), " ", If(ZobrazitNazev2 = True, Nazev2(IDSkupina), "")).Trim
-
-            Return _Nazev
+            Return String.Concat(Names.Nazev(IDNazev, ZobrazitSortiment), " ", If(ZobrazitNazev2 = True, Nazev2(IDSkupina), "")).Trim
         End Get
     End Property
 

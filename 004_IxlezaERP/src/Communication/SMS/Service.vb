@@ -25,8 +25,7 @@ Public Class Service
     ''' </summary>
     Public Function Send(msg As Message) As Response
         Dim Res = MyBase.SendMessage(msg.Prefix, msg.Phone, msg.Text)
-        Dim RespMsg As New Response With {.StatusCode = Res.StatusCode, .ErrorDetails = Res.ErrorDetails}
-        Return RespMsg
+        Return New Response With {.StatusCode = Res.StatusCode, .ErrorDetails = Res.ErrorDetails}
 
     End Function
 

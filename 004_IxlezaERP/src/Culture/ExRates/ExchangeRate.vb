@@ -49,8 +49,6 @@ Namespace Culture.ExRates
             ' Only the first row returned by fn_ExchangeRate is used. When there is no row, or on
             ' any error (which is logged), a default ExchangeRate is returned, so callers cannot
             ' tell a missing rate from a failure.
-            Dim CurrentExchangeRate As ExchangeRate
-
             Try
                 Using ComQ As New SQLCommand
                     Dim DR As Microsoft.Data.SqlClient.SqlDataReader = Nothing
@@ -74,8 +72,7 @@ Namespace Culture.ExRates
 
                     If DR.Read Then
                         ' Valid is true only when the Valid column converts to exactly 1.
-                        CurrentExchangeRate = New ExchangeRate(DR.Item("Divide"), DR.Item("Permanent")) With {.exRate = DR.Item("ExRate"), .exRateBuy = DR.Item("ExRateBuy"), .exRateSell = DR.Item("ExRateSell"), .Valid = (DR.Item("Valid").ToString.ToInt32 = 1)}
-                        Return CurrentExchangeRate
+                        Return New ExchangeRate(DR.Item("Divide"), DR.Item("Permanent")) With {.exRate = DR.Item("ExRate"), .exRateBuy = DR.Item("ExRateBuy"), .exRateSell = DR.Item("ExRateSell"), .Valid = (DR.Item("Valid").ToString.ToInt32 = 1)}
                     Else
                         Return New ExchangeRate
                     End If
