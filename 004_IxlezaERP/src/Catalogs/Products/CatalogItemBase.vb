@@ -106,7 +106,7 @@ Public MustInherit Class CatalogItemBase
 						' first row is kept, so the product's own link wins over the parent's.
 						If Not out.ContainsKey(CMD.Reader("ID_Produkt_Vazany").ToString.ToInt32(-1)) Then
 							Select Case CMD.Reader("ID_Typ").ToString.ToInt32
-								Case 0
+								Case ChainedItemType.Service
 									ChainedItem = New ChainedItem(CMD.Reader("ID_Produkt_Vazany").ToString.ToInt32(-1), TypKarty.Sluzba, CMD.Reader("Mnozstvi").ToString.ToDouble, CMD.Reader("ID_StatPrijemce").ToString.ToInt32(-1), CMD.Reader("ChainedToSupplier").ToString.ToBoolean)
 									ChainedItem.Cena = CMD.Reader("Cena").ToString.ToDouble
 									' For a service, a zero or negative stored price means the
@@ -121,7 +121,7 @@ Public MustInherit Class CatalogItemBase
 										ChainedItem.SazbaDPH = CDbl(tmpCena.DPHSazba)
 									End If
 								' Goods always keep the stored price, even when it is zero.
-								Case 1
+								Case ChainedItemType.Goods
 									ChainedItem = New ChainedItem(CMD.Reader("ID_Produkt_Vazany").ToString.ToInt32(-1), TypKarty.Zbozi, CMD.Reader("Mnozstvi").ToString.ToDouble, CMD.Reader("ID_StatPrijemce").ToString.ToInt32(-1), CMD.Reader("ChainedToSupplier").ToString.ToBoolean)
 									ChainedItem.Cena = CMD.Reader("Cena").ToString.ToDouble
 									ChainedItem.SazbaDPH = CatalogItem.VAT(CMD.Reader("ID_Produkt_Vazany").ToString.ToInt32(-1), IDPartner).Sazba

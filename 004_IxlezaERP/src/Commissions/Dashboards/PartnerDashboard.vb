@@ -204,9 +204,9 @@ Namespace Commissions.Dashboards
                     Query &= vbCrLf & "		LEFT JOIN "
                     Query &= vbCrLf & "		v_KONTAKTY_Nazev Partneri on Partneri.id = doklady.ID_Kontakt   "
                     Query &= vbCrLf & "WHERE	Doklady.Datum >= " & SQLClient.Utils.DateTime.ToSQLDate(New Date(StartDate.Year, StartDate.Month, 1), True) & "  and  "
-                    Query &= vbCrLf & "		Commissions.IDBeneficiaryType = " & 3 & " and  "
+                    Query &= vbCrLf & "		Commissions.IDBeneficiaryType = " & BeneficiaryTypes.External & " and  "
                     Query &= vbCrLf & "		Commissions.IDBeneficiary = " & IDBeneficiary & " and   "
-                    Query &= vbCrLf & "		Doklady.ID_TypDokladu = " & 2 & "   "
+                    Query &= vbCrLf & "		Doklady.ID_TypDokladu = " & Documents.DocumentPosition.Issued & "   "
                     Command.CommandText = Query
                     Reader = Command.ExecuteReader
 
