@@ -112,10 +112,10 @@ Public Class Promotion
                                 ' The order is loaded again for every product reward.
                                 Dim CurrOrder As Documents.Orders.Customer.Order = Documents.Orders.OrderBase.NewCustomerOrderByID(IDOrder)
                                 Dim OrderCurrency As ncCulture.Currencies = CurrOrder.IDMenaCizi
-                                Dim OrderPartnerCurrency As ncCulture.Currencies = CurrOrder.IDPartner
+                                Dim OrderPartnerID As ncCulture.Currencies = CurrOrder.IDPartner
 
                                 '   prepocitava UnitPrice, odmena a zaroven Hodnota_Nakup sa musia ratat v mene dokladu
-                                Dim xRate As Culture.ExRates.ExchangeRate = Culture.ExRates.ExchangeRate.GetExRate(ncCulture.ExRates.ExRatePurposes.BuyDocs, OrderCurrency, OrderPartnerCurrency)
+                                Dim xRate As Culture.ExRates.ExchangeRate = Culture.ExRates.ExchangeRate.GetExRate(ncCulture.ExRates.ExRatePurposes.BuyDocs, OrderCurrency, OrderPartnerID)
                                 ' Conversion only happens when the order currency differs from the
                                 ' home currency; otherwise Reward.Price is used as is.
                                 If OrderCurrency <> Culture.Currency.Info.ID Then
