@@ -112,7 +112,7 @@ Public Class Promotion
                                 ' The order is loaded again for every product reward.
                                 Dim CurrOrder As Documents.Orders.Customer.Order = Documents.Orders.OrderBase.NewCustomerOrderByID(IDOrder)
                                 Dim OrderCurrency As ncCulture.Currencies = CurrOrder.IDMenaCizi
-                                Dim OrderPartnerID As ncCulture.Currencies = CurrOrder.IDPartner
+                                Dim OrderPartnerID As Integer = CurrOrder.IDPartner
 
                                 '   prepocitava UnitPrice, odmena a zaroven Hodnota_Nakup sa musia ratat v mene dokladu
                                 Dim xRate As Culture.ExRates.ExchangeRate = Culture.ExRates.ExchangeRate.GetExRate(ncCulture.ExRates.ExRatePurposes.BuyDocs, OrderCurrency, OrderPartnerID)
