@@ -643,9 +643,9 @@ Public Class Connector
           'Načtení dat
           While dr.Read()
 
-            ' bFound stays True while no match is known, so True means the entity is new and must
+            ' bNotFound stays True while no match is known, so True means the entity is new and must
             ' be created; the loop sets it False on a match.
-            Dim bFound As Boolean = True
+            Dim bNotFound As Boolean = True
 
             '#1 ------------------------------------------------------------------------------------------------------------------------------------------------------------------
             'Rozdělení dat Na jednotlivé řádky
@@ -654,12 +654,12 @@ Public Class Connector
               ' One linear scan per row; the first row seen for a drive order supplies its values,
               ' and later rows for it are ignored.
               If driveOrder.ID = dr("DriveOrderID").ToString.ToInt32(-1) Then
-                bFound = False
+                bNotFound = False
               End If
             Next
 
             'Pokud jsme to nenašli
-            If bFound Then
+            If bNotFound Then
               'Vyvtoření objektu
               Dim thisDriveOrder As DriveOrder
               Dim bAvoidTolls As Boolean = False
@@ -704,17 +704,17 @@ Public Class Connector
             '#2 ------------------------------------------------------------------------------------------------------------------------------------------------------------------
             'Rozdělení dat Na jednotlivé řádky
             '----------------------------------------------------------------------------------------------------------------------------------------------------------------------
-            bFound = True
+            bNotFound = True
             ' Route points are keyed by RoutePlanID; the first row of each point supplies its
             ' values.
             For Each point In points
               If point.ID = dr("RoutePlanID").ToString.ToInt32(-1) Then
-                bFound = False
+                bNotFound = False
               End If
             Next
 
             'Pokud jsme to nenašli
-            If bFound Then
+            If bNotFound Then
               'Vyvtoření objektu
               Dim thisRoutePoint As New RoutePoint() With {.ID = dr("RoutePlanID").ToString.ToInt32(-1),
                                                            .DriveOrderID = dr("RoutePlanDriveOrderID").ToString.ToInt32(-1),
@@ -733,15 +733,15 @@ Public Class Connector
             '#3 ------------------------------------------------------------------------------------------------------------------------------------------------------------------
             'Rozdělení dat Na jednotlivé řádky
             '----------------------------------------------------------------------------------------------------------------------------------------------------------------------
-            bFound = True
+            bNotFound = True
             For Each target In targets
               If target.ID = dr("TargetID").ToString.ToInt32(-1) Then
-                bFound = False
+                bNotFound = False
               End If
             Next
 
             'Pokud jsme to nenašli
-            If bFound Then
+            If bNotFound Then
               'Vyvtoření objektu
               Dim thisTarget As New RouteTarget() With {.ID = dr("TargetID").ToString.ToInt32(-1),
                                                         .RoutePointID = dr("TargetRoutePlanID").ToString.ToInt32(-1),
@@ -759,7 +759,7 @@ Public Class Connector
             '#4 ------------------------------------------------------------------------------------------------------------------------------------------------------------------
             'Rozdělení dat Na jednotlivé řádky
             '----------------------------------------------------------------------------------------------------------------------------------------------------------------------
-            bFound = True
+            bNotFound = True
             ' Documents are keyed by group type and group number, not by DocID, so several rows
             ' that lead to the same VAT document collapse into one Document. A row whose movement
             ' type is Ordered never counts as a match, so each such row adds its own Document.
@@ -773,12 +773,12 @@ Public Class Connector
                  Or (docGroupType = document.DocumentOfDelivery _
                      And docGroupNumber = document.DocNumber _
                      And Not docLogisticMovementType = LogisticMovementType.Ordered) Then
-                bFound = False
+                bNotFound = False
               End If
             Next
 
             'Pokud jsme to nenašli
-            If bFound Then
+            If bNotFound Then
               'Vyvtoření objektu
               Dim thisDocument As New Document() With {.RouteItemID = dr("RoutePlanItemID").ToString.ToInt32(-1),
                                                        .DocID = dr("DocID").ToString.ToInt32(-1),
@@ -801,7 +801,7 @@ Public Class Connector
             '#5 ------------------------------------------------------------------------------------------------------------------------------------------------------------------
             'Rozdělení dat Na jednotlivé řádky
             '----------------------------------------------------------------------------------------------------------------------------------------------------------------------
-            bFound = True
+            bNotFound = True
             ' Items are keyed by DocItemID alone; a row with DocItemID -1 counts as a match
             ' against any item already in the list.
             For Each documentItem In documentItems
@@ -809,12 +809,12 @@ Public Class Connector
 
               If (docItemCode = -1) Or
                  (documentItem.ID = docItemCode) Then
-                bFound = False
+                bNotFound = False
               End If
             Next
 
             'Pokud jsme to nenašli
-            If bFound Then
+            If bNotFound Then
               'Vyvtoření objektu
               Dim thisDocumentItem As New DocumentItem() With {.ID = dr("DocItemID").ToString.ToInt32(-1),
                                                                .DocumentID = dr("DocItemDocID").ToString.ToInt32(-1),
@@ -908,19 +908,19 @@ Public Class Connector
           'Načtení dat
           While dr.Read()
 
-            Dim bFound As Boolean = True
+            Dim bNotFound As Boolean = True
 
             '#1 ------------------------------------------------------------------------------------------------------------------------------------------------------------------
             'Rozdělení dat Na jednotlivé řádky
             '----------------------------------------------------------------------------------------------------------------------------------------------------------------------
             For Each driveOrder In driveOrders
               If driveOrder.ID = dr("DriveOrderID").ToString.ToInt32(-1) Then
-                bFound = False
+                bNotFound = False
               End If
             Next
 
             'Pokud jsme to nenašli
-            If bFound Then
+            If bNotFound Then
               'Vyvtoření objektu
               Dim thisDriveOrder As New DriveOrder(CInt(dr("DriveOrderID")),
                                                    CType(CInt(dr("DriveOrderConfirmationStatus")), NSCore.General.Confirmation.ConfirmationState),
@@ -933,15 +933,15 @@ Public Class Connector
             '#2 ------------------------------------------------------------------------------------------------------------------------------------------------------------------
             'Rozdělení dat Na jednotlivé řádky
             '----------------------------------------------------------------------------------------------------------------------------------------------------------------------
-            bFound = True
+            bNotFound = True
             For Each point In points
               If point.ID = dr("RoutePlanID").ToString.ToInt32(-1) Then
-                bFound = False
+                bNotFound = False
               End If
             Next
 
             'Pokud jsme to nenašli
-            If bFound Then
+            If bNotFound Then
               'Vyvtoření objektu
               Dim thisRoutePoint As New RoutePoint(CInt(dr("RoutePlanDriveOrderID")),
                                                    CInt(dr("RoutePlanID")),
@@ -953,15 +953,15 @@ Public Class Connector
             '#3 ------------------------------------------------------------------------------------------------------------------------------------------------------------------
             'Rozdělení dat Na jednotlivé řádky
             '----------------------------------------------------------------------------------------------------------------------------------------------------------------------
-            bFound = True
+            bNotFound = True
             For Each target In targets
               If target.ID = dr("TargetID").ToString.ToInt32(-1) Then
-                bFound = False
+                bNotFound = False
               End If
             Next
 
             'Pokud jsme to nenašli
-            If bFound Then
+            If bNotFound Then
               'Vyvtoření objektu
               Dim thisTarget As New RouteTarget(dr("TargetRoutePlanID").ToString.ToInt32(0),
                                                 dr("TargetID").ToString.ToInt32(-1),
@@ -981,7 +981,7 @@ Public Class Connector
             '#4 ------------------------------------------------------------------------------------------------------------------------------------------------------------------
             'Rozdělení dat Na jednotlivé řádky
             '----------------------------------------------------------------------------------------------------------------------------------------------------------------------
-            bFound = True
+            bNotFound = True
             For Each document In documents
               Dim docCode As Integer = dr("DocID").ToString.ToInt32(-1)
               Dim docGroupType As DocumentOfDelivery = CType(dr("DocItemDocGroupType").ToString.ToInt32(-1), DocumentOfDelivery)
@@ -992,12 +992,12 @@ Public Class Connector
               If docCode = -1 Or
                  (docGroupType = document.DocumentOfDelivery And
                   docGroupNumber = document.DocNumber) Then
-                bFound = False
+                bNotFound = False
               End If
             Next
 
             'Pokud jsme to nenašli
-            If bFound Then
+            If bNotFound Then
               'Vyvtoření objektu
               Dim thisDocument As New Document(dr("RoutePlanItemTargetID").ToString.ToInt32(-1),
                                                dr("RoutePlanItemID").ToString.ToInt32(-1),
@@ -1027,18 +1027,18 @@ Public Class Connector
             '#5 ------------------------------------------------------------------------------------------------------------------------------------------------------------------
             'Rozdělení dat Na jednotlivé řádky
             '----------------------------------------------------------------------------------------------------------------------------------------------------------------------
-            bFound = True
+            bNotFound = True
             For Each documentItem In documentItems
               Dim docItemCode As Integer = dr("DocItemID").ToString.ToInt32(-1)
 
               If docItemCode = -1 Or
                  documentItem.ID = docItemCode Then
-                bFound = False
+                bNotFound = False
               End If
             Next
 
             'Pokud jsme to nenašli
-            If bFound Then
+            If bNotFound Then
               'Vyvtoření objektu
               If dr("DocItemConfirmationID").ToString.ToInt32(-1) = -1 Then
                 Dim thisDocumentItem As New DocumentItem(dr("DocItemDocID").ToString.ToInt32(-1),
@@ -1217,16 +1217,16 @@ Public Class Connector
 
         If dr.HasRows Then
           While dr.Read()
-            Dim bFound As Boolean = True
+            Dim bNotFound As Boolean = True
             ' A device appears on one row per drive order; only its first row creates it.
             For Each item In allDevices
               If item.ID = dr("DeviceID").ToString.ToInt32(-1) Then
-                bFound = False
+                bNotFound = False
               End If
             Next
 
             'Pokud příslušný Ví příkaz nebyl nalezen
-            If bFound Then
+            If bNotFound Then
               'Vytvoří se objekt a přidá se do stromu
               Dim thisDevice As New LogisticDevice
               thisDevice.ID = dr("DeviceID").ToString.ToInt32(-1)
@@ -1236,17 +1236,17 @@ Public Class Connector
             End If
 
             'Pokud nebyl zařízení nalezeno
-            bFound = True
+            bNotFound = True
             ' Drive orders are keyed by DriveOrderID; each one appears once even if rows repeat
             ' it.
             For Each item In driveOrders
               If item.ID = dr("DriveOrderID").ToString.ToInt32(-1) Then
-                bFound = False
+                bNotFound = False
               End If
             Next
 
             'Pokud příslušný Ví příkaz nebyl nalezen
-            If bFound Then
+            If bNotFound Then
               'Vytvoří se objekt a přidá se do stromu
               Dim thisDriveOrder As New DriveOrder()
               thisDriveOrder.ID = dr("DriveOrderID").ToString.ToInt32(-1)
