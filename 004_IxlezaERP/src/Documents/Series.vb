@@ -100,7 +100,7 @@ Namespace Documents
                 Dim DocOrig As SeriesDocuments = DocType
 
                 Dim CurrentDate As DateTime = New Date(RequestedDate.Year, RequestedDate.Month, RequestedDate.Day, 0, 0, 0)
-                Dim Previous As New Date(RequestedDate.Year, RequestedDate.Month, RequestedDate.Day, 23, 59, 59)
+                Dim EndOfDay As New Date(RequestedDate.Year, RequestedDate.Month, RequestedDate.Day, 23, 59, 59)
 
                 Dim SerNum As Integer = 0
                 ' Taken before DocType may be remapped, so error messages name the type the caller
@@ -135,7 +135,7 @@ Namespace Documents
                     Using SQL As New Ixleza.ElvaLia.SQLClient.SQLCommand
                         Dim Rdr As SqlDataReader = Nothing
                         SQL.Parameters.AddWithValue("@Date", CurrentDate)
-                        SQL.Parameters.AddWithValue("@DateTo", Previous)
+                        SQL.Parameters.AddWithValue("@DateTo", EndOfDay)
                         SQL.CommandText = $"SELECT Count(ID) from GLOBAL_CiselneRady WHERE
                                                         ID_Typ={CInt(DocType)} AND 
                                                         isnull(SpecModeNumber,0) = {SerNum} AND 
