@@ -247,10 +247,10 @@ Namespace Marketing.Promotions
                     ' Partner row missing (Stav null, read as -1): the promotion is allowed only
                     ' when Potvrdit_Odberatele is 0. A partner row decides on its own: Stav 1
                     ' allows, Stav 2 blocks, and any other value falls to ELSE and blocks.
-                    _sqlPromotion &= vbCrLf & "               WHEN SKLAD_Produkty_Akce.Potvrdit_Odberatele=1 AND isnull(StavAkceOdberatel.Stav,-1) = " & -1 & " THEN 0  "
-                    _sqlPromotion &= vbCrLf & "               WHEN SKLAD_Produkty_Akce.Potvrdit_Odberatele=0 AND isnull(StavAkceOdberatel.Stav,-1) = " & -1 & " THEN 1  "
-                    _sqlPromotion &= vbCrLf & "               WHEN isnull(StavAkceOdberatel.Stav,-1) = " & 1 & " THEN 1  "
-                    _sqlPromotion &= vbCrLf & "               WHEN isnull(StavAkceOdberatel.Stav,-1) = " & 2 & " THEN 0  "
+                    _sqlPromotion &= vbCrLf & "               WHEN SKLAD_Produkty_Akce.Potvrdit_Odberatele=1 AND isnull(StavAkceOdberatel.Stav,-1) = " & StavAkce._NA & " THEN 0  "
+                    _sqlPromotion &= vbCrLf & "               WHEN SKLAD_Produkty_Akce.Potvrdit_Odberatele=0 AND isnull(StavAkceOdberatel.Stav,-1) = " & StavAkce._NA & " THEN 1  "
+                    _sqlPromotion &= vbCrLf & "               WHEN isnull(StavAkceOdberatel.Stav,-1) = " & StavAkce.Povoleno & " THEN 1  "
+                    _sqlPromotion &= vbCrLf & "               WHEN isnull(StavAkceOdberatel.Stav,-1) = " & StavAkce.Zakazano & " THEN 0  "
                     _sqlPromotion &= vbCrLf & vbTab & vbTab & vbTab & "ELSE 0 END as Povoleno "
                     _sqlPromotion &= vbCrLf & "FROM		SKLAD_Produkty_Akce with (nolock) "
 
@@ -358,7 +358,7 @@ Namespace Marketing.Promotions
                         _sqlPromotion &= vbCrLf & vbTab & vbTab & vbTab & vbTab & "WHEN Rewards.ID_Typ = 3 THEN '" & Replace(Translation.Translator.TranslateObject("Sleva"), "'", "''") & "' "
                         _sqlPromotion &= vbCrLf & vbTab & vbTab & vbTab & "END as RewardProductName, "
 
-                        _sqlPromotion &= vbCrLf & vbTab & vbTab & vbTab & "isnull(Rewards.ServiceItemApplication," & 0 & ")	as ServiceItemApplication, "
+                        _sqlPromotion &= vbCrLf & vbTab & vbTab & vbTab & "isnull(Rewards.ServiceItemApplication," & ItemConditioned.Reward.ServiceItemApplications.ApplyItem & ")	as ServiceItemApplication, "
                         _sqlPromotion &= vbCrLf & vbTab & vbTab & vbTab & "isnull(Rewards.DiscountPercent,0.0)		as RewardDiscountPercent, "
                         _sqlPromotion &= vbCrLf & vbTab & vbTab & vbTab & "isnull(Rewards.DiscountAmount,0.0)		as RewardDiscountAmount "
                         ' -------------------------------------------------------------------------
@@ -392,11 +392,11 @@ Namespace Marketing.Promotions
                         ' An empty IN () list would be invalid SQL.
                         _sqlPromotion &= vbCrLf & "where		Items.IDAkce in (" & sIDs & ") "
 
-                        If Accessibility <> 0 Then
+                        If Accessibility <> ItemConditioned.AccessibilityOptions.Anywhere Then
                             ' Items whose Accessible is null or 0 are always kept. Otherwise only
                             ' items matching this collection's option pass. When the option's
                             ' value is 0, items are not filtered by accessibility at all.
-                            _sqlPromotion &= vbCrLf & vbTab & vbTab & "AND isnull(Items.Accessible,0) in (" & 0 & "," & Accessibility & ") "
+                            _sqlPromotion &= vbCrLf & vbTab & vbTab & "AND isnull(Items.Accessible,0) in (" & ItemConditioned.AccessibilityOptions.Anywhere & "," & Accessibility & ") "
                         End If
 
                         cmd.CommandText = _sqlPromotion
