@@ -154,7 +154,7 @@ Public Class DeliveryNote
                                 "  FROM            DOKLADY_Polozky with (nolock) " & vbNewLine &
                                 "  LEFT JOIN       DOKLADY_Polozky_CustomInfo with (nolock) ON DOKLADY_Polozky_CustomInfo.ID_Polozka = DOKLADY_Polozky.ID " & vbNewLine &
                                 "  WHERE           DOKLADY_Polozky.ID_Prijemka=" & IDVydejka & " " & vbNewLine &
-                                "              AND DOKLADY_Polozky.ID_Typ=" & 1 & " " & vbNewLine &
+                                "              AND DOKLADY_Polozky.ID_Typ=" & DocumentItemType.Zbozi & " " & vbNewLine &
                                 "              AND ISNULL(DOKLADY_Polozky_CustomInfo.AlreadyAddedChainedItems, 0) = 0 "
 
                 ' Only lines with ID_Typ 1 that are not yet flagged AlreadyAddedChainedItems are

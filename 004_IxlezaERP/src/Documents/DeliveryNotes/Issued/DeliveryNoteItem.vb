@@ -340,14 +340,14 @@ Namespace Documents.DeliveryNotes.Issued
                     SqlString = "
 	UPDATE		DOKLADY_Polozky 
 	SET			
-				ID_Typ=" & 1 & ", 
+				ID_Typ=" & Orders.DocumentItemType.Zbozi & ", 
 				ID_Prijemka=" & IDVydejka & ", 
 				ID_Doklad=" & -1 & ", 
 				ID_Doklad_2=" & IDDoklad_Vydej & ", 
 				ID_DodaciList=" & -1 & ", 
 				ID_Produkt=" & IDProdukt & ", 
 				ID_SkladKarta=" & IDSkladKarta & ", 
-				ID_DruhPohybu=" & 2 & ", 
+				ID_DruhPohybu=" & DruhPohybu.Vydej & ", 
 				ID_MJednotka=" & IDMJednotka & ", 
 				ID_Vyrobek=" & IDVyrobek & ", 
 				ID_PolozkaZdroj = " & IDParentItem & " , 
@@ -605,7 +605,7 @@ Namespace Documents.DeliveryNotes.Issued
                     SQLString &= "ID_Produkt = " & IDSluzba & ", "                       ' Service ID
 
                     SQLString &= "ID_Prijemka = " & IDVydejka & ", "
-                    SQLString &= "ID_DruhPohybu = " & 2 & ", "
+                    SQLString &= "ID_DruhPohybu = " & DruhPohybu.Vydej & ", "
 
                     SQLString &= "ID_MJednotka = " & IDJednotka_Doklad & ", "                       ' Service Standard Unit
 
@@ -690,7 +690,7 @@ Namespace Documents.DeliveryNotes.Issued
                     SQLString &= "Cena_MJ_Nakupni = 0.0, "
                     SQLString &= "Je_Zaokrouhleni = 0, "
                     ' ID_Typ is 1 for stock lines, 2 for service lines and 7 for text lines.
-                    SQLString &= "ID_Typ = " & 2 & ", "
+                    SQLString &= "ID_Typ = " & Orders.DocumentItemType.Sluzba & ", "
                     SQLString &= "ID_Pripad = -1 "
 
                     SQLString &= "WHERE      ID=" & newIDItem
@@ -774,7 +774,7 @@ Namespace Documents.DeliveryNotes.Issued
                     SQLString &= "ID_Produkt = " & (-1) & ", "                       ' Service ID
 
                     SQLString &= "ID_Prijemka = " & IDVydejka & ", "
-                    SQLString &= "ID_DruhPohybu = " & 2 & ", "
+                    SQLString &= "ID_DruhPohybu = " & DruhPohybu.Vydej & ", "
 
                     SQLString &= "ID_MJednotka = " & IDJednotka_Doklad & ", "                       ' Service Standard Unit
                     ' ID_ASTKarta holds the parent item's product ID.
@@ -850,7 +850,7 @@ Namespace Documents.DeliveryNotes.Issued
                     SQLString &= "DPHSazba = " & baseVatRate.ToSQLFormat & ", "
                     SQLString &= "Cena_MJ_Nakupni = 0.0, "
                     SQLString &= "Je_Zaokrouhleni = 0, "
-                    SQLString &= "ID_Typ = " & 7 & ", "
+                    SQLString &= "ID_Typ = " & Orders.DocumentItemType.Ostatni & ", "
                     SQLString &= "ID_Pripad = -1 "
 
                     SQLString &= "WHERE      ID=" & iDVydavka

@@ -115,13 +115,13 @@ Namespace Documents.DeliveryNotes.Received
                     ' give Cena_Celkem 50. Discounts, VAT and costs are written as 0, and the item
                     ' is marked as received into stock.
                     CMD.CommandText = "UPDATE     DOKLADY_Polozky " & _
-"SET        ID_Typ=" & 1 & "," & _
+"SET        ID_Typ=" & Orders.DocumentItemType.Zbozi & "," & _
 "            ID_Prijemka=" & IDPrijemka & "," & _
 "            ID_Doklad=" & -1 & "," & _
 "            ID_DodaciList=" & -1 & "," & _
 "            ID_Produkt=" & IDProdukt & "," & _
 "            ID_SkladKarta=" & IDSkladKarta & "," & _
-"            ID_DruhPohybu=" & 1 & "," & _
+"            ID_DruhPohybu=" & DruhPohybu.Prijem & "," & _
 "            ID_MJednotka=" & IDMJednotka & "," & _
 "            Mnozstvi_Prijem=" & Utils.Numeric.ToSQLFormat(Mnozstvi) & "," & _
 "            Cizi_Nazev=''," & _
