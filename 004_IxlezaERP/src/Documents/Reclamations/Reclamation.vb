@@ -867,10 +867,10 @@ Namespace Documents.Reclamations
                 c.ProductNotSet = True
             End If
             If HasElectroPart() Then
-                If Me.ELECTRO_DefectDescriptionFlag = 0 Then
+                If Me.ELECTRO_DefectDescriptionFlag = Ixleza.ERP.Documents.Reclamations.ELECTRO_DefectDescriptionFlag._None Then
                     c.ELECTRO_DefectDescriptionNotSet = True
                 End If
-                If Me.ELECTRO_DefectAppearingFlag = 0 Then
+                If Me.ELECTRO_DefectAppearingFlag = Ixleza.ERP.Documents.Reclamations.ELECTRO_DefectAppearingFlag._None Then
                     c.ELECTRO_DefectAppearingNotSet = True
                 End If
             End If

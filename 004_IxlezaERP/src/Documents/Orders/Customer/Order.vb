@@ -62,7 +62,7 @@ Namespace Documents.Orders.Customer
                     ' -1 is the read default, and the NewOrderSetEntireOnly setting then decides.
                     ' A stored 2 means EntireOnly, and any other value means Immediately.
                     If od = -1 Then Return If(Configuration(Of Config.Global.Documents.Output).O().NewOrderSetEntireOnly, Customer.OrderExpeditionStart.EntireOnly, Customer.OrderExpeditionStart.Immediately)
-                    If od = 2 Then Return Customer.OrderExpeditionStart.EntireOnly
+                    If od = Customer.OrderExpeditionStart.EntireOnly Then Return Customer.OrderExpeditionStart.EntireOnly
                     Return Customer.OrderExpeditionStart.Immediately
                 End Using
             End Get
