@@ -1432,7 +1432,7 @@ Public Class Connector
 
         mr.ResponseStatus = New ResponseStatus(MethodResponseStatus.OK)
 
-        If targetStatus = 0 Then
+        If targetStatus = NSCore.Logistics.CustomerConfirmationStates.Unconfirmed Then
           mr.ResponseValue = False
         Else
           mr.ResponseValue = True

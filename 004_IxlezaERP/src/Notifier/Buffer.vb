@@ -61,7 +61,7 @@ Namespace Notifier
                 Using Command As New NSCore.SQLClient.SQLCommand
                     'smazání původních stavů notifikací
                     If Recreate Then Command.CommandText &=
-                        "DELETE NOTIFIER_Statuses WHERE IDDocument=" & IDDocument & " And IDDocumentType=" & 1 & " " & vbNewLine
+                        "DELETE NOTIFIER_Statuses WHERE IDDocument=" & IDDocument & " And IDDocumentType=" & NotifiedDocument.CustomerOrder & " " & vbNewLine
                     Command.CommandText &=
                         "EXEC sp_NOTIFIER_ProcessOrder " & IDDocument
                     Command.ExecuteNonQuery(3)
