@@ -29,7 +29,7 @@ Namespace Logistics
             ' The JSON is built by hand and LicenseID goes in unquoted, so it has to render as a
             ' number for the body to stay valid.
             postData.Append(" ""licenseID"": " + Config.Configuration(Of Global.Ixleza.ERP.Config.Global.Logistics.RoutePlanner).O.LicenseID.ToString + ", ")
-            postData.Append(" ""itemType"": " + Convert.ToInt32(CInt(itemPricingType)).ToString + ", ")
+            postData.Append(" ""itemType"": " + CInt(itemPricingType).ToString + ", ")
             postData.Append(" ""quantity"":" + quantity.ToString)
             postData.Append("}")
 

@@ -712,9 +712,9 @@ Namespace Marketing.Promotions
                                                         rdr("IsAccepted").ToString.ToInt32() = 1,
                                                         rdr("IsRefused").ToString.ToInt32() = 1,
                                                         rdr("IsTemporary").ToString.ToInt32() = 1,
-                                                        CDbl(rdr("Qty").ToString.ToDouble()),
+                                                        rdr("Qty").ToString.ToDouble(),
                                                         CInt(rdr("QtyPromoItem").ToString.ToDouble()),
-                                                        CDbl(rdr("TotalAmount").ToString.ToDouble()))
+                                                        rdr("TotalAmount").ToString.ToDouble())
                         Me.ExhaustedItems.Add(oItem.ID, oItem)
 
                     End While

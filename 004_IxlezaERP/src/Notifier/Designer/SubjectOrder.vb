@@ -85,7 +85,7 @@ Public Class SubjectOrder
         ' Only the first row is read.
         If cmd.Read Then
           'Hlavička
-          SetConstantText(MarkerIDs.OrderID, cmd.Reader("OrderID", CInt(-1)).ToString.ToInt32)
+          SetConstantText(MarkerIDs.OrderID, cmd.Reader("OrderID", -1).ToString.ToInt32)
           SetConstantText(MarkerIDs.OrderNumber, cmd.Reader("OrderNumber", "").ToString.Trim)
           SetConstantText(MarkerIDs.OrderDate, cmd.ReadDateTime("OrderDate", Nothing).ToString(DateTime.ShortDate))
           SetConstantText(MarkerIDs.OrderNote, cmd.Reader("OrderNote", "").ToString.Trim)
@@ -166,7 +166,7 @@ Public Class SubjectOrder
         While cmd.Read
           ' A new list for each line, so the items do not share values.
           Dim MarkerIDsWithValues As New SortedList(Of MarkerIDs, String)
-          MarkerIDsWithValues.Add(MarkerIDs.OrderItemID, cmd.ReadInt32("OrderItemID", CInt(-1)).ToString.ToInt32)
+          MarkerIDsWithValues.Add(MarkerIDs.OrderItemID, cmd.ReadInt32("OrderItemID", -1).ToString.ToInt32)
           MarkerIDsWithValues.Add(MarkerIDs.OrderItemCode, cmd.Reader("ProductGroupCode", "").ToString.Trim)
           MarkerIDsWithValues.Add(MarkerIDs.OrderItemBrandName, cmd.Reader("ProductGroupBrandName", "").ToString.Trim)
           MarkerIDsWithValues.Add(MarkerIDs.OrderItemName, cmd.Reader("ProductGroupName", "").ToString.Trim)
@@ -189,7 +189,7 @@ Public Class SubjectOrder
           SubjectOrderItem.FillConstantsByConstants(MarkerIDsWithValues)
           ' Same ID as the OrderItemID marker. A repeated ID throws here and ends the loop through
           ' the catch.
-          OrderItems.Add(cmd.Reader("OrderItemID", CInt(-1)).ToString.ToInt32, SubjectOrderItem)
+          OrderItems.Add(cmd.Reader("OrderItemID", -1).ToString.ToInt32, SubjectOrderItem)
         End While
       End Using
     Catch ex As Exception

@@ -38,9 +38,9 @@ Public Class SubjectPartner
 	WHERE		PartnerBranch.ID = " & SubjectID & " 
 	 "
           If cmd.Read Then
-            SetConstantText(MarkerIDs.PartnerID, cmd.Reader("PartnerID", CInt(-1)).ToString.ToInt32)
+            SetConstantText(MarkerIDs.PartnerID, cmd.Reader("PartnerID", -1).ToString.ToInt32)
             SetConstantText(MarkerIDs.PartnerName, cmd.Reader("PartnerName", "").ToString.Trim)
-            SetConstantText(MarkerIDs.PartnerBranchID, cmd.Reader("PartnerBranchID", CInt(-1)).ToString.ToInt32)
+            SetConstantText(MarkerIDs.PartnerBranchID, cmd.Reader("PartnerBranchID", -1).ToString.ToInt32)
             SetConstantText(MarkerIDs.PartnerBranchName, cmd.Reader("PartnerBranchName", "").ToString.Trim)
           End If
         End Using

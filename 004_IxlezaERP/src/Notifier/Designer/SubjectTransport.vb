@@ -59,7 +59,7 @@ Namespace Notifier.Designer
 							' The method constants are set before the pickup lookup, so they are
 							' kept if that lookup fails. Each Fill method catches its own errors.
 							SetConstantText(MarkerIDs.TransportID, CStr(oDb.Reader("TransportID", "-1").ToString().ToInt32()))
-							SetConstantText(MarkerIDs.TransportName, CStr(oDb.Reader("TransportName").ToString().Trim()))
+							SetConstantText(MarkerIDs.TransportName, oDb.Reader("TransportName").ToString().Trim())
 
 							' A NULL PickupTypeID reads as -1. Types without a case here fill no
 							' pickup-point markers.
@@ -109,10 +109,10 @@ Namespace Notifier.Designer
 
 						If oDb.Read() Then
 							SetConstantText(MarkerIDs.TransportZasilkovnaID, CStr(oDb.Reader("ID", "-1").ToString().ToInt32()))
-							SetConstantText(MarkerIDs.TransportZasilkovnaName, CStr(oDb.Reader("Name", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportZasilkovnaStreet, CStr(oDb.Reader("Street", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportZasilkovnaCity, CStr(oDb.Reader("City", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportZasilkovnaURL, CStr(oDb.Reader("URL", "").ToString().Trim()))
+							SetConstantText(MarkerIDs.TransportZasilkovnaName, oDb.Reader("Name", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportZasilkovnaStreet, oDb.Reader("Street", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportZasilkovnaCity, oDb.Reader("City", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportZasilkovnaURL, oDb.Reader("URL", "").ToString().Trim())
 						End If
 					End Using
 				Catch ex As Exception
@@ -145,14 +145,14 @@ Namespace Notifier.Designer
 
 						If oDb.Read() Then
 							SetConstantText(MarkerIDs.TransportSystemBranchID, CStr(oDb.Reader("ID", "-1").ToString().ToInt32()))
-							SetConstantText(MarkerIDs.TransportSystemBranchName, CStr(oDb.Reader("Name", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportSystemBranchStreet, CStr(oDb.Reader("Street", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportSystemBranchCity, CStr(oDb.Reader("City", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportSystemBranchZipCode, CStr(oDb.Reader("ZipCode", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportSystemBranchCountry, CStr(oDb.Reader("Country", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportSystemBranchPhoneNumber, CStr(oDb.Reader("PhoneNumber", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportSystemBranchEmail, CStr(oDb.Reader("Email", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportSystemBranchURL, CStr(oDb.Reader("URL", "").ToString().Trim()))
+							SetConstantText(MarkerIDs.TransportSystemBranchName, oDb.Reader("Name", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportSystemBranchStreet, oDb.Reader("Street", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportSystemBranchCity, oDb.Reader("City", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportSystemBranchZipCode, oDb.Reader("ZipCode", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportSystemBranchCountry, oDb.Reader("Country", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportSystemBranchPhoneNumber, oDb.Reader("PhoneNumber", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportSystemBranchEmail, oDb.Reader("Email", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportSystemBranchURL, oDb.Reader("URL", "").ToString().Trim())
 							' The store query has no opening hours, so the marker is set to empty
 							' text.
 							SetConstantText(MarkerIDs.TransportSystemBranchOpeningHours, "")
@@ -180,10 +180,10 @@ Namespace Notifier.Designer
 
 						If oDb.Read() Then
 							SetConstantText(MarkerIDs.TransportBalikovnaID, CStr(oDb.Reader("ID", "-1").ToString().ToInt32()))
-							SetConstantText(MarkerIDs.TransportBalikovnaName, CStr(oDb.Reader("Name", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportBalikovnaStreet, CStr(oDb.Reader("Street", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportBalikovnaCity, CStr(oDb.Reader("City", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportBalikovnaZipCode, CStr(oDb.Reader("ZipCode", "").ToString().Trim()))
+							SetConstantText(MarkerIDs.TransportBalikovnaName, oDb.Reader("Name", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportBalikovnaStreet, oDb.Reader("Street", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportBalikovnaCity, oDb.Reader("City", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportBalikovnaZipCode, oDb.Reader("ZipCode", "").ToString().Trim())
 							' The query has no opening hours, so the marker is set to empty text.
 							SetConstantText(MarkerIDs.TransportBalikovnaOpeningHours, "")
 						End If
@@ -212,14 +212,14 @@ Namespace Notifier.Designer
 
 						If oDb.Read() Then
 							SetConstantText(MarkerIDs.TransportDPDID, CStr(oDb.Reader("ID", "-1").ToString().ToInt32()))
-							SetConstantText(MarkerIDs.TransportDPDName, CStr(oDb.Reader("Name", "").ToString().Trim()))
+							SetConstantText(MarkerIDs.TransportDPDName, oDb.Reader("Name", "").ToString().Trim())
 							' Trim drops the joining space when the number is empty, for example
 							' 'Main ' becomes 'Main'.
-							SetConstantText(MarkerIDs.TransportDPDStreet, CStr(oDb.Reader("Street", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportDPDCity, CStr(oDb.Reader("City", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportDPDZipCode, CStr(oDb.Reader("ZipCode", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportDPDPhoneNumber, CStr(oDb.Reader("PhoneNumber", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportDPDEmail, CStr(oDb.Reader("Email", "").ToString().Trim()))
+							SetConstantText(MarkerIDs.TransportDPDStreet, oDb.Reader("Street", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportDPDCity, oDb.Reader("City", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportDPDZipCode, oDb.Reader("ZipCode", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportDPDPhoneNumber, oDb.Reader("PhoneNumber", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportDPDEmail, oDb.Reader("Email", "").ToString().Trim())
 							' The query has no opening hours, so the marker is set to empty text.
 							SetConstantText(MarkerIDs.TransportDPDOpeningHours, "")
 						End If
@@ -245,13 +245,13 @@ Namespace Notifier.Designer
 	"
 						If oDb.Read() Then
 							SetConstantText(MarkerIDs.TransportInPostID, CStr(oDb.Reader("ID", -1).ToString().ToInt32()))
-							SetConstantText(MarkerIDs.TransportInPostName, CStr(oDb.Reader("Name", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportInPostStreet, CStr(oDb.Reader("Street", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportInPostCity, CStr(oDb.Reader("City", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportInPostZipCode, CStr(oDb.Reader("ZipCode", "").ToString().Trim()))
+							SetConstantText(MarkerIDs.TransportInPostName, oDb.Reader("Name", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportInPostStreet, oDb.Reader("Street", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportInPostCity, oDb.Reader("City", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportInPostZipCode, oDb.Reader("ZipCode", "").ToString().Trim())
 							' InPost and PPL are the pickup sources whose opening hours marker is
 							' filled from the database.
-							SetConstantText(MarkerIDs.TransportInPostOpeningHours, CStr(oDb.Reader("OpeningTime", "").ToString().Trim()))
+							SetConstantText(MarkerIDs.TransportInPostOpeningHours, oDb.Reader("OpeningTime", "").ToString().Trim())
 						End If
 					End Using
 				Catch ex As Exception
@@ -276,11 +276,11 @@ Namespace Notifier.Designer
 	"
 						If oDb.Read() Then
 							SetConstantText(MarkerIDs.TransportPPLID, CStr(oDb.Reader("ID", -1).ToString().ToInt32()))
-							SetConstantText(MarkerIDs.TransportPPLName, CStr(oDb.Reader("Name", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportPPLStreet, CStr(oDb.Reader("Street", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportPPLCity, CStr(oDb.Reader("City", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportPPLZipCode, CStr(oDb.Reader("ZipCode", "").ToString().Trim()))
-							SetConstantText(MarkerIDs.TransportPPLOpeningHours, CStr(oDb.Reader("OpeningTime", "").ToString().Trim()))
+							SetConstantText(MarkerIDs.TransportPPLName, oDb.Reader("Name", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportPPLStreet, oDb.Reader("Street", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportPPLCity, oDb.Reader("City", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportPPLZipCode, oDb.Reader("ZipCode", "").ToString().Trim())
+							SetConstantText(MarkerIDs.TransportPPLOpeningHours, oDb.Reader("OpeningTime", "").ToString().Trim())
 						End If
 					End Using
 				Catch ex As Exception
