@@ -390,8 +390,8 @@ Public Class Connector
 				" & CType(MovementDocType.SpecialPointAdd, Integer) & "	AS DocItemLogisticMovementType, 
 				" & SQLTranslator.TSQLLogisticMovementType(CType(MovementDocType.SpecialPointAdd, Integer), "") & "	AS DocItemLogisticMovementTypeText, 
 				0																		AS DocItemUseVATDoc, 
-				" & CType(-1, Integer) & "				AS DocItemDocGroupType, 
-				" & SQLTranslator.TSQLLogisticDocumentOfDelivery(CType(-1, Integer), "") & "	AS DocItemDocGroupTypeText, 
+				" & CType(DocumentOfDelivery._NA, Integer) & "				AS DocItemDocGroupType, 
+				" & SQLTranslator.TSQLLogisticDocumentOfDelivery(CType(DocumentOfDelivery._NA, Integer), "") & "	AS DocItemDocGroupTypeText, 
 				-1																		AS DocItemDocGroupPaymentID, 
 				'<?>'																	AS DocItemDocGroupPaymentText, 
 				''																		AS DocItemDocGroupNumber 
