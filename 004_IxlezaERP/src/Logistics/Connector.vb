@@ -1712,7 +1712,7 @@ Public Class Connector
 
         cmd.AddParameter("@ID", SqlDbType.Int, PointID)
 
-        Dim targetCount As Integer = cmd.ScalarInt32().ToString.ToInt32()
+        Dim targetCount As Integer = cmd.ScalarInt32()
 
         If targetCount > 0 Then
           mr.ResponseStatus = New ResponseStatus(MethodResponseStatus.OK)

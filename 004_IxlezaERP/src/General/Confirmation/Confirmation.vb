@@ -342,7 +342,7 @@ Namespace General.Confirmation
                                     vbCrLf & "										) " &
                                     vbCrLf & "					), -1) "
 
-                    Return cmd.ScalarInt32.ToString().ToInt32(-1) > 0
+                    Return cmd.ScalarInt32 > 0
                 End Using
             Catch ex As Exception
                 Logger.LogEx(ex, System.Reflection.MethodInfo.GetCurrentMethod())
@@ -365,7 +365,7 @@ Namespace General.Confirmation
                                     vbCrLf & "							WHERE		ID = " & ConnectedID & " " &
                                     vbCrLf & "						) "
 
-                    Return cmd.ScalarInt32.ToString().ToInt32(-1)
+                    Return cmd.ScalarInt32
                 End Using
             Catch ex As Exception
                 Logger.LogEx(ex, System.Reflection.MethodInfo.GetCurrentMethod())

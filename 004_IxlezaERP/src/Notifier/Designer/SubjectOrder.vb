@@ -166,7 +166,7 @@ Public Class SubjectOrder
         While cmd.Read
           ' A new list for each line, so the items do not share values.
           Dim MarkerIDsWithValues As New SortedList(Of MarkerIDs, String)
-          MarkerIDsWithValues.Add(MarkerIDs.OrderItemID, cmd.ReadInt32("OrderItemID", -1).ToString.ToInt32)
+          MarkerIDsWithValues.Add(MarkerIDs.OrderItemID, cmd.ReadInt32("OrderItemID", -1))
           MarkerIDsWithValues.Add(MarkerIDs.OrderItemCode, cmd.Reader("ProductGroupCode", "").ToString.Trim)
           MarkerIDsWithValues.Add(MarkerIDs.OrderItemBrandName, cmd.Reader("ProductGroupBrandName", "").ToString.Trim)
           MarkerIDsWithValues.Add(MarkerIDs.OrderItemName, cmd.Reader("ProductGroupName", "").ToString.Trim)
