@@ -179,9 +179,7 @@ Public Class Invoice
                                          " WHERE " &
                                          "     ID_Doklad = " & ID &
                                          " " & vbTab & vbTab & vbTab & If(IncludeTemporary = False, " AND isnull(IsTemporary,0)=0 ", "") & " "
-                    Dim dbl_Castka = CmdSQL.ScalarDouble
-
-                    Return dbl_Castka
+                    Return CmdSQL.ScalarDouble
                 Catch ex As Exception
                     Logger.LogEx(ex, MethodBase.GetCurrentMethod())
                     ' Errors read as nothing paid.
@@ -205,9 +203,7 @@ Public Class Invoice
                                          " WHERE " &
                                          "     ID_Doklad = " & ID &
                                          " " & vbTab & vbTab & vbTab & If(IncludeTemporary = False, " AND isnull(IsTemporary,0)=0 ", "") & " "
-                    Dim dbl_Castka = CmdSQL.ScalarDouble
-
-                    Return dbl_Castka
+                    Return CmdSQL.ScalarDouble
                 Catch ex As Exception
                     Logger.LogEx(ex, MethodBase.GetCurrentMethod())
                     Return 0.0

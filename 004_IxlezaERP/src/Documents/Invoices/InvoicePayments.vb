@@ -29,8 +29,7 @@ Public Class InvoicePayments
                     ' Correction and cash-out entries are excluded. With no qualifying payment,
                     ' the current server time is returned.
                     Command.CommandText = "SELECT isnull(MAX(Datum),getdate()) as Datum from DOKLADY_Uhrady with (nolock) WHERE ID_Doklad=" & IDDocument & " AND ID_Uhrada_Typ not in (" & DocumentPosition.UhradaKorekce & ", " & DocumentPosition.UhradaCashOut & ") "
-                    Dim DatumPoslednihoPrijmu = Command.ScalarDate
-                    Return DatumPoslednihoPrijmu
+                    Return Command.ScalarDate
                 End Using
             Catch ex As Exception
                 Logger.LogEx(ex, MethodBase.GetCurrentMethod())

@@ -17,8 +17,7 @@ Namespace Documents.Orders.Customer
                 Using SQL As New SQLCommand
                     Try
                         SQL.CommandText = "SELECT Adresa_ODB_Nazev FROM OBJEDNAVKY with (nolock) WHERE ID= " & ID
-                        Dim odberatel As String = SQL.ScalarString
-                        Return odberatel
+                        Return SQL.ScalarString
                     Catch ex As Exception
                         Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod) : Return ""
                     End Try
