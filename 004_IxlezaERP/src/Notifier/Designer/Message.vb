@@ -92,8 +92,7 @@ Public Class Message
             Me._Subjects(SubjectTypes.SystemBranch).ReInit(SystemBranchID, -1, Nothing)
         Else
             ' Ulož
-            Dim s As New SubjectSystemBranch(SystemBranchID)
-            Me._Subjects.Add(SubjectTypes.SystemBranch, s)
+            Me._Subjects.Add(SubjectTypes.SystemBranch, New SubjectSystemBranch(SystemBranchID))
         End If
 
 
@@ -105,8 +104,7 @@ Public Class Message
             Me._Subjects(SubjectTypes.Order).ReInit(OrderID, -1, Nothing)
         Else
             ' Ulož
-            Dim s As New SubjectOrder(OrderID)
-            Me._Subjects.Add(SubjectTypes.Order, s)
+            Me._Subjects.Add(SubjectTypes.Order, New SubjectOrder(OrderID))
         End If
 
     End Sub
@@ -117,8 +115,7 @@ Public Class Message
             Me._Subjects(SubjectTypes.OrderItem).ReInit(-1, -1, Nothing)
         Else
             ' Ulož
-            Dim s As New SubjectOrderItem()
-            Me._Subjects.Add(SubjectTypes.OrderItem, s)
+            Me._Subjects.Add(SubjectTypes.OrderItem, New SubjectOrderItem())
         End If
 
     End Sub
@@ -129,8 +126,7 @@ Public Class Message
             Me._Subjects(SubjectTypes.Partner).ReInit(PartnerBranchID, -1, Nothing)
         Else
             ' Ulož
-            Dim s As New SubjectPartner(PartnerBranchID)
-            Me._Subjects.Add(SubjectTypes.Partner, s)
+            Me._Subjects.Add(SubjectTypes.Partner, New SubjectPartner(PartnerBranchID))
         End If
 
 
@@ -142,8 +138,7 @@ Public Class Message
             Me._Subjects(SubjectTypes.Transport).ReInit(TransportID, PickupPlaceID, Nothing)
         Else
             ' Ulož
-            Dim s As New SubjectTransport(TransportID, PickupPlaceID)
-            Me._Subjects.Add(SubjectTypes.Transport, s)
+            Me._Subjects.Add(SubjectTypes.Transport, New SubjectTransport(TransportID, PickupPlaceID))
         End If
 
     End Sub
@@ -225,8 +220,7 @@ Public Class Message
 
         Else
             ' Ulož
-            Dim s As New ServiceEmail(Enabled, Text, Title)
-            Me.ChannelSpecificContent.Add(NotificationChannels.Email, s)
+            Me.ChannelSpecificContent.Add(NotificationChannels.Email, New ServiceEmail(Enabled, Text, Title))
         End If
 
 
@@ -239,8 +233,7 @@ Public Class Message
 
         Else
             ' Ulož
-            Dim s As New MessageContentSMS(Enabled, Text)
-            Me.ChannelSpecificContent.Add(NotificationChannels.SMS, s)
+            Me.ChannelSpecificContent.Add(NotificationChannels.SMS, New MessageContentSMS(Enabled, Text))
         End If
 
 
@@ -253,8 +246,7 @@ Public Class Message
 
         Else
             ' Ulož
-            Dim s As New MessageContentSMS(Enabled, Text)
-            Me.ChannelSpecificContent.Add(NotificationChannels.Viber, s)
+            Me.ChannelSpecificContent.Add(NotificationChannels.Viber, New MessageContentSMS(Enabled, Text))
         End If
 
 
