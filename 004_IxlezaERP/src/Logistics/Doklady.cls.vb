@@ -6,7 +6,7 @@ Public Class Doklady
     ''' True only when the document resolves to a positive transport ID or group. Any other DocType
     ''' leaves DopravaID at -1, so the result is False. Errors are logged and also give False.
     ''' </summary>
-    Public Shared Function PlanButtonEnabled(DocID As Integer, DocType As Ixleza.ElvaLia.Logistics.DocType, Optional PlanDocType As Ixleza.ElvaLia.Logistics.PlanDocType = -1) As Boolean
+    Public Shared Function PlanButtonEnabled(DocID As Integer, DocType As Ixleza.ElvaLia.Logistics.DocType, Optional PlanDocType As Ixleza.ElvaLia.Logistics.PlanDocType = Ixleza.ElvaLia.Logistics.PlanDocType.None) As Boolean
         Using SQL As New NSCore.SQLClient.SQLCommand
             Try
 

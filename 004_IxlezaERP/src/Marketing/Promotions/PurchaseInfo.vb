@@ -23,7 +23,7 @@ Namespace Marketing.Promotions
         ''' The constructor assigns every field, so these initial values are never seen on an
         ''' instance.
         ''' </summary>
-        Private _Currency As Currencies = -1
+        Private _Currency As Currencies = Currencies._notset
         Private _ExRate As Double = 1
 
         Public ReadOnly Property ID As Integer

@@ -24,7 +24,7 @@ Public Class Message
             Return Me._Language
         End Get
     End Property
-    Private _Language As NSCore.Culture.Languages = -1
+    Private _Language As NSCore.Culture.Languages = NSCore.Culture.Languages._NA
     Public ReadOnly Property Subjects() As SortedList(Of SubjectTypes, SubjectBase)
         Get
             Return Me._Subjects

@@ -67,7 +67,7 @@ Namespace Documents.Orders.Customer
                 End Get
             End Property
 
-            Private _UnitPriceCurrency As NSCore.Culture.Currencies = -1
+            Private _UnitPriceCurrency As NSCore.Culture.Currencies = NSCore.Culture.Currencies._notset
             Public ReadOnly Property UnitPriceCurrency As NSCore.Culture.Currencies
                 Get
                     Return _UnitPriceCurrency
