@@ -10,7 +10,7 @@ Namespace Ecommerce.Sitemap
     Public Class Configuration
         Inherits ConfigurationBase
 
-        Dim iURLLanguage As Ixleza.ElvaLia.Culture.Languages = 0
+        Dim iURLLanguage As Ixleza.ElvaLia.Culture.Languages = Ixleza.ElvaLia.Culture.Languages.cs
         Dim iWebBranch As Integer = -1
 
         <System.ComponentModel.ReadOnly(True),
