@@ -340,7 +340,7 @@ Public Class Locking
 
                     ' Locking one branch never sets the summary to 0; it ends as 1 or 2.
                     Dim Zamek As Integer = 1
-                    Dim PocetPobocek As Integer = Company.Branch.BranchListOfCompany.Count - 1 'N-1 kvůli prázdnému stredisku
+                    Dim PocetPobocek As Integer = Company.Branch.BranchListOfCompany.Count - 1 'N-1: ostatní střediska bez zamykaného, jehož řádek dotaz níže vynechává (ID<>IDUzamek)
                     Dim PocetUzamcenychPobocek As Integer = 0
 
                     Command.CommandText = "SELECT isNull(Zamek_Doklady,0) as Zamek FROM PERIODY_Uzamceni WHERE Rok=" & Y & " AND Mesic=" & M & " AND ID<>" & IDUzamek & " AND isNull(ID_Stredisko,0)>0"
