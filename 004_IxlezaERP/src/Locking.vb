@@ -28,7 +28,7 @@ Public Class Locking
                             Command.CommandText &= "FROM DOKLADY_Uhrady with (nolock)  "
                             Command.CommandText &= "LEFT JOIN DOKLADY with (nolock) ON DOKLADY.ID=DOKLADY_Uhrady.ID_Doklad  "
                             Command.CommandText &= "WHERE DOKLADY_Uhrady.ID=" & ID
-                            StredID = CInt(Command.ScalarInt32())
+                            StredID = Command.ScalarInt32()
 
                         Case LockingAgendaType.PrijmovyDoklad
                             Command.CommandText = ""
@@ -37,7 +37,7 @@ Public Class Locking
                             Command.CommandText &= "FROM DOKLADY_PrijmoveDoklady with (nolock) "
                             Command.CommandText &= "LEFT JOIN DOKLADY with (nolock) ON DOKLADY.ID=DOKLADY_PrijmoveDoklady.ID_Doklad "
                             Command.CommandText &= "WHERE DOKLADY_PrijmoveDoklady.ID=" & ID
-                            StredID = CInt(Command.ScalarInt32())
+                            StredID = Command.ScalarInt32()
                         Case LockingAgendaType.DokladyPolozky
                             Command.CommandText = ""
                             Command.CommandText &= "SELECT  "
@@ -45,7 +45,7 @@ Public Class Locking
                             Command.CommandText &= "FROM DOKLADY_Polozky with (nolock) "
                             Command.CommandText &= "LEFT JOIN DOKLADY with (nolock) ON DOKLADY.ID=DOKLADY_Polozky.ID_Doklad "
                             Command.CommandText &= "WHERE DOKLADY_Polozky.ID=" & ID
-                            StredID = CInt(Command.ScalarInt32())
+                            StredID = Command.ScalarInt32()
 
                         Case LockingAgendaType.Prijemky
                             Command.CommandText = ""
@@ -55,7 +55,7 @@ Public Class Locking
                             ' needed.
                             Command.CommandText &= "FROM DOKLADY_Prijemky with (nolock) "
                             Command.CommandText &= "WHERE ID=" & ID
-                            StredID = CInt(Command.ScalarInt32())
+                            StredID = Command.ScalarInt32()
                     End Select
                 End Using
                 If StredID > 0 Then Return StredID

@@ -309,7 +309,7 @@ Public MustInherit Class ProcessBase
 
       If System.Threading.Thread.CurrentThread IsNot Nothing And _
                  System.Threading.Thread.CurrentThread.IsAlive Then
-        System.Threading.Thread.Sleep(CInt(1000)) 'Sleep for second
+        System.Threading.Thread.Sleep(1000) 'Sleep for second
       End If
 
       'Check for pending cancel

@@ -165,7 +165,7 @@ Namespace Partners.Customers
                         ' value gives -1.
                         If reader.Read Then
                             If reader("Doprava_Ostatni").ToString.ToInt32 = 1 Then
-                                ret = CStr(reader("Doprava_Ostatni_Val").ToString).ToInt32
+                                ret = reader("Doprava_Ostatni_Val").ToString.ToInt32
                             Else
                                 ret = -1
                             End If
