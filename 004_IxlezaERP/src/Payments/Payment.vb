@@ -97,8 +97,7 @@ Namespace Payments
                         ' A NULL IsTemporary reads as 0, and only a stored value of exactly 1
                         ' counts as temporary.
                         SQL.CommandText = "SELECT isnull(IsTemporary,0) FROM DOKLADY_Uhrady with (nolock) WHERE ID=" & ID
-                        Dim ReturnValue As Boolean = (SQL.ScalarInt32(0) = 1)
-                        Return ReturnValue
+                        Return (SQL.ScalarInt32(0) = 1)
                     End Using
                 Catch ex As Exception
                     Logger.LogEx(ex, Reflection.MethodBase.GetCurrentMethod())
