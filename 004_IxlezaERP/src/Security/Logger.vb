@@ -297,7 +297,7 @@ Public Class Logger
                                                 vbTab & vbTab & vbTab & vbTab & vbTab & "ChangeValueDesc " & _
                                                 vbTab & vbTab & vbTab & vbTab & vbTab & ") SELECT" & vbTab & vbTab & vbTab & vbTab & LogInfo.IDRecord & ", " & _
                                                 vbTab & vbTab & vbTab & vbTab & vbTab & CStr(LogInfo.RecordType) & "," & _
-                                                vbTab & vbTab & vbTab & vbTab & vbTab & CStr(2) & "," & _
+                                                vbTab & vbTab & vbTab & vbTab & vbTab & CStr(RecordChangeTypes.Edit) & "," & _
                                                 vbTab & vbTab & vbTab & vbTab & vbTab & Session.Info.User.ID & ", " & _
                                                 vbTab & vbTab & vbTab & vbTab & vbTab & "GetDate(), " & _
                                                 vbTab & vbTab & vbTab & vbTab & vbTab & "'" & SQLClient.Utils.Strings.CorrectSQLString(recordName, 350) & "', " & _
