@@ -36,8 +36,8 @@ Namespace Partners.Suppliers
                             ' These per-supplier flags decide whether the join also matches on
                             ' brand and prefix. When both are off, the foreign code alone pairs
                             ' cross rows with price-list rows.
-                            Dim docr = Supplier.UsePrefixResolution(IDDodavatel)
-                            Dim dcr = Supplier.UseBrandResolution(IDDodavatel)
+                            Dim UsePrefix = Supplier.UsePrefixResolution(IDDodavatel)
+                            Dim UseBrand = Supplier.UseBrandResolution(IDDodavatel)
 
                             ' Cross rows with Is_True sort first, so the preferred mapping
                             ' supplies the returned price when several match. Only Cena is used as
@@ -51,8 +51,8 @@ Select
 						INNER JOIN 
 						SYSTEM_Kontakty_Cenik With (nolock)  
 						On	SYSTEM_Kontakty_Cross.Cizi_Kod = SYSTEM_Kontakty_Cenik.Cizi_Kod 
-							" & IIf(dcr, " And SYSTEM_Kontakty_Cenik.Znacka = SYSTEM_Kontakty_Cross.Znacka ", "").ToString & "
-							" & IIf(docr, " And SYSTEM_Kontakty_Cenik.Prefix = SYSTEM_Kontakty_Cross.Prefix ", "").ToString & "
+							" & IIf(UseBrand, " And SYSTEM_Kontakty_Cenik.Znacka = SYSTEM_Kontakty_Cross.Znacka ", "").ToString & "
+							" & IIf(UsePrefix, " And SYSTEM_Kontakty_Cenik.Prefix = SYSTEM_Kontakty_Cross.Prefix ", "").ToString & "
 WHERE   SYSTEM_Kontakty_Cross.ID_Produkt=" & IDSkupina & " And     
                 SYSTEM_Kontakty_Cross.ID_Kontakt=" & IDDodavatel & " And     
                 SYSTEM_Kontakty_Cenik.ID_Kontakt=" & IDDodavatel & " 
