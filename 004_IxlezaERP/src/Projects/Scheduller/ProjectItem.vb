@@ -295,10 +295,9 @@ Namespace Projects.Scheduller
                     Using SQL As New SQLCommand
                         ' The newest note by Datum wins. When two notes share the same Datum, SQL
                         ' Server may return either one.
-                        Dim ss As String = "SELECT Top 1 isnull(WaitForPartner,0) as WaitForPartner " & _
+                        SQL.CommandText = "SELECT Top 1 isnull(WaitForPartner,0) as WaitForPartner " & _
                         "FROM  POZNAMKY  WHERE     ID_Doklad=" & ID & " AND " & _
                         vbTab & vbTab & vbTab & "ID_Typ=" & CInt(Typ) & " ORDER BY  POZNAMKY.Datum desc "
-                        SQL.CommandText = ss
                         Return SQL.ScalarBoolean
                     End Using
                 Catch ex As Exception
@@ -603,7 +602,7 @@ Namespace Projects.Scheduller
                         Dim dr As Microsoft.Data.SqlClient.SqlDataReader = Nothing
                         ' The inner join on PROJECT_Items_Team keeps only users with a team row
                         ' for this task, archived users included.
-                        Dim ss As String = "SELECT" & vbTab & vbTab & "v_UZIVATELE_Jmeno.ID, " & _
+                        SQL.CommandText = "SELECT" & vbTab & vbTab & "v_UZIVATELE_Jmeno.ID, " & _
                         vbTab & vbTab & vbTab & "CASE WHEN Team.IDUser is not null THEN 1 ELSE 0 END as Active, " & _
                         vbTab & vbTab & vbTab & "v_UZIVATELE_Jmeno.Uzivatel, " & _
                         vbTab & vbTab & vbTab & "Team.Description as Description, " & _
@@ -617,7 +616,6 @@ Namespace Projects.Scheduller
                         vbTab & vbTab & vbTab & "v_UZIVATELE_Jmeno.Je_Archivovan=0) " & _
                         vbTab & vbTab & vbTab & "OR v_UZIVATELE_Jmeno.ID in (SELECT IDUser FROM PROJECT_Items_Team WHERE IDTaskItem=" & IDTask & " ) " & _
                         "ORDER BY" & vbTab & "v_UZIVATELE_Jmeno.Uzivatel "
-                        SQL.CommandText = ss
                         Dim TotalHours As Double = 0
                         Dim TotalHoursPart As Double = 0
                         dr = SQL.ExecuteReader
