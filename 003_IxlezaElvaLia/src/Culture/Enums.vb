@@ -109,7 +109,7 @@ Namespace Culture
         ''' <summary>
         ''' The key of a text that stands for every language (the SEO templates, the fallback of a
         ''' localized text). It is -1, the key the localized-text readers fall back to (Seo.Modul
-        ''' reads it as CType(-1, Languages)). Undefined, hidden and End are other names of it.
+        ''' reads it by this name). Undefined, hidden and End are other names of it.
         ''' </summary>
         NeutralAndAgnostic = _NA
         Undefined = NeutralAndAgnostic
