@@ -19,6 +19,8 @@ Public Class CultureTests
         Assert.Equal(Currencies.CZK, Czech.Currency)
         Assert.Equal(CountryGroups.EHS, Czech.Group)
         Assert.Equal(Languages.ro, New CountryInfo(Countries.Romania).Lang)
+        Assert.Equal({"LV", "EHS"}, {New CountryInfo(Countries.Latvia).ISOAlpha2, New CountryInfo(Countries.Latvia).Group.ToString()})
+        Assert.Equal("LT", New CountryInfo(Countries.Lithuania).ISOAlpha2)
         Assert.Equal(New List(Of Countries) From {Countries.Austria, Countries.Germany, Countries.Poland, Countries.Slovakia}, Czech.Neighbours)
 
         Dim List As New NamedCountryList(Countries.CzechRepublic, New List(Of Integer) From {Countries.Hungary}, CountryListOptions.Primary_Accessible_Neighbours)

@@ -41,7 +41,7 @@ Namespace Culture
         <Description("Ukrajina")><CountryInfo("UA", CountryGroups.Other, Currencies.UAH, Languages.ru, "+380")> Ukraine = 405
         <Description("Ruská federace")><CountryInfo("RU", CountryGroups.Other, Currencies.RUB, Languages.ru, "+7")> Russia = 358
         <Description("Estonsko")><CountryInfo("EE", CountryGroups.EHS, Currencies.EEK, Languages.et, "+372")> Estonia = 238
-        <Description("Litva")><CountryInfo("LT", CountryGroups.EHS, Currencies.LTL, Languages.lt, "+370")> Latvia = 306
+        <Description("Litva")><CountryInfo("LT", CountryGroups.EHS, Currencies.LTL, Languages.lt, "+370")> Lithuania = 306
         <Description("Řecko")><CountryInfo("GR", CountryGroups.EHS, Currencies.EUR, Languages.gr, "+30")> Greece = 360
         <Description("Bulharsko")><CountryInfo("BG", CountryGroups.EHS, Currencies.BGN, Languages.bg, "+359")> Bulgaria = 224
         <Description("Francie")><CountryInfo("FR", CountryGroups.EHS, Currencies.EUR, Languages.fr, "+33")> France = 245
@@ -61,7 +61,7 @@ Namespace Culture
         <Description("Finsko")><CountryInfo("FI", CountryGroups.EHS, Currencies.EUR, Languages.fi, "+358")> Finland = 244
         <Description("Irsko")><CountryInfo("IE", CountryGroups.EHS, Currencies.EUR, Languages.en, "+353")> Ireland = 270
         <Description("Itálie")><CountryInfo("IT", CountryGroups.EHS, Currencies.EUR, Languages.it, "+39")> Italy = 272
-        <Description("Lotyšsko")><CountryInfo("LV", CountryGroups.Other, Currencies.LVL, Languages.lv, "+371")> Lithuania = 307
+        <Description("Lotyšsko")><CountryInfo("LV", CountryGroups.EHS, Currencies.LVL, Languages.lv, "+371")> Latvia = 307
         <Description("Lucembursko")><CountryInfo("LU", CountryGroups.EHS, Currencies.EUR, Languages.lb, "+352")> Luxembourg = 308
         <Description("Malta")><CountryInfo("MT", CountryGroups.EHS, Currencies.EUR, Languages.en, "+356")> Malta = 317
         <Description("Portugalsko")><CountryInfo("PT", CountryGroups.EHS, Currencies.EUR, Languages.pt, "+351")> Portugal = 353
