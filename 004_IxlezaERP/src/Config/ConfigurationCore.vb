@@ -4,7 +4,7 @@ Namespace Config
     ''' Each member's value is the numeric code of one shop setting, not a position. Members can be
     ''' reordered or renamed without changing which setting they name, but editing a value makes the
     ''' member name a different setting. The underlying type is Integer, and every code here lies
-    ''' between 8110500 and 8110976, well within its range. Codes are not contiguous, so find a code
+    ''' between 8110500 and 8110978, well within its range. Codes are not contiguous, so find a code
     ''' by its member name, never by counting members or adding offsets, unless a comment below
     ''' states that a pattern holds.
     ''' </summary>
@@ -388,8 +388,8 @@ Namespace Config
         PaymentGatewayConfirmationEmailXSLT = 8110826
         SeoTagStreet = 8110827
         SeoTagStreet2 = 8110828
-        GroupPriorityTakePrecedenceOverDistributionStockStateInSorting = 8110828
-        IsNumberTypeInSearchResultVisible = 8110828
+        GroupPriorityTakePrecedenceOverDistributionStockStateInSorting = 8110977
+        IsNumberTypeInSearchResultVisible = 8110978
         RememberCustomersProductSortMethod = 8110829
         ShowCustomMenuB2C = 8110830
         ShowCustomMenuB2B = 8110831
@@ -554,8 +554,8 @@ Namespace Config
         ShowToogleToRetailPricesInBasket = 8110974
         IsSetNoFollowOnLinkReadMore = 8110975
         ''' <summary>
-        ''' This member holds the highest code, 8110976, and no existing member uses any larger
-        ''' value.
+        ''' This member holds 8110976. Only GroupPriorityTakePrecedenceOverDistributionStockStateInSorting
+        ''' (8110977) and IsNumberTypeInSearchResultVisible (8110978) use larger values.
         ''' </summary>
         StickyMainMenuEnabled = 8110976
 

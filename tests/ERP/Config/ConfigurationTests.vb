@@ -71,4 +71,17 @@ Public Class ConfigurationTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub EachSettingKeepsItsOwnValue()
+        Dim WasLoaded As Boolean = ConfigurationRepository.Loaded
+        ConfigurationRepository.Loaded = True
+        Try
+            Configuration(Of EshopV9).O.GroupPriorityTakePrecedenceOverDistributionStockStateInSorting = True
+            Assert.False(Configuration(Of EshopV9).O.IsNumberTypeInSearchResultVisible)
+        Finally
+            ConfigurationRepository.ResetToDefault(False)
+            ConfigurationRepository.Loaded = WasLoaded
+        End Try
+    End Sub
+
 End Class

@@ -940,7 +940,7 @@ Namespace Config.Global.Internet
         End Property
 
         ''' <summary> Preferovat skupinovou prioritu před stavem dodavatelského skladu při řazení produktů.</summary>
-        ''' <remarks>Kód: 8110828</remarks>
+        ''' <remarks>Kód: 8110977</remarks>
         <ConfigurableByBranch()>
         <Browsable(True)>
         <DisplayName("Dát při řazení produktů skupinové prioritě přednost před stavem dodavatelského skladu")>
@@ -948,15 +948,15 @@ Namespace Config.Global.Internet
         <DescriptionAttribute("")>
         Public Property GroupPriorityTakePrecedenceOverDistributionStockStateInSorting() As Boolean
             Get
-                Return Me.GetValueBoolean(8110828L, False)
+                Return Me.GetValueBoolean(8110977L, False)
             End Get
             Set(ByVal Value As Boolean)
-                Me.SetValueBoolean(8110828L, Value)
+                Me.SetValueBoolean(8110977L, Value)
             End Set
         End Property
 
         ''' <summary> Zobrazovat typ čísla ve výsledcích hledání</summary>
-        ''' <remarks>Kód: 8110828</remarks>
+        ''' <remarks>Kód: 8110978</remarks>
         <ConfigurableByBranch()>
         <Browsable(True)>
         <DisplayName("Zobrazovat typ čísla ve výsledcích hledání")>
@@ -964,10 +964,10 @@ Namespace Config.Global.Internet
         <DescriptionAttribute("")>
         Public Property IsNumberTypeInSearchResultVisible() As Boolean
             Get
-                Return Me.GetValueBoolean(8110828L, False)
+                Return Me.GetValueBoolean(8110978L, False)
             End Get
             Set(ByVal Value As Boolean)
-                Me.SetValueBoolean(8110828L, Value)
+                Me.SetValueBoolean(8110978L, Value)
             End Set
         End Property
 
