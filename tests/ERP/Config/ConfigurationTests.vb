@@ -78,6 +78,9 @@ Public Class ConfigurationTests
         Try
             Configuration(Of EshopV9).O.GroupPriorityTakePrecedenceOverDistributionStockStateInSorting = True
             Assert.False(Configuration(Of EshopV9).O.IsNumberTypeInSearchResultVisible)
+            Configuration(Of [Global].Catalogs.ACI).O.WSPassword = "sluzba"
+            Configuration(Of [Global].Catalogs.ACI).O.RemoteControlPassword = "vzdalene"
+            Assert.Equal("sluzba", Configuration(Of [Global].Catalogs.ACI).O.WSPassword)
         Finally
             ConfigurationRepository.ResetToDefault(False)
             ConfigurationRepository.Loaded = WasLoaded

@@ -37,10 +37,10 @@ Public Class ACI
     <Description("")>
     Public Property RemoteControlPassword() As String
         Get
-            Return GetValueString(8110574, "")
+            Return GetValueString(8110575, "")
         End Get
         Set(ByVal value As String)
-            SetValueString(8110574, value)
+            SetValueString(8110575, value)
         End Set
     End Property
 
