@@ -81,6 +81,9 @@ Public Class ConfigurationTests
             Configuration(Of [Global].Catalogs.ACI).O.WSPassword = "sluzba"
             Configuration(Of [Global].Catalogs.ACI).O.RemoteControlPassword = "vzdalene"
             Assert.Equal("sluzba", Configuration(Of [Global].Catalogs.ACI).O.WSPassword)
+            Configuration(Of TecDocModel).O.ContentTitle = New SortedList(Of Languages, String) From {{Languages.cs, "Modely"}}
+            Configuration(Of ReverseTecDocModel).O.ContentTitle = New SortedList(Of Languages, String) From {{Languages.cs, "Díly"}}
+            Assert.Equal("Modely", Configuration(Of TecDocModel).O.ContentTitle(Languages.cs))
         Finally
             ConfigurationRepository.ResetToDefault(False)
             ConfigurationRepository.Loaded = WasLoaded

@@ -69,11 +69,11 @@ Namespace Config.Global.Internet
             Get
                 ' Heading inside the page content, stored apart from Title. Getter and setter pass
                 ' the same key.
-                Return GetValueLocalizedString(8110606)
+                Return GetValueLocalizedString(8110933)
             End Get
             Set(ByVal Value As SortedList(Of Languages, String))
                 ' Same key as the getter above.
-                SetValueLocalizedString(8110606, Value)
+                SetValueLocalizedString(8110933, Value)
             End Set
         End Property
 
