@@ -65,15 +65,13 @@ Public Class PageV9
    ''' <summary>
    ''' Sets every property, with arguments in the same order as the properties are declared.
    ''' </summary>
-   Public Sub New(id As Integer, languageID As Integer, menuItemID As Integer, authorID As Integer, contentTitle As String, permalink As Integer, htmlContent As String, anotationContent As String, metaTitle As String, metaDescription As String, creationDate As Date, fromDate As Date, toDate As Date)
+   Public Sub New(id As Integer, languageID As Integer, menuItemID As Integer, authorID As Integer, contentTitle As String, permalink As String, htmlContent As String, anotationContent As String, metaTitle As String, metaDescription As String, creationDate As Date, fromDate As Date, toDate As Date)
       Me.ID = id
       Me.LanguageID = languageID
       Me.MenuItemID = menuItemID
       Me.AuthorID = authorID
       Me.ContentTitle = contentTitle
-      ' The permalink arrives as an Integer and is stored as its decimal text, so 42 is stored as
-      ' "42".
-      Me.Permalink = CStr(permalink)
+      Me.Permalink = permalink
       Me.HTMLContent = htmlContent
       Me.AnotationContent = anotationContent
       Me.MetaTitle = metaTitle
