@@ -257,9 +257,11 @@ Public Class Categories
         Return foundedNodes
     End Function
     ''' <summary>
-    ''' Scans FlatItems only and returns the first match, or Nothing if there is none.
+    ''' Scans FlatItems only and returns the first match, or Nothing if there is none or FlatItems
+    ''' is not set.
     ''' </summary>
     Public Function GetNodeByKey(id As Integer) As CategoryItem
+        If FlatItems Is Nothing Then Return Nothing
         For Each i As CategoryItem In FlatItems
             If i.ID = id Then Return i
         Next
