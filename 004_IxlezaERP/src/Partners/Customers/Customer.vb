@@ -270,16 +270,16 @@ Namespace Partners.Customers
                         If reader.Read Then
                             'Latitude
                             Dim lat As Double
-                            ' The text is parsed with the thread's current culture after '.' is
-                            ' replaced by ','. A value that does not parse leaves that coordinate
-                            ' unset.
-                            If Double.TryParse(reader("GPSLat").ToString.Trim.Replace(".", ","), lat) Then
+                            ' The text is parsed with the invariant culture after ',' is replaced
+                            ' by '.', so either separator reads the same in any thread culture. A
+                            ' value that does not parse leaves that coordinate unset.
+                            If Double.TryParse(reader("GPSLat").ToString.Trim.Replace(",", "."), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, lat) Then
                                 ret.Lat = lat
                             End If
 
                             'Longitude
                             Dim lon As Double
-                            If Double.TryParse(reader("GPSLon").ToString.Trim.Replace(".", ","), lon) Then
+                            If Double.TryParse(reader("GPSLon").ToString.Trim.Replace(",", "."), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, lon) Then
                                 ret.Lng = lon
                             End If
                         End If
