@@ -58,21 +58,28 @@ Namespace Config.Global.Products
 			End Get
 			Set(value As List(Of NSCore.Culture.Currencies))
 				Try
-					Using SQL As New NSCore.SQLClient.SQLCommand
-						'Smazat všechny podporované měny
-						SQL.CommandText = "DELETE GLOBAL_PriceCurrency "
-						SQL.ExecuteNonQuery()
+					' The new rows are added first; the DELETE of all other rows and the UPDATEs that
+					' fill the new ones then run as one batch in one transaction, so a failure keeps
+					' the stored currencies as they were and is passed on to the caller.
+					Using SQL As New NSCore.SQLClient.SQLCommand(IsolationLevel.ReadCommitted)
+						Dim NewIDs As String = "-1"
 
 						'Nastavit podporované měny
 						For Each Row In value
 							' AddRow creates the row, and its ID selects that row for the UPDATE
 							' that sets the currency.
-							SQL.CommandText = $"UPDATE GLOBAL_PriceCurrency SET ID_Mena={CType(Row, Integer)} WHERE ID={Database.Table.AddRow("GLOBAL_PriceCurrency")}"
-							SQL.ExecuteNonQuery()
+							Dim ID As Long = Database.Table.AddRow("GLOBAL_PriceCurrency")
+							NewIDs &= "," & SQL.AddParameter("@ID" & SQL.Parameters.Count, SqlDbType.Int, ID)
+							SQL.CommandText &= $" UPDATE GLOBAL_PriceCurrency SET ID_Mena={CType(Row, Integer)} WHERE ID={ID}"
 						Next
+
+						'Smazat všechny podporované měny
+						SQL.CommandText = "DELETE GLOBAL_PriceCurrency WHERE ID NOT IN (" & NewIDs & ") " & SQL.CommandText
+						SQL.ExecuteNonQuery()
 					End Using
 				Catch ex As Exception
 					Errors.Logger.LogEx(ex, MethodBase.GetCurrentMethod)
+					Throw
 				End Try
 				'Kontrola s alternativní měnou
 				If Not value.Contains(AlternativeCurrency) Then
