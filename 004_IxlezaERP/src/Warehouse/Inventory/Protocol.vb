@@ -188,7 +188,7 @@ Namespace Warehouse.Inventory
 
 		''' <summary>
 		''' AddRow inserts the item row right away, but it is filled only when the caller runs the
-		''' returned SQL. Returns "" on failure.
+		''' returned SQL. A failure is logged and thrown on, so that no line is left out unseen.
 		''' </summary>
 		Public Shared Function CreatePositionProtocolItemSQLQuery(ProtocolID As Integer, PositionProtocolItem As PositionProtocolItem) As String
 			Try
@@ -216,13 +216,13 @@ Namespace Warehouse.Inventory
 
 			Catch ex As Exception
 				Errors.Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
-				Return ""
+				Throw
 			End Try
 		End Function
 
 		''' <summary>
 		''' AddRow inserts the item row right away, but it is filled only when the caller runs the
-		''' returned SQL. Returns "" on failure.
+		''' returned SQL. A failure is logged and thrown on, so that no line is left out unseen.
 		''' </summary>
 		Public Shared Function CreatePhysicalProtocolItemSQLQuery(ProtocolID As Integer, PhysicalProtocolItem As PhysicalProtocolItem) As String
 			Try
@@ -250,7 +250,7 @@ Namespace Warehouse.Inventory
 
 			Catch ex As Exception
 				Errors.Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
-				Return ""
+				Throw
 			End Try
 		End Function
 

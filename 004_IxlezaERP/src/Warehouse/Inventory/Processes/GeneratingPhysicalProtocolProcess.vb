@@ -27,11 +27,11 @@ Public Class GeneratingPhysicalProtocolProcess
 
     Protected Overrides Sub Process()
         Using SQL As New SQLCommand
+            Dim protoID As Integer
             Try
                 Me.ReportProgress(0, "")
 
                 Dim protoLines As New List(Of PhysicalProtocolItem)
-                Dim protoID As Integer
 
                 Me.ReportProgress(2, 0, "Počítání fyzických rozdílů", 1, 0, "")
                 ' Differences are computed before the protocol is created, so a failure here
@@ -78,6 +78,13 @@ Public Class GeneratingPhysicalProtocolProcess
                 End If
             Catch ex As Exception
                 Errors.Logger.LogEx(ex, Reflection.MethodInfo.GetCurrentMethod())
+                ' A protocol whose lines were not all written is removed again with the lines
+                ' written so far, so no partial protocol stays and a new run starts from none.
+                If protoID > 0 AndAlso Me.ProtocolID <> protoID Then
+                    SQL.CommandText = " DELETE FROM INVENTURA_Dynamic_Protocol_Item WHERE ProtocolID = " & SQL.AddParameter("@ProtocolID", SqlDbType.Int, protoID) & " "
+                    SQL.ExecuteNonQuery()
+                    Protocol.DeletePhysicalProtocol(Me.Inventory.ID, protoID)
+                End If
             End Try
         End Using
     End Sub

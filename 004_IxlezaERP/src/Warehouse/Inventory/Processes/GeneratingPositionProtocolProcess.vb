@@ -29,11 +29,11 @@ Public Class GeneratingPositionProtocolProcess
 
     Protected Overrides Sub Process()
         Using SQL As New SQLCommand
+            Dim protoID As Integer
             Try
                 Me.ReportProgress(0, "")
 
                 Dim protoLines As New List(Of PositionProtocolItem)
-                Dim protoID As Integer
 
                 Me.ReportProgress(2, 0, "Počítání pozičních rozdílů", 1, 0, "")
                 ' Computed before the protocol exists, so a failure here creates no protocol.
@@ -79,6 +79,13 @@ Public Class GeneratingPositionProtocolProcess
                 End If
             Catch ex As Exception
                 Errors.Logger.LogEx(ex, Reflection.MethodInfo.GetCurrentMethod())
+                ' A protocol whose lines were not all written is removed again with the lines
+                ' written so far, so no partial protocol stays and a new run starts from none.
+                If protoID > 0 AndAlso Me.ProtocolID <> protoID Then
+                    SQL.CommandText = " DELETE FROM INVENTURA_Dynamic_Protocol_Item WHERE ProtocolID = " & SQL.AddParameter("@ProtocolID", SqlDbType.Int, protoID) & " "
+                    SQL.ExecuteNonQuery()
+                    Protocol.DeletePositionProtocol(Me.InventoryID, protoID)
+                End If
             End Try
         End Using
     End Sub
