@@ -82,8 +82,8 @@ Namespace Documents
         ''' <returns>Serie object or NULL</returns>
         ''' <remarks>Saves new serie value!</remarks>
         Public Shared Function GetFinal(ByVal CSI As Session, ByVal DocType As SeriesDocuments, ByVal RequestedDate As DateTime) As Serie
-            ' RequestedDate only selects which series is valid by its date range. The year tokens
-            ' are still filled from the current clock.
+            ' RequestedDate selects which series is valid by its date range and fills its year
+            ' tokens.
             Return GetSerie(False, CSI, DocType, -1, RequestedDate)
         End Function
 
@@ -249,17 +249,17 @@ Namespace Documents
                                 ' takes the session branch's number, even when a global series was
                                 ' used.
                                 If Num.Contains("[YYYY]") Then
-                                    Num = Num.Replace("[YYYY]", Date.Now.ToString("yyyy"))
+                                    Num = Num.Replace("[YYYY]", RequestedDate.ToString("yyyy"))
                                 End If
                                 If Num.Contains("[yyyy]") Then
-                                    Num = Num.Replace("[yyyy]", Date.Now.ToString("yyyy"))
+                                    Num = Num.Replace("[yyyy]", RequestedDate.ToString("yyyy"))
                                 End If
                                 If Num.Contains("[YY]") Then
-                                    Num = Num.Replace("[YY]", Date.Now.ToString("yy"))
+                                    Num = Num.Replace("[YY]", RequestedDate.ToString("yy"))
                                 End If
 
                                 If Num.Contains("[yy]") Then
-                                    Num = Num.Replace("[yy]", Date.Now.ToString("yy"))
+                                    Num = Num.Replace("[yy]", RequestedDate.ToString("yy"))
                                 End If
 
                                 If Num.Contains("[S]") Then
