@@ -428,7 +428,7 @@ Public Class DeliveryNote
                                 "Datum=GetDate(), " &
                                 "ID_Uzivatel=" & Session.Info.User.ID & " , " &
                                 "ID_FormaUhrady=" & If(Opt.IDPaymentMethod = Payments.PaymentMethods._NA, Partners.Customers.Customer.PaymentType(IDOdberatel), CType(Opt.IDPaymentMethod, Payments.PaymentTypes)) & " , " &
-                                "Datum_Expedice=GetDate() , " &
+                                "Datum_Expedice=" & c.AddParameter("@DorucitKdy", SqlDbType.DateTime, DorucitKdy) & " , " &
                                 "Poznamka='" & SQLClient.Utils.Strings.CorrectSQLString(If(Poznamka.Length > 0, Poznamka, Opt.Description), 300) & "' , " &
                                 "ID_Objednavka=" & IDObjednavka & "  " &
                                 "FROM       DOKLADY_Prijemky " &
