@@ -112,8 +112,9 @@ Namespace Documents.DeliveryNotes.Received
                     ' Same add-then-update pattern as the receipt header.
                     PID = Database.Table.AddRow("DOKLADY_Polozky")
                     ' Totals are unit price times quantity, e.g. CenaMJ_Pult 12.5 and Mnozstvi 4
-                    ' give Cena_Celkem 50. Discounts, VAT and costs are written as 0, and the item
-                    ' is marked as received into stock.
+                    ' give Cena_Celkem 50. Sleva is stored as the discount percentage; the discount
+                    ' amounts, VAT and costs are written as 0, and the item is marked as received
+                    ' into stock.
                     CMD.CommandText = "UPDATE     DOKLADY_Polozky " & _
 "SET        ID_Typ=" & Orders.DocumentItemType.Zbozi & "," & _
 "            ID_Prijemka=" & IDPrijemka & "," & _
@@ -132,7 +133,7 @@ Namespace Documents.DeliveryNotes.Received
 "Cena_MJ_Cizi=" & Utils.Numeric.ToSQLFormat(CenaMJ_Pult) & ", " & _
 "Cena_Celkem=" & Utils.Numeric.ToSQLFormat(CenaMJ_Pult * Mnozstvi) & ", " & _
 "Cena_Celkem_Cizi=" & Utils.Numeric.ToSQLFormat(CenaMJ_Pult * Mnozstvi) & ", " & _
-"Sleva_Procenta=" & Utils.Numeric.ToSQLFormat(0) & ", " & _
+"Sleva_Procenta=" & CMD.AddParameter("@Sleva", SqlDbType.Float, Sleva) & ", " & _
 "Sleva_Castka=" & Utils.Numeric.ToSQLFormat(0) & ", " & _
 "Sleva_Castka_Cizi=" & Utils.Numeric.ToSQLFormat(0) & ", " & _
 "Cena_MJ_PoSleve=" & Utils.Numeric.ToSQLFormat(CenaMJ) & ", " & _
