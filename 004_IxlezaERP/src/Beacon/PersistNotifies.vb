@@ -14,7 +14,7 @@ Namespace Beacon
 
         ''' <summary>
         ''' Negative values are system and error signals. Module events use positive ranges, such as
-        ''' 201 to 207 for printing and 301 to 311 for phone.
+        ''' 201 to 208 for printing and 301 to 311 for phone.
         ''' </summary>
         _errraised = -9
 
@@ -34,7 +34,7 @@ Namespace Beacon
         NETPRINT_DocumnetPrinted = 202
 
         NETPRINT_PrintServiceBeginRestarting = 203
-        NETPRINT_PrintServiceEndRestarting = 203
+        NETPRINT_PrintServiceEndRestarting = 208
         NETPRINT_PrintServiceEndRestartingError = 204
         NETPRINT_AttmeptToRestartPrintServices = 205
         NETPRINT_DocumnetBeginPrint = 206
