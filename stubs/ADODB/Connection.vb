@@ -5,7 +5,7 @@ Imports System.Data.SqlClient
 ' Stand-in for the ADO (ADODB) COM library (not the vendor's code): Open takes the OLE DB
 ' connection string of a SQL Server and hands the connection on to the framework's SqlClient.
 ' The Provider keyword is dropped; user, password and ConnectionTimeout go to the SqlClient
-' connection string.
+' connection string. Close closes that connection.
 Public Enum ObjectStateEnum
     adStateClosed = 0
     adStateOpen = 1
@@ -40,5 +40,9 @@ Public Class Connection
         sql.ConnectTimeout = ConnectionTimeout
         iConnection = New SqlConnection(sql.ConnectionString)
         iConnection.Open()
+    End Sub
+
+    Public Sub Close()
+        If iConnection IsNot Nothing Then iConnection.Close()
     End Sub
 End Class

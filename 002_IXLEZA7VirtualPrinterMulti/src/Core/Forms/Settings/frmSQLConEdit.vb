@@ -368,8 +368,13 @@ Public Class frmSQLConEdit
 
       MsgBox(strHlaska, MsgBoxStyle.Information, "Test spojení SQL")
 
-      ' Tunnels are stopped and their listener sockets disposed only after the user closes the
-      ' result box, so the connections stay reachable while it is shown.
+      ' The test connections are closed, and the tunnels stopped and their listener sockets
+      ' disposed, only after the user closes the result box, so the connections stay reachable
+      ' while it is shown.
+      cnnDataDB.Close()
+      cnnFilesDB.Close()
+      If cnnDataDBADO.State = ADODB.ObjectStateEnum.adStateOpen Then cnnDataDBADO.Close()
+      If cnnFilesDBADO.State = ADODB.ObjectStateEnum.adStateOpen Then cnnFilesDBADO.Close()
       If SSLData IsNot Nothing Then
         SSLData.Stop()
       End If
