@@ -536,15 +536,15 @@ Public Class BaseLinker
                 Select Case iFilter_Available
                     Case 1
                         If (ExportTypeConfiguration.MergeStocks) Then
-                            tmp_where &= " Where SklademDodavatele.MJ_Skladem + SKLADEM.MJ_Skladem > 0 "
+                            tmp_where &= " Where isnull(SklademDodavatele.MJ_Skladem, 0) + isnull(SKLADEM.MJ_Skladem, 0) > 0 "
                         Else
                             tmp_where &= " WHERE SKLADEM.MJ_Skladem>0 "
                         End If
                     Case 0
                         If (ExportTypeConfiguration.MergeStocks) Then
-                            tmp_where &= " WHERE SklademDodavatele.MJ_Skladem+SKLADEM.MJ_Skladem= 0 "
+                            tmp_where &= " WHERE isnull(SklademDodavatele.MJ_Skladem, 0)+isnull(SKLADEM.MJ_Skladem, 0)= 0 "
                         Else
-                            tmp_where &= " WHERE SKLADEM.MJ_Skladem=0 "
+                            tmp_where &= " WHERE isnull(SKLADEM.MJ_Skladem, 0)=0 "
                         End If
                 End Select
 
@@ -606,17 +606,17 @@ Public Class BaseLinker
                 If (ExportTypeConfiguration.MergeStocks) Then
                     If iFilter_Quantity_From > 0 Then
                         If tmp_where.Length <= 0 Then
-                            tmp_where &= " WHERE (SKLADEM.MJ_Skladem+SklademDodavatele.MJ_Skladem)>=" & iFilter_Quantity_From.ToString.Replace(",", ".")
+                            tmp_where &= " WHERE (isnull(SKLADEM.MJ_Skladem, 0)+isnull(SklademDodavatele.MJ_Skladem, 0))>=" & iFilter_Quantity_From.ToString.Replace(",", ".")
                         Else
-                            tmp_where &= " AND (SKLADEM.MJ_Skladem+SklademDodavatele.MJ_Skladem)>=" & iFilter_Quantity_From.ToString.Replace(",", ".")
+                            tmp_where &= " AND (isnull(SKLADEM.MJ_Skladem, 0)+isnull(SklademDodavatele.MJ_Skladem, 0))>=" & iFilter_Quantity_From.ToString.Replace(",", ".")
                         End If
                     End If
 
                     If iFilter_Quantity_To > 0 Then
                         If tmp_where.Length <= 0 Then
-                            tmp_where &= " WHERE (SKLADEM.MJ_Skladem+SklademDodavatele.MJ_Skladem)<=" & iFilter_Quantity_To.ToString.Replace(",", ".")
+                            tmp_where &= " WHERE (isnull(SKLADEM.MJ_Skladem, 0)+isnull(SklademDodavatele.MJ_Skladem, 0))<=" & iFilter_Quantity_To.ToString.Replace(",", ".")
                         Else
-                            tmp_where &= " AND (SKLADEM.MJ_Skladem+SklademDodavatele.MJ_Skladem)<=" & iFilter_Quantity_To.ToString.Replace(",", ".")
+                            tmp_where &= " AND (isnull(SKLADEM.MJ_Skladem, 0)+isnull(SklademDodavatele.MJ_Skladem, 0))<=" & iFilter_Quantity_To.ToString.Replace(",", ".")
                         End If
                     End If
                 Else
@@ -630,9 +630,9 @@ Public Class BaseLinker
 
                     If iFilter_Quantity_To > 0 Then
                         If tmp_where.Length <= 0 Then
-                            tmp_where &= " WHERE SKLADEM.MJ_Skladem<=" & iFilter_Quantity_To.ToString.Replace(",", ".")
+                            tmp_where &= " WHERE isnull(SKLADEM.MJ_Skladem, 0)<=" & iFilter_Quantity_To.ToString.Replace(",", ".")
                         Else
-                            tmp_where &= " AND SKLADEM.MJ_Skladem<=" & iFilter_Quantity_To.ToString.Replace(",", ".")
+                            tmp_where &= " AND isnull(SKLADEM.MJ_Skladem, 0)<=" & iFilter_Quantity_To.ToString.Replace(",", ".")
                         End If
                     End If
 
