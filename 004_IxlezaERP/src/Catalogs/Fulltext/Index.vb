@@ -833,7 +833,9 @@ Namespace Catalogs.Fulltext
                         Do While Cmd.Read
                             Me.TrackerRemoveLogItem(Cmd.Reader(If(Me.AsyncTrackType = RecordType.Name, "ID_Nazev", "ID")), Me.AsyncTrackType)
                             Me.TrackerRemoveIndexItem(Cmd.Reader("ID"))
-                            Me.TrackerUpdateCatalog(Cmd.Reader("ID"), CStr(Cmd.Reader("Nazev")))
+                            For Each Language As Languages In Me.Engine.SupportedLanguages
+                                Me.TrackerUpdateCatalog(Cmd.Reader("ID"), CStr(Cmd.Reader(If(Language = Me.Engine.DefaultLanguage, "Nazev", "Nazev_" & CInt(Language)), "")), Language)
+                            Next
                         Loop
 
                     End Using
@@ -880,7 +882,9 @@ Namespace Catalogs.Fulltext
 
                         'Update  Catalog IDProduct or Name
                         If Cmd.Reader("Nazev") IsNot DBNull.Value Then
-                            Me.TrackerUpdateCatalog(Cmd.Reader("ID"), CStr(Cmd.Reader("Nazev")))
+                            For Each Language As Languages In Me.Engine.SupportedLanguages
+                                Me.TrackerUpdateCatalog(Cmd.Reader("ID"), CStr(Cmd.Reader(If(Language = Me.Engine.DefaultLanguage, "Nazev", "Nazev_" & CInt(Language)), "")), Language)
+                            Next
                         End If
 
                         If Me.RecordSleepTime > 0 Then Thread.Sleep(Me.RecordSleepTime)
@@ -996,7 +1000,7 @@ Namespace Catalogs.Fulltext
 
         End Sub
 
-        Private Sub TrackerUpdateCatalog(ByVal IDRecord As Integer, ByVal Text As String)
+        Private Sub TrackerUpdateCatalog(ByVal IDRecord As Integer, ByVal Text As String, ByVal Language As Languages)
 
             Dim Normal As String = ""
             Dim NormalRight As String = ""
@@ -1017,9 +1021,9 @@ Namespace Catalogs.Fulltext
 
                     If Item.Length = 0 Then Continue For
 
-                    ' As in the rebuild, the charset comes from the indexed (default) language, and
-                    ' Cyrillic words are hashed as they stand.
-                    Select Case (New Ixleza.ERP.Culture.Language(Me.Engine.DefaultLanguage)).Charset
+                    ' As in the rebuild, the charset comes from the indexed language, and Cyrillic
+                    ' words are hashed as they stand.
+                    Select Case (New Ixleza.ERP.Culture.Language(Language)).Charset
                         Case Charsets.Latin
                             Normal = Item.NxNormalize()
                         Case Charsets.Cyrillic
@@ -1034,9 +1038,9 @@ Namespace Catalogs.Fulltext
                     Using Cmd As New SQLCommand
 
 
-                        ' The lookup matches any full row with that hash regardless of IDLanguage.
+                        ' The lookup matches a full row with that hash in the indexed language.
                         ' Quotes are doubled so the word stays inside the SQL literal.
-                        Cmd.CommandText = vbNewLine & " SELECT		ID FROM		GLOBAL_FullTextCatalog with (nolock) WHERE		TextNormal = dbo.fn_Hash('" & NormalRight.ToUpper.Replace("'", "''") & "')  AND 			IsFull = 1 "
+                        Cmd.CommandText = vbNewLine & " SELECT		ID FROM		GLOBAL_FullTextCatalog with (nolock) WHERE		TextNormal = dbo.fn_Hash('" & NormalRight.ToUpper.Replace("'", "''") & "')  AND 			IsFull = 1 AND IDLanguage = " & Cmd.AddParameter("IDLanguage", SqlDbType.Int, CInt(Language))
 
                         IDCatalog = Cmd.ScalarInt32(-1, 15)
 
@@ -1050,8 +1054,9 @@ Namespace Catalogs.Fulltext
 
                         Else
 
-                            ' New rows take IDLanguage and DateCreated from the column defaults.
-                            Cmd.CommandText = vbNewLine & " INSERT INTO	GLOBAL_FullTextCatalog 				(				IsFull, 				IDFullItem, 				TextNormal, 				TextInverted 				) VALUES			( 				1, 				-1 , 				dbo.fn_Hash('" & NormalRight.ToUpper.Replace("'", "''") & "'), 				dbo.fn_Hash('" & Reversed.ToUpper.Replace("'", "''") & "') 				) UPDATE GLOBAL_FullTextCatalog SET IDFullItem = SCOPE_IDENTITY() WHERE ID = SCOPE_IDENTITY() SELECT			SCOPE_IDENTITY() "
+                            ' New rows take the indexed language (@IDLanguage, added by the lookup above),
+                            ' and DateCreated from the column default.
+                            Cmd.CommandText = vbNewLine & " INSERT INTO	GLOBAL_FullTextCatalog 				(				IDLanguage, IsFull, 				IDFullItem, 				TextNormal, 				TextInverted 				) VALUES			( 				@IDLanguage, 1, 				-1 , 				dbo.fn_Hash('" & NormalRight.ToUpper.Replace("'", "''") & "'), 				dbo.fn_Hash('" & Reversed.ToUpper.Replace("'", "''") & "') 				) UPDATE GLOBAL_FullTextCatalog SET IDFullItem = SCOPE_IDENTITY() WHERE ID = SCOPE_IDENTITY() SELECT			SCOPE_IDENTITY() "
 
                             IDCatalog = Cmd.ScalarInt32(-1)
 
@@ -1068,7 +1073,7 @@ Namespace Catalogs.Fulltext
                                     NormalPart = NormalRight.Right(Normal.Length - NI)
                                     ReversedRight = Reversed.Right(Normal.Length - NI)
 
-                                    Cmd.CommandText = vbNewLine & " INSERT INTO	GLOBAL_FullTextCatalog 				(				IsFull, 				IDFullItem, 				TextNormal, 				TextInverted 				) VALUES			(				0, 				" & IDCatalog & ", 				dbo.fn_Hash('" & NormalPart.ToUpper.Replace("'", "''") & "'), 				dbo.fn_Hash('" & ReversedRight.ToUpper.Replace("'", "''") & "') 				)				 "
+                                    Cmd.CommandText = vbNewLine & " INSERT INTO	GLOBAL_FullTextCatalog 				(				IDLanguage, IsFull, 				IDFullItem, 				TextNormal, 				TextInverted 				) VALUES			(				@IDLanguage, 0, 				" & IDCatalog & ", 				dbo.fn_Hash('" & NormalPart.ToUpper.Replace("'", "''") & "'), 				dbo.fn_Hash('" & ReversedRight.ToUpper.Replace("'", "''") & "') 				)				 "
 
                                     Cmd.ExecuteNonQuery()
 
