@@ -404,10 +404,10 @@ Public Class BaseLinker
                 Dim iFilter_Price_From As Decimal = 0
                 If iRequest.ContainsKey("filter_price_from") Then
                     Try
-                        ' The dot becomes a comma before parsing, so decimals are read with a
-                        ' comma separator under the current culture. When parsing fails, TryParse
+                        ' A comma becomes a dot before parsing, so either separator reads as the
+                        ' decimal point in any thread culture. When parsing fails, TryParse
                         ' leaves 0. A value of 0 or less adds no price or quantity condition.
-                        Decimal.TryParse(If(iRequest.Item("filter_price_from"), "").Trim.Replace(".", ","), iFilter_Price_From)
+                        Decimal.TryParse(If(iRequest.Item("filter_price_from"), "").Trim.Replace(",", "."), Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture, iFilter_Price_From)
                     Catch ex As Exception
                         iFilter_Price_From = Nothing
                     End Try
@@ -416,7 +416,7 @@ Public Class BaseLinker
                 Dim iFilter_Price_To As Decimal = 0
                 If iRequest.ContainsKey("filter_price_to") Then
                     Try
-                        Decimal.TryParse(If(iRequest.Item("filter_price_to"), "").Trim.Replace(".", ","), iFilter_Price_To)
+                        Decimal.TryParse(If(iRequest.Item("filter_price_to"), "").Trim.Replace(",", "."), Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture, iFilter_Price_To)
                     Catch ex As Exception
                         iFilter_Price_To = Nothing
                     End Try
@@ -425,7 +425,7 @@ Public Class BaseLinker
                 Dim iFilter_Quantity_From As Decimal = 0
                 If iRequest.ContainsKey("filter_quantity_from") Then
                     Try
-                        Decimal.TryParse(If(iRequest.Item("filter_quantity_from"), "").Trim.Replace(".", ","), iFilter_Quantity_From)
+                        Decimal.TryParse(If(iRequest.Item("filter_quantity_from"), "").Trim.Replace(",", "."), Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture, iFilter_Quantity_From)
                     Catch ex As Exception
                         iFilter_Quantity_From = Nothing
                     End Try
@@ -434,7 +434,7 @@ Public Class BaseLinker
                 Dim iFilter_Quantity_To As Decimal = 0
                 If iRequest.ContainsKey("filter_quantity_to") Then
                     Try
-                        Decimal.TryParse(If(iRequest.Item("filter_quantity_to"), "").Trim.Replace(".", ","), iFilter_Quantity_To)
+                        Decimal.TryParse(If(iRequest.Item("filter_quantity_to"), "").Trim.Replace(",", "."), Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture, iFilter_Quantity_To)
                     Catch ex As Exception
                         iFilter_Quantity_To = Nothing
                     End Try
