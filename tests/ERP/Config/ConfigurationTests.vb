@@ -51,6 +51,14 @@ Public Class ConfigurationTests
             Configuration(Of EshopV9).O.MaxLastOrderProductsCount = 4
             Assert.Equal(4, Configuration(Of EshopV9).O.MaxLastOrderProductsCount)
             Assert.True(Configuration(Of EshopV9).O.ShowLastBoughtProductsInBasket)
+            Configuration(Of EshopV9).O.GroupPriorityTakePrecedenceOverDistributionStockStateInSorting = True
+            Assert.False(Configuration(Of EshopV9).O.IsNumberTypeInSearchResultVisible)
+            Configuration(Of [Global].Catalogs.ACI).O.WSPassword = "sluzba"
+            Configuration(Of [Global].Catalogs.ACI).O.RemoteControlPassword = "vzdalene"
+            Assert.Equal("sluzba", Configuration(Of [Global].Catalogs.ACI).O.WSPassword)
+            Configuration(Of TecDocModel).O.ContentTitle = New SortedList(Of Languages, String) From {{Languages.cs, "Modely"}}
+            Configuration(Of ReverseTecDocModel).O.ContentTitle = New SortedList(Of Languages, String) From {{Languages.cs, "Díly"}}
+            Assert.Equal("Modely", Configuration(Of TecDocModel).O.ContentTitle(Languages.cs))
         Finally
             ConfigurationRepository.ResetToDefault(False)
             ConfigurationRepository.Loaded = WasLoaded
@@ -65,25 +73,6 @@ Public Class ConfigurationTests
             Assert.Equal([Global].Products.General.OchranaMinMarzeSkupiny.ProtiNCDodavatele, Configuration(Of [Global].Products.General).O.OchranaMinimalniMarzeSkupiny)
             Configuration(Of [Global].Localization.Rounding).O.CurrencyDigits = 3
             Assert.Equal(3, Configuration(Of [Global].Localization.Rounding).O.CurrencyDigits(Currencies.EUR))
-        Finally
-            ConfigurationRepository.ResetToDefault(False)
-            ConfigurationRepository.Loaded = WasLoaded
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub EachSettingKeepsItsOwnValue()
-        Dim WasLoaded As Boolean = ConfigurationRepository.Loaded
-        ConfigurationRepository.Loaded = True
-        Try
-            Configuration(Of EshopV9).O.GroupPriorityTakePrecedenceOverDistributionStockStateInSorting = True
-            Assert.False(Configuration(Of EshopV9).O.IsNumberTypeInSearchResultVisible)
-            Configuration(Of [Global].Catalogs.ACI).O.WSPassword = "sluzba"
-            Configuration(Of [Global].Catalogs.ACI).O.RemoteControlPassword = "vzdalene"
-            Assert.Equal("sluzba", Configuration(Of [Global].Catalogs.ACI).O.WSPassword)
-            Configuration(Of TecDocModel).O.ContentTitle = New SortedList(Of Languages, String) From {{Languages.cs, "Modely"}}
-            Configuration(Of ReverseTecDocModel).O.ContentTitle = New SortedList(Of Languages, String) From {{Languages.cs, "Díly"}}
-            Assert.Equal("Modely", Configuration(Of TecDocModel).O.ContentTitle(Languages.cs))
         Finally
             ConfigurationRepository.ResetToDefault(False)
             ConfigurationRepository.Loaded = WasLoaded
