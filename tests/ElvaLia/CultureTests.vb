@@ -21,6 +21,7 @@ Public Class CultureTests
         Assert.Equal(Languages.ro, New CountryInfo(Countries.Romania).Lang)
         Assert.Equal({"LV", "EHS"}, {New CountryInfo(Countries.Latvia).ISOAlpha2, New CountryInfo(Countries.Latvia).Group.ToString()})
         Assert.Equal("LT", New CountryInfo(Countries.Lithuania).ISOAlpha2)
+        Assert.Equal("+216", New CountryInfo(Countries.Tunisko).PhonePrefix)
         Assert.Equal(New List(Of Countries) From {Countries.Austria, Countries.Germany, Countries.Poland, Countries.Slovakia}, Czech.Neighbours)
 
         Dim List As New NamedCountryList(Countries.CzechRepublic, New List(Of Integer) From {Countries.Hungary}, CountryListOptions.Primary_Accessible_Neighbours)

@@ -279,7 +279,7 @@ Namespace Culture
         <Description("Tokelau")><CountryInfo("TK", CountryGroups.Other, Currencies._notset, Languages._NA, "+690")> Tokelau = 396
         <Description("Tonga")><CountryInfo("TO", CountryGroups.Other, Currencies._notset, Languages._NA, "+676")> Tonga = 397
         <Description("Trinidad a Tobago")><CountryInfo("TT", CountryGroups.Other, Currencies._notset, Languages._NA, "+1868")> Trinidad_a_Tobago = 398
-        <Description("Tunisko")><CountryInfo("TN", CountryGroups.Other, Currencies._notset, Languages._NA, "+26")> Tunisko = 399
+        <Description("Tunisko")><CountryInfo("TN", CountryGroups.Other, Currencies._notset, Languages._NA, "+216")> Tunisko = 399
         <Description("Turecko")><CountryInfo("TR", CountryGroups.Other, Currencies._notset, Languages._NA, "+90")> Turecko = 400
         <Description("Turkmenistán")><CountryInfo("TM", CountryGroups.Other, Currencies._notset, Languages._NA, "+993")> Turkmenistán = 401
         <Description("Turky")><CountryInfo("TC", CountryGroups.Other, Currencies._notset, Languages._NA, "+1649")> Turky = 402
