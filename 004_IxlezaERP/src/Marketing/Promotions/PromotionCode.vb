@@ -76,8 +76,8 @@ Public Class PromotionCode
                     ' not found keeps IDBranch -1, so its status is not changed here.
                     If .Status = PromotionCodeStatuses.Valid And .IDBranch > 0 And params.IDBranch <> .IDBranch Then .Status = PromotionCodeStatuses.ValidNotApplicable
                     If .Status = PromotionCodeStatuses.Valid Then
-                        ' Limits must be loaded before the discount is read, because the brand and
-                        ' item filters use these lists.
+                        ' Limits must be loaded before the discount is read, because the brand, item
+                        ' and group filters use these lists.
                         LoadLimitations(PromoCode)
                         ' A valid code that discounts nothing in this order is reported as not
                         ' applicable rather than invalid.
@@ -93,8 +93,8 @@ Public Class PromotionCode
     End Function
 
     ''' <summary>
-    ''' Appends the promo's brand names and catalog item IDs to the existing lists. On error the
-    ''' lists may hold only the rows read so far.
+    ''' Appends the promo's brand names, catalog item IDs and product group IDs to the existing
+    ''' lists. On error the lists may hold only the rows read so far.
     ''' </summary>
     Private Shared Sub LoadLimitations(ByRef PromoCode As PromotionCodeInfo)
         Try
@@ -117,6 +117,15 @@ Public Class PromotionCode
                     rdr = SQL.ExecuteReader()
                     While rdr.Read
                         .CatalogItems.Add(CInt(rdr("IDCatalogItem")))
+                    End While
+                    rdr.Close()
+
+                    QueryText = "SELECT * FROM MARKETING_PromotionCodes_Groups with (nolock) " & "WHERE IDPromo=@IDPromo"
+                    SQL.CommandText = QueryText
+                    SQL.Parameters.AddWithValue("@IDPromo", PromoCode.ID)
+                    rdr = SQL.ExecuteReader()
+                    While rdr.Read
+                        .Groups.Add(CInt(rdr("IDGroup")))
                     End While
                     rdr.Close()
                 End With
@@ -336,6 +345,7 @@ Public Class PromotionCode
                     ' counts.
                     If (Me.BrandsLimited = True And Not Me.Brands.Contains(Item.BrandName)) Then Continue For
                     If (Me.CatalogItemsLimited = True And Not Me.CatalogItems.Contains(Item.IDCatalogItem)) Then Continue For
+                    If (Me.GroupsLimited = True And Not Me.Groups.Contains(Item.IDProductGroup)) Then Continue For
 
                     ' The percent is applied to each line total, e.g. 250.00 / 100 * 10 = 25.00.
                     ' These amounts are summed.
