@@ -1269,9 +1269,9 @@ Public Class BaseLinker
 
     Public Function PrepareProduct(itm As BaselinkerProduct, CentreID As Integer) As IxlezaProductData
         Try
-            ' With Quantity zero these Double divisions give NaN or infinity instead of raising,
-            ' so the catch below is not reached in that case.
-            Dim PriceUnitBrutto As Double = itm.PriceBrutto / itm.Quantity
+            ' With Quantity zero the Double division of the net total gives NaN instead of
+            ' raising, so the catch below is not reached in that case.
+            Dim PriceUnitBrutto As Double = itm.PriceBrutto
             Dim taxPercToDecimal As Double = (itm.TaxRate / (100.0 + itm.TaxRate))
             ' The VAT share of a gross price is gross * rate / (100 + rate). Example: 121 at 21 %
             ' has 21 VAT, so 100 net per unit. With Quantity 2 the net total is 200 and
