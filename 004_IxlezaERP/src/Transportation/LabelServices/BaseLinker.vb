@@ -1530,15 +1530,15 @@ Public Class BaseLinker
             If DifferentDeliveryNotInvoicingAddress = False Then
                 Using Cmd As New SQLCommand
                     ' Branches are matched on street and postcode only. The postcode is
-                    ' decomposed, stripped of spaces and upper-cased, while the street is only
-                    ' trimmed.
+                    ' decomposed, stripped of spaces and upper-cased, and compared with the stored
+                    ' postcode stripped of spaces, while the street is only trimmed.
                     Dim iSearchPSC As String = DeliveryInfo.Adesa_PSC.Normalize(NormalizationForm.FormD).Replace(" ", "").ToUpper
                     Dim iSearchAddress As String = If(DeliveryInfo.Adresa_Ulice, "").Trim
                     Cmd.AddParameter("@Street", SqlDbType.NVarChar, iSearchAddress)
                     Cmd.AddParameter("@PSC", SqlDbType.NVarChar, iSearchPSC)
                     ' ID<>ID_Centraly leaves out the central contact itself, whose ID_Centraly
                     ' points to its own ID.
-                    Cmd.CommandText = "SELECT TOP 1 ID FROM SYSTEM_Kontakty with (nolock) WHERE ID<>ID_Centraly AND ID_Centraly=" & OrderAddress_Central_ID & " AND Je_Provozovna=1 AND Ulice LIKE @Street AND PSC LIKE @PSC "
+                    Cmd.CommandText = "SELECT TOP 1 ID FROM SYSTEM_Kontakty with (nolock) WHERE ID<>ID_Centraly AND ID_Centraly=" & OrderAddress_Central_ID & " AND Je_Provozovna=1 AND Ulice LIKE @Street AND REPLACE(PSC,' ','') LIKE @PSC "
                     OrderAddress_Branch_ID = Cmd.ScalarInt32(-1)
 
                     If OrderAddress_Branch_ID <= 0 Then
