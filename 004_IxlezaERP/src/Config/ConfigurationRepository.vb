@@ -813,36 +813,35 @@ skip:
     ''' <summary>
     ''' Replaces every file row for this ID and branch. All rows are deleted first, then only items
     ''' not marked Inherited are inserted, so inherited global items are never copied into the
-    ''' branch. Passing Nothing only deletes. Errors are logged, not rethrown.
+    ''' branch. Passing Nothing only deletes. The DELETE and the INSERTs run as one batch in one
+    ''' transaction, so a failure keeps the stored rows; errors are logged and rethrown.
     ''' </summary>
     Public Shared Sub SetValueFile(ByVal ID As Long, File As File, IDBranch As Integer)
         Try
-            Using c As New SQLClient.SQLCommand
+            Using c As New SQLClient.SQLCommand(IsolationLevel.ReadCommitted)
                 c.CommandText = "DELETE Z_SYSTEM_GLOBAL_Setting_Files WHERE SET_ID=" & ID & " AND IDBranch=" & IDBranch
-                c.ExecuteNonQuery()
                 If File IsNot Nothing Then
-                    ' The parameters are added once, and their values are reset for each item.
-                    c.Parameters.Add("@File", SqlDbType.Image)
-                    c.Parameters.Add("@FileName", SqlDbType.NVarChar)
-                    c.Parameters.Add("@FileExt", SqlDbType.NVarChar)
-                    c.Parameters.Add("@FileDesc", SqlDbType.NVarChar)
                     For Each fi As FileItem In File.FileItems
                         If fi.Inherited = False Then
-                            c.Parameters("@File").Value = fi.File
-                            c.Parameters("@FileName").Value = If(fi.FileName, "")
-                            c.Parameters("@FileExt").Value = If(fi.FileExt, "")
-                            c.Parameters("@FileDesc").Value = If(fi.FileDesc, "")
-                            c.CommandText = "INSERT INTO    Z_SYSTEM_GLOBAL_Setting_Files" & _
+                            ' Each item adds its own parameters, numbered by the count before it,
+                            ' and appends its INSERT to the batch.
+                            Dim n As Integer = c.Parameters.Count
+                            c.Parameters.Add("@File" & n, SqlDbType.Image).Value = fi.File
+                            c.Parameters.Add("@FileName" & n, SqlDbType.NVarChar).Value = If(fi.FileName, "")
+                            c.Parameters.Add("@FileExt" & n, SqlDbType.NVarChar).Value = If(fi.FileExt, "")
+                            c.Parameters.Add("@FileDesc" & n, SqlDbType.NVarChar).Value = If(fi.FileDesc, "")
+                            c.CommandText &= " INSERT INTO    Z_SYSTEM_GLOBAL_Setting_Files" & _
                                             "                (" & _
                                             "               SET_ID,                IDLang,               IDBranch,                DateInsert,                FileName,                FileExt,               FileSize,               FileDesc,               FileData                ) " & _
-                                            "SELECT         " & fi.Owner.ID & ",                " & CInt(fi.Lang) & ",                " & IDBranch & ",                " & SQLClient.Utils.DateTime.ToSQLDate(fi.DateInsert) & ",                @FileName,                @FileExt,                " & fi.FileSize & ",                @FileDesc,                @File "
-                            c.ExecuteNonQuery()
+                                            "SELECT         " & fi.Owner.ID & ",                " & CInt(fi.Lang) & ",                " & IDBranch & ",                " & SQLClient.Utils.DateTime.ToSQLDate(fi.DateInsert) & ",                @FileName" & n & ",                @FileExt" & n & ",                " & fi.FileSize & ",                @FileDesc" & n & ",                @File" & n & " "
                         End If
                     Next
                 End If
+                c.ExecuteNonQuery()
             End Using
         Catch ex As Exception
             Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
+            Throw
         End Try
     End Sub
     ''' <summary>
