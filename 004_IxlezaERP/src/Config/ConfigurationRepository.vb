@@ -885,29 +885,29 @@ skip:
         Return f
     End Function
     ''' <summary>
-    ''' Follows the same delete-then-insert rule as SetValueFile: only items not marked Inherited
-    ''' are written, and Nothing clears the rows.
+    ''' Follows the same delete-then-insert rule as SetValueFile, in one transaction as well: only
+    ''' items not marked Inherited are written, Nothing clears the rows, and errors are rethrown.
     ''' </summary>
     Public Shared Sub SetValueHTML(ByVal ID As Long, Page As HTMLPage, IDBranch As Integer)
         Try
-            Using c As New SQLClient.SQLCommand
+            Using c As New SQLClient.SQLCommand(IsolationLevel.ReadCommitted)
                 c.CommandText = "DELETE Z_SYSTEM_GLOBAL_Setting_HTML WHERE SET_ID=" & ID & " And IDBranch=" & IDBranch
-                c.ExecuteNonQuery()
                 If Not Page Is Nothing Then
-                    c.Parameters.Add("@File", SqlDbType.NText)
                     For Each fi As HTMLPageItem In Page.Items
                         If fi.Inherited = False Then
-                            c.Parameters("@File").Value = fi.Content
-                            c.CommandText = "INSERT INTO    Z_SYSTEM_GLOBAL_Setting_HTML" & _
+                            Dim n As Integer = c.Parameters.Count
+                            c.Parameters.Add("@File" & n, SqlDbType.NText).Value = fi.Content
+                            c.CommandText &= " INSERT INTO    Z_SYSTEM_GLOBAL_Setting_HTML" & _
                                             "                (               SET_ID,                IDBranch,                IDLang,               DateInsert,                Content                ) " & _
-                                            "SELECT         " & fi.Owner.ID & ",                " & IDBranch & ",                " & CInt(fi.Lang) & ",                " & SQLClient.Utils.DateTime.ToSQLDate(fi.DateInsert) & ",                @File                 "
-                            c.ExecuteNonQuery()
+                                            "SELECT         " & fi.Owner.ID & ",                " & IDBranch & ",                " & CInt(fi.Lang) & ",                " & SQLClient.Utils.DateTime.ToSQLDate(fi.DateInsert) & ",                @File" & n & "                 "
                         End If
                     Next
                 End If
+                c.ExecuteNonQuery()
             End Using
         Catch ex As Exception
             Logger.LogEx(ex, System.Reflection.MethodBase.GetCurrentMethod)
+            Throw
         End Try
     End Sub
 
