@@ -77,6 +77,11 @@ Namespace Documents.Reclamations
         ''' </summary>
         Private _ComplaintNumber As String = ""
         ''' <summary>
+        ''' The final number SQLStore drew for a new complaint, kept so that a store that failed
+        ''' does not draw another one when it is tried again.
+        ''' </summary>
+        Private _FinalNumber As String = ""
+        ''' <summary>
         ''' 2 equals the numeric value of IDType.Supplier. IDType has no setter, so only this field
         ''' decides what SQLStore writes to ID_Typ.
         ''' </summary>
@@ -742,14 +747,15 @@ Namespace Documents.Reclamations
                 _ID = CInt(Ixleza.ERP.Database.Table.AddRow("REKLAMACE"))
             End If
             ' Runs on every call while IsNew is True. A store that fails inside the Try leaves
-            ' IsNew True, so the next call draws another final number.
+            ' IsNew True, so the next call writes the final number again, drawn only once.
             If IsNew Then
                 ' AddRow and GetFinal sit outside the Try, so their exceptions reach the caller
                 ' rather than the logger.
-                _ComplaintNumber = Series.GetFinal(CSI, SeriesDocuments.Reklamace_Odberatel).Number
+                If _FinalNumber = "" Then _FinalNumber = Series.GetFinal(CSI, SeriesDocuments.Reklamace_Odberatel).Number
+                _ComplaintNumber = _FinalNumber
             End If
-            ' Only the two UPDATE statements are guarded. Failures are logged and not rethrown, so
-            ' a caller learns of them only through IsNew staying True on a new complaint.
+            ' Only the two UPDATE statements are guarded. Failures are logged and rethrown, and
+            ' leave IsNew True on a new complaint.
             Try
                 Using c As New Ixleza.ElvaLia.SQLClient.SQLCommand()
                     ' Every value goes in as a parameter. Booleans are written as 1 or 0, enums as
@@ -828,9 +834,10 @@ Namespace Documents.Reclamations
                 ' Set only when both UPDATE statements have completed without an exception.
                 _IsNew = False
             Catch e As Exception
-                ' Swallowed after logging; the object keeps its values and IsNew state as they
+                ' Rethrown after logging; the object keeps its values and IsNew state as they
                 ' were before the failed statement.
                 Ixleza.ERP.Errors.Logger.LogEx(e, System.Reflection.MethodBase.GetCurrentMethod())
+                Throw
             End Try
         End Sub
 
