@@ -32,6 +32,8 @@ Public Class BaseLinkerShopTests
             Assert.Equal("Filtr oleje BOSCH", Controller.GetNameSpecific("Filtr", "oleje", "BOSCH", False, "F1", "0451", Shop, New ExportTypeConfiguration))
             Assert.Equal("Filtr MANN oleje", Controller.GetNameSpecific("Filtr MANN", "oleje", "MANN", False, "F1", "0451", Shop, New ExportTypeConfiguration))
             Assert.Equal("Filtr BOSCH 0451", Controller.GetNameSpecific("Filtr BOSCH", "", "BOSCH", False, "F1", "0451", Shop, New ExportTypeConfiguration With {.UseTecDocCodeInName = True}))
+            Configuration(Of [Global].Internet.EshopV9).O(2).ExternalTools.BaseLinker.ProductName = New SortedList(Of Languages, String) From {{Languages.hidden, "%%brand%% %%title%% %%code%%"}}
+            Assert.Equal("BOSCH Filtr F1", Controller.GetNameSpecific("Filtr", "oleje", "BOSCH", False, "F1", "0451", New EshopConfiguration With {.WebBranch = 2}, New ExportTypeConfiguration With {.NameOfProduct = XmlFeedNameSetting.Template}))
             Dim Texts As New SortedList(Of Languages, String) From {{Languages.pl, " "}, {Languages.hidden, "Opis"}, {Languages.de, "Beschreibung"}}
             Assert.Equal("Beschreibung", Controller.GetLocalizedTranslate(Texts, Languages.de))
             Assert.Equal("Opis", Controller.GetLocalizedTranslate(Texts, Languages.pl))

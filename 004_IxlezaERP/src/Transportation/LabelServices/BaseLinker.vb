@@ -967,6 +967,8 @@ Public Class BaseLinker
                 Dim tags As New CurrentLanguageTags
 
                 If EshopConfiguration.WebBranch > -1 And ExportTypeConfiguration.NameOfProduct = Ecommerce.XMLFeed.XmlFeedNameSetting.Template Then
+                    TemplateProductNameList = Configuration(Of Config.Global.Internet.EshopV9).O(EshopConfiguration.WebBranch).ExternalTools.BaseLinker.ProductName
+                    PageTitle = GetLocalizedTranslate(TemplateProductNameList, ExportTypeConfiguration.URLLanguage)
                     CodeName = TagDecode(PageTitle, tags, "", "", Nazev, NazevDodatecny, "", BrandName, "", "", "", "", "", "", If(PouzitVNazvuTDKod = False, KodZbozi, TecDocCode), "", "", "")
                 Else
                     Dim sName As String = If(Nazev & " " & NazevDodatecny, "").Trim
