@@ -638,7 +638,9 @@ Public Class BaseLinker
 
                 End If
 
-                sql_main &= " " & tmp_where
+                ' TOP keeps the first rows of the requested order, so a limit returns, for example,
+                ' the cheapest products and not any of them.
+                sql_main &= " " & tmp_where & " ORDER BY " & OrderColumn & " " & OrderDirection
 
                 ' The template is looked up once per request, not per product.
                 TemplateProductDescription = PrepareTemplateDescription(EshopConfiguration, ExportTypeConfiguration)
