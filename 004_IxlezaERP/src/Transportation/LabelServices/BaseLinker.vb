@@ -744,9 +744,11 @@ Public Class BaseLinker
                         ProductData.Add("tax", iVAT)
 
                         If If(sPopis, "").Trim.Length > 0 Then ProductData.Add("description", sPopis)
-                        If sProductURL.Length > 0 Then
+                        ' The image is the product's stored image as the shop serves it by the
+                        ' product's ID (type 3 is Image.ImageTypes.Product), not its page link.
+                        If iHasImg > 0 Then
                             Dim tmpImg As New List(Of String)
-                            tmpImg.Add(sProductURL)
+                            tmpImg.Add(EshopConfiguration.EshopURL & "/Image.ashx?type=3&id=" & iProductID)
                             ProductData.Add("images", tmpImg)
                         End If
 
